@@ -1,0 +1,4 @@
+Partial Class SmartCoverInfo
+    Inherits System.Windows.Forms.UserControl
+
+End Class

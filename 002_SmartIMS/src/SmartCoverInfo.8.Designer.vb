@@ -1,0 +1,6 @@
+Imports DevExpress.XtraLayout
+
+Partial Class SmartCoverInfo
+    Inherits System.Windows.Forms.UserControl
+
+End Class

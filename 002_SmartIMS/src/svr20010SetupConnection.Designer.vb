@@ -1,0 +1,867 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class svr20010SetupConnection
+    Inherits DevExpress.XtraEditors.XtraForm
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(svr20010SetupConnection))
+        Dim EditorButtonImageOptions1 As DevExpress.XtraEditors.Controls.EditorButtonImageOptions = New DevExpress.XtraEditors.Controls.EditorButtonImageOptions()
+        Dim SerializableAppearanceObject1 As DevExpress.Utils.SerializableAppearanceObject = New DevExpress.Utils.SerializableAppearanceObject()
+        Dim SerializableAppearanceObject2 As DevExpress.Utils.SerializableAppearanceObject = New DevExpress.Utils.SerializableAppearanceObject()
+        Dim SerializableAppearanceObject3 As DevExpress.Utils.SerializableAppearanceObject = New DevExpress.Utils.SerializableAppearanceObject()
+        Dim SerializableAppearanceObject4 As DevExpress.Utils.SerializableAppearanceObject = New DevExpress.Utils.SerializableAppearanceObject()
+        Dim EditorButtonImageOptions2 As DevExpress.XtraEditors.Controls.EditorButtonImageOptions = New DevExpress.XtraEditors.Controls.EditorButtonImageOptions()
+        Dim SerializableAppearanceObject5 As DevExpress.Utils.SerializableAppearanceObject = New DevExpress.Utils.SerializableAppearanceObject()
+        Dim SerializableAppearanceObject6 As DevExpress.Utils.SerializableAppearanceObject = New DevExpress.Utils.SerializableAppearanceObject()
+        Dim SerializableAppearanceObject7 As DevExpress.Utils.SerializableAppearanceObject = New DevExpress.Utils.SerializableAppearanceObject()
+        Dim SerializableAppearanceObject8 As DevExpress.Utils.SerializableAppearanceObject = New DevExpress.Utils.SerializableAppearanceObject()
+        Me.lyctrlMaster = New DevExpress.XtraLayout.LayoutControl()
+        Me.dtRestartTime = New DevExpress.XtraEditors.TimeEdit()
+        Me.chkEnableRestart = New DevExpress.XtraEditors.CheckEdit()
+        Me.txtSSLCertificateFileName = New DevExpress.XtraEditors.ButtonEdit()
+        Me.txtSSLCertificatePassword = New DevExpress.XtraEditors.TextEdit()
+        Me.chkIsEnableSSLConnection = New DevExpress.XtraEditors.CheckEdit()
+        Me.LabelControl2 = New DevExpress.XtraEditors.LabelControl()
+        Me.txtSessionTimeoutSeconds = New DevExpress.XtraEditors.SpinEdit()
+        Me.txtPort = New DevExpress.XtraEditors.TextEdit()
+        Me.ToolTipController1 = New DevExpress.Utils.ToolTipController(Me.components)
+        Me.btnUndoSettings = New DevExpress.XtraEditors.SimpleButton()
+        Me.btnSaveSetting = New DevExpress.XtraEditors.SimpleButton()
+        Me.grdMaster = New DevExpress.XtraGrid.GridControl()
+        Me.bsDetail = New System.Windows.Forms.BindingSource(Me.components)
+        Me.dsMaster = New System.Data.DataSet()
+        Me.dtConnectionMaster = New System.Data.DataTable()
+        Me.DataColumn1 = New System.Data.DataColumn()
+        Me.DataColumn2 = New System.Data.DataColumn()
+        Me.DataColumn3 = New System.Data.DataColumn()
+        Me.DataColumn4 = New System.Data.DataColumn()
+        Me.DataColumn5 = New System.Data.DataColumn()
+        Me.dtConnectionDetail = New System.Data.DataTable()
+        Me.DataColumn6 = New System.Data.DataColumn()
+        Me.DataColumn7 = New System.Data.DataColumn()
+        Me.DataColumn8 = New System.Data.DataColumn()
+        Me.DataColumn9 = New System.Data.DataColumn()
+        Me.DataColumn10 = New System.Data.DataColumn()
+        Me.gvMaster = New DevExpress.XtraGrid.Views.Grid.GridView()
+        Me.colName = New DevExpress.XtraGrid.Columns.GridColumn()
+        Me.colConnectionString = New DevExpress.XtraGrid.Columns.GridColumn()
+        Me.btnConnString = New DevExpress.XtraEditors.Repository.RepositoryItemButtonEdit()
+        Me.colDefault = New DevExpress.XtraGrid.Columns.GridColumn()
+        Me.RepositoryItemCheckEdit1 = New DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit()
+        Me.colDescription = New DevExpress.XtraGrid.Columns.GridColumn()
+        Me.colConnectionType = New DevExpress.XtraGrid.Columns.GridColumn()
+        Me.btnedtConnectionString = New DevExpress.XtraEditors.Repository.RepositoryItemButtonEdit()
+        Me.txtPoolTimeoutSeconds = New DevExpress.XtraEditors.SpinEdit()
+        Me.bsMaster = New System.Windows.Forms.BindingSource(Me.components)
+        Me.txtMaxPoolSize = New DevExpress.XtraEditors.SpinEdit()
+        Me.txtPoolingBehavior = New DevExpress.XtraEditors.TextEdit()
+        Me.txtWaitIntervalSeconds = New DevExpress.XtraEditors.SpinEdit()
+        Me.txtPoolingEnabled = New DevExpress.XtraEditors.CheckEdit()
+        Me.chkIsBindToSerialKey = New DevExpress.XtraEditors.CheckEdit()
+        Me.txtBindSerialKey = New DevExpress.XtraEditors.TextEdit()
+        Me.LayoutControlGroup1 = New DevExpress.XtraLayout.LayoutControlGroup()
+        Me.LayoutControlItem6 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem7 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem9 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem8 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlGroup2 = New DevExpress.XtraLayout.LayoutControlGroup()
+        Me.LayoutControlItem1 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem10 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem2 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem4 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem3 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem5 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.lcgSerial = New DevExpress.XtraLayout.LayoutControlGroup()
+        Me.LayoutControlItem12 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem11 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.SimpleLabelItem1 = New DevExpress.XtraLayout.SimpleLabelItem()
+        Me.LayoutControlItem13 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.lcgSSLConnectionConfiguration = New DevExpress.XtraLayout.LayoutControlGroup()
+        Me.LayoutControlItem14 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem16 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem15 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.lcgAutoRestart = New DevExpress.XtraLayout.LayoutControlGroup()
+        Me.LayoutControlItem17 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.LayoutControlItem18 = New DevExpress.XtraLayout.LayoutControlItem()
+        Me.openFDlg = New System.Windows.Forms.OpenFileDialog()
+        CType(Me.lyctrlMaster, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.lyctrlMaster.SuspendLayout()
+        CType(Me.dtRestartTime.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkEnableRestart.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSSLCertificateFileName.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSSLCertificatePassword.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkIsEnableSSLConnection.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSessionTimeoutSeconds.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtPort.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.grdMaster, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.bsDetail, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.dsMaster, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.dtConnectionMaster, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.dtConnectionDetail, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gvMaster, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.btnConnString, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.RepositoryItemCheckEdit1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.btnedtConnectionString, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtPoolTimeoutSeconds.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.bsMaster, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtMaxPoolSize.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtPoolingBehavior.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtWaitIntervalSeconds.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtPoolingEnabled.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.chkIsBindToSerialKey.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtBindSerialKey.Properties, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlGroup1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem6, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem7, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem9, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem8, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlGroup2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem10, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem4, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem3, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem5, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lcgSerial, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem12, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem11, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.SimpleLabelItem1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem13, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lcgSSLConnectionConfiguration, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem14, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem16, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem15, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.lcgAutoRestart, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem17, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.LayoutControlItem18, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'lyctrlMaster
+        '
+        Me.lyctrlMaster.Controls.Add(Me.dtRestartTime)
+        Me.lyctrlMaster.Controls.Add(Me.chkEnableRestart)
+        Me.lyctrlMaster.Controls.Add(Me.txtSSLCertificateFileName)
+        Me.lyctrlMaster.Controls.Add(Me.txtSSLCertificatePassword)
+        Me.lyctrlMaster.Controls.Add(Me.chkIsEnableSSLConnection)
+        Me.lyctrlMaster.Controls.Add(Me.LabelControl2)
+        Me.lyctrlMaster.Controls.Add(Me.txtSessionTimeoutSeconds)
+        Me.lyctrlMaster.Controls.Add(Me.txtPort)
+        Me.lyctrlMaster.Controls.Add(Me.btnUndoSettings)
+        Me.lyctrlMaster.Controls.Add(Me.btnSaveSetting)
+        Me.lyctrlMaster.Controls.Add(Me.grdMaster)
+        Me.lyctrlMaster.Controls.Add(Me.txtPoolTimeoutSeconds)
+        Me.lyctrlMaster.Controls.Add(Me.txtMaxPoolSize)
+        Me.lyctrlMaster.Controls.Add(Me.txtPoolingBehavior)
+        Me.lyctrlMaster.Controls.Add(Me.txtWaitIntervalSeconds)
+        Me.lyctrlMaster.Controls.Add(Me.txtPoolingEnabled)
+        Me.lyctrlMaster.Controls.Add(Me.chkIsBindToSerialKey)
+        Me.lyctrlMaster.Controls.Add(Me.txtBindSerialKey)
+        resources.ApplyResources(Me.lyctrlMaster, "lyctrlMaster")
+        Me.lyctrlMaster.Name = "lyctrlMaster"
+        Me.lyctrlMaster.Root = Me.LayoutControlGroup1
+        '
+        'dtRestartTime
+        '
+        resources.ApplyResources(Me.dtRestartTime, "dtRestartTime")
+        Me.dtRestartTime.Name = "dtRestartTime"
+        Me.dtRestartTime.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(CType(resources.GetObject("dtRestartTime.Properties.Buttons"), DevExpress.XtraEditors.Controls.ButtonPredefines))})
+        Me.dtRestartTime.StyleController = Me.lyctrlMaster
+        '
+        'chkEnableRestart
+        '
+        resources.ApplyResources(Me.chkEnableRestart, "chkEnableRestart")
+        Me.chkEnableRestart.Name = "chkEnableRestart"
+        Me.chkEnableRestart.Properties.Caption = resources.GetString("chkEnableRestart.Properties.Caption")
+        Me.chkEnableRestart.StyleController = Me.lyctrlMaster
+        '
+        'txtSSLCertificateFileName
+        '
+        resources.ApplyResources(Me.txtSSLCertificateFileName, "txtSSLCertificateFileName")
+        Me.txtSSLCertificateFileName.Name = "txtSSLCertificateFileName"
+        resources.ApplyResources(EditorButtonImageOptions1, "EditorButtonImageOptions1")
+        Me.txtSSLCertificateFileName.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(CType(resources.GetObject("txtSSLCertificateFileName.Properties.Buttons"), DevExpress.XtraEditors.Controls.ButtonPredefines), resources.GetString("txtSSLCertificateFileName.Properties.Buttons1"), CType(resources.GetObject("txtSSLCertificateFileName.Properties.Buttons2"), Integer), CType(resources.GetObject("txtSSLCertificateFileName.Properties.Buttons3"), Boolean), CType(resources.GetObject("txtSSLCertificateFileName.Properties.Buttons4"), Boolean), CType(resources.GetObject("txtSSLCertificateFileName.Properties.Buttons5"), Boolean), EditorButtonImageOptions1, New DevExpress.Utils.KeyShortcut(System.Windows.Forms.Keys.None), SerializableAppearanceObject1, SerializableAppearanceObject2, SerializableAppearanceObject3, SerializableAppearanceObject4, resources.GetString("txtSSLCertificateFileName.Properties.Buttons6"), CType(resources.GetObject("txtSSLCertificateFileName.Properties.Buttons7"), Object), CType(resources.GetObject("txtSSLCertificateFileName.Properties.Buttons8"), DevExpress.Utils.SuperToolTip), CType(resources.GetObject("txtSSLCertificateFileName.Properties.Buttons9"), DevExpress.Utils.ToolTipAnchor))})
+        Me.txtSSLCertificateFileName.Properties.ReadOnly = True
+        Me.txtSSLCertificateFileName.StyleController = Me.lyctrlMaster
+        '
+        'txtSSLCertificatePassword
+        '
+        resources.ApplyResources(Me.txtSSLCertificatePassword, "txtSSLCertificatePassword")
+        Me.txtSSLCertificatePassword.Name = "txtSSLCertificatePassword"
+        Me.txtSSLCertificatePassword.Properties.UseSystemPasswordChar = True
+        Me.txtSSLCertificatePassword.StyleController = Me.lyctrlMaster
+        '
+        'chkIsEnableSSLConnection
+        '
+        resources.ApplyResources(Me.chkIsEnableSSLConnection, "chkIsEnableSSLConnection")
+        Me.chkIsEnableSSLConnection.Name = "chkIsEnableSSLConnection"
+        Me.chkIsEnableSSLConnection.Properties.Caption = resources.GetString("chkIsEnableSSLConnection.Properties.Caption")
+        Me.chkIsEnableSSLConnection.Properties.ValueChecked = "Y"
+        Me.chkIsEnableSSLConnection.Properties.ValueUnchecked = "N"
+        Me.chkIsEnableSSLConnection.StyleController = Me.lyctrlMaster
+        '
+        'LabelControl2
+        '
+        Me.LabelControl2.Appearance.Font = CType(resources.GetObject("LabelControl2.Appearance.Font"), System.Drawing.Font)
+        Me.LabelControl2.Appearance.Options.UseFont = True
+        resources.ApplyResources(Me.LabelControl2, "LabelControl2")
+        Me.LabelControl2.Name = "LabelControl2"
+        Me.LabelControl2.StyleController = Me.lyctrlMaster
+        '
+        'txtSessionTimeoutSeconds
+        '
+        resources.ApplyResources(Me.txtSessionTimeoutSeconds, "txtSessionTimeoutSeconds")
+        Me.txtSessionTimeoutSeconds.Name = "txtSessionTimeoutSeconds"
+        Me.txtSessionTimeoutSeconds.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(CType(resources.GetObject("txtSessionTimeoutSeconds.Properties.Buttons"), DevExpress.XtraEditors.Controls.ButtonPredefines), resources.GetString("txtSessionTimeoutSeconds.Properties.Buttons1"), CType(resources.GetObject("txtSessionTimeoutSeconds.Properties.Buttons2"), Integer), CType(resources.GetObject("txtSessionTimeoutSeconds.Properties.Buttons3"), Boolean), CType(resources.GetObject("txtSessionTimeoutSeconds.Properties.Buttons4"), Boolean), CType(resources.GetObject("txtSessionTimeoutSeconds.Properties.Buttons5"), Boolean), EditorButtonImageOptions2, New DevExpress.Utils.KeyShortcut(System.Windows.Forms.Keys.None), SerializableAppearanceObject5, SerializableAppearanceObject6, SerializableAppearanceObject7, SerializableAppearanceObject8, resources.GetString("txtSessionTimeoutSeconds.Properties.Buttons6"), CType(resources.GetObject("txtSessionTimeoutSeconds.Properties.Buttons7"), Object), CType(resources.GetObject("txtSessionTimeoutSeconds.Properties.Buttons8"), DevExpress.Utils.SuperToolTip), CType(resources.GetObject("txtSessionTimeoutSeconds.Properties.Buttons9"), DevExpress.Utils.ToolTipAnchor))})
+        Me.txtSessionTimeoutSeconds.Properties.IsFloatValue = False
+        Me.txtSessionTimeoutSeconds.Properties.MaskSettings.Set("mask", "N00")
+        Me.txtSessionTimeoutSeconds.Properties.MaxValue = New Decimal(New Integer() {86400, 0, 0, 0})
+        Me.txtSessionTimeoutSeconds.Properties.MinValue = New Decimal(New Integer() {15, 0, 0, 0})
+        Me.txtSessionTimeoutSeconds.StyleController = Me.lyctrlMaster
+        '
+        'txtPort
+        '
+        resources.ApplyResources(Me.txtPort, "txtPort")
+        Me.txtPort.Name = "txtPort"
+        Me.txtPort.Properties.Appearance.Font = CType(resources.GetObject("txtPort.Properties.Appearance.Font"), System.Drawing.Font)
+        Me.txtPort.Properties.Appearance.Options.UseFont = True
+        Me.txtPort.StyleController = Me.lyctrlMaster
+        Me.txtPort.ToolTipController = Me.ToolTipController1
+        '
+        'ToolTipController1
+        '
+        Me.ToolTipController1.Rounded = True
+        '
+        'btnUndoSettings
+        '
+        resources.ApplyResources(Me.btnUndoSettings, "btnUndoSettings")
+        Me.btnUndoSettings.Name = "btnUndoSettings"
+        Me.btnUndoSettings.StyleController = Me.lyctrlMaster
+        '
+        'btnSaveSetting
+        '
+        resources.ApplyResources(Me.btnSaveSetting, "btnSaveSetting")
+        Me.btnSaveSetting.Name = "btnSaveSetting"
+        Me.btnSaveSetting.StyleController = Me.lyctrlMaster
+        '
+        'grdMaster
+        '
+        Me.grdMaster.DataSource = Me.bsDetail
+        Me.grdMaster.EmbeddedNavigator.AllowHtmlTextInToolTip = CType(resources.GetObject("grdMaster.EmbeddedNavigator.AllowHtmlTextInToolTip"), DevExpress.Utils.DefaultBoolean)
+        Me.grdMaster.EmbeddedNavigator.TextLocation = CType(resources.GetObject("grdMaster.EmbeddedNavigator.TextLocation"), DevExpress.XtraEditors.NavigatorButtonsTextLocation)
+        Me.grdMaster.EmbeddedNavigator.ToolTipIconType = CType(resources.GetObject("grdMaster.EmbeddedNavigator.ToolTipIconType"), DevExpress.Utils.ToolTipIconType)
+        resources.ApplyResources(Me.grdMaster, "grdMaster")
+        Me.grdMaster.MainView = Me.gvMaster
+        Me.grdMaster.Name = "grdMaster"
+        Me.grdMaster.RepositoryItems.AddRange(New DevExpress.XtraEditors.Repository.RepositoryItem() {Me.RepositoryItemCheckEdit1, Me.btnedtConnectionString, Me.btnConnString})
+        Me.grdMaster.UseEmbeddedNavigator = True
+        Me.grdMaster.ViewCollection.AddRange(New DevExpress.XtraGrid.Views.Base.BaseView() {Me.gvMaster})
+        '
+        'bsDetail
+        '
+        Me.bsDetail.DataMember = "ConnectionDetail"
+        Me.bsDetail.DataSource = Me.dsMaster
+        '
+        'dsMaster
+        '
+        Me.dsMaster.DataSetName = "ConnectionMaster"
+        Me.dsMaster.Tables.AddRange(New System.Data.DataTable() {Me.dtConnectionMaster, Me.dtConnectionDetail})
+        '
+        'dtConnectionMaster
+        '
+        Me.dtConnectionMaster.Columns.AddRange(New System.Data.DataColumn() {Me.DataColumn1, Me.DataColumn2, Me.DataColumn3, Me.DataColumn4, Me.DataColumn5})
+        Me.dtConnectionMaster.TableName = "ConnectionMaster"
+        '
+        'DataColumn1
+        '
+        Me.DataColumn1.Caption = "Pooling Enabled"
+        Me.DataColumn1.ColumnName = "PoolingEnabled"
+        '
+        'DataColumn2
+        '
+        Me.DataColumn2.Caption = "Pooling Behavior"
+        Me.DataColumn2.ColumnName = "PoolingBehavior"
+        '
+        'DataColumn3
+        '
+        Me.DataColumn3.Caption = "Max Pool Size"
+        Me.DataColumn3.ColumnName = "MaxPoolSize"
+        '
+        'DataColumn4
+        '
+        Me.DataColumn4.Caption = "Wait Interval Seconds"
+        Me.DataColumn4.ColumnName = "WaitIntervalSeconds"
+        '
+        'DataColumn5
+        '
+        Me.DataColumn5.Caption = "Pool Timeout Seconds"
+        Me.DataColumn5.ColumnName = "PoolTimeoutSeconds"
+        '
+        'dtConnectionDetail
+        '
+        Me.dtConnectionDetail.Columns.AddRange(New System.Data.DataColumn() {Me.DataColumn6, Me.DataColumn7, Me.DataColumn8, Me.DataColumn9, Me.DataColumn10})
+        Me.dtConnectionDetail.Constraints.AddRange(New System.Data.Constraint() {New System.Data.UniqueConstraint("Constraint1", New String() {"Name"}, False)})
+        Me.dtConnectionDetail.TableName = "ConnectionDetail"
+        '
+        'DataColumn6
+        '
+        Me.DataColumn6.AllowDBNull = False
+        Me.DataColumn6.ColumnName = "Name"
+        '
+        'DataColumn7
+        '
+        Me.DataColumn7.AllowDBNull = False
+        Me.DataColumn7.Caption = "Connection String"
+        Me.DataColumn7.ColumnName = "ConnectionString"
+        '
+        'DataColumn8
+        '
+        Me.DataColumn8.AllowDBNull = False
+        Me.DataColumn8.ColumnName = "Default"
+        Me.DataColumn8.DefaultValue = "False"
+        '
+        'DataColumn9
+        '
+        Me.DataColumn9.ColumnName = "Description"
+        '
+        'DataColumn10
+        '
+        Me.DataColumn10.AllowDBNull = False
+        Me.DataColumn10.Caption = "Connection Type"
+        Me.DataColumn10.ColumnName = "ConnectionType"
+        Me.DataColumn10.DefaultValue = "MSSQL"
+        '
+        'gvMaster
+        '
+        Me.gvMaster.Columns.AddRange(New DevExpress.XtraGrid.Columns.GridColumn() {Me.colName, Me.colConnectionString, Me.colDefault, Me.colDescription, Me.colConnectionType})
+        Me.gvMaster.GridControl = Me.grdMaster
+        Me.gvMaster.Name = "gvMaster"
+        Me.gvMaster.OptionsBehavior.AllowIncrementalSearch = True
+        Me.gvMaster.OptionsLayout.Columns.StoreAllOptions = True
+        Me.gvMaster.OptionsLayout.StoreAllOptions = True
+        Me.gvMaster.OptionsView.ShowButtonMode = DevExpress.XtraGrid.Views.Base.ShowButtonModeEnum.ShowForFocusedCell
+        Me.gvMaster.OptionsView.ShowGroupPanel = False
+        '
+        'colName
+        '
+        resources.ApplyResources(Me.colName, "colName")
+        Me.colName.FieldName = "Name"
+        Me.colName.Name = "colName"
+        '
+        'colConnectionString
+        '
+        resources.ApplyResources(Me.colConnectionString, "colConnectionString")
+        Me.colConnectionString.ColumnEdit = Me.btnConnString
+        Me.colConnectionString.FieldName = "ConnectionString"
+        Me.colConnectionString.Name = "colConnectionString"
+        '
+        'btnConnString
+        '
+        resources.ApplyResources(Me.btnConnString, "btnConnString")
+        Me.btnConnString.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton()})
+        Me.btnConnString.Name = "btnConnString"
+        '
+        'colDefault
+        '
+        resources.ApplyResources(Me.colDefault, "colDefault")
+        Me.colDefault.ColumnEdit = Me.RepositoryItemCheckEdit1
+        Me.colDefault.FieldName = "Default"
+        Me.colDefault.Name = "colDefault"
+        '
+        'RepositoryItemCheckEdit1
+        '
+        resources.ApplyResources(Me.RepositoryItemCheckEdit1, "RepositoryItemCheckEdit1")
+        Me.RepositoryItemCheckEdit1.Name = "RepositoryItemCheckEdit1"
+        Me.RepositoryItemCheckEdit1.ValueChecked = "True"
+        Me.RepositoryItemCheckEdit1.ValueUnchecked = "False"
+        '
+        'colDescription
+        '
+        resources.ApplyResources(Me.colDescription, "colDescription")
+        Me.colDescription.FieldName = "Description"
+        Me.colDescription.Name = "colDescription"
+        '
+        'colConnectionType
+        '
+        resources.ApplyResources(Me.colConnectionType, "colConnectionType")
+        Me.colConnectionType.FieldName = "ConnectionType"
+        Me.colConnectionType.Name = "colConnectionType"
+        '
+        'btnedtConnectionString
+        '
+        resources.ApplyResources(Me.btnedtConnectionString, "btnedtConnectionString")
+        Me.btnedtConnectionString.Name = "btnedtConnectionString"
+        '
+        'txtPoolTimeoutSeconds
+        '
+        Me.txtPoolTimeoutSeconds.DataBindings.Add(New System.Windows.Forms.Binding("EditValue", Me.bsMaster, "PoolTimeoutSeconds", True))
+        resources.ApplyResources(Me.txtPoolTimeoutSeconds, "txtPoolTimeoutSeconds")
+        Me.txtPoolTimeoutSeconds.Name = "txtPoolTimeoutSeconds"
+        Me.txtPoolTimeoutSeconds.Properties.Mask.MaskType = CType(resources.GetObject("txtPoolTimeoutSeconds.Properties.Mask.MaskType"), DevExpress.XtraEditors.Mask.MaskType)
+        Me.txtPoolTimeoutSeconds.StyleController = Me.lyctrlMaster
+        Me.txtPoolTimeoutSeconds.ToolTipController = Me.ToolTipController1
+        '
+        'bsMaster
+        '
+        Me.bsMaster.DataMember = "ConnectionMaster"
+        Me.bsMaster.DataSource = Me.dsMaster
+        '
+        'txtMaxPoolSize
+        '
+        Me.txtMaxPoolSize.DataBindings.Add(New System.Windows.Forms.Binding("EditValue", Me.bsMaster, "MaxPoolSize", True))
+        resources.ApplyResources(Me.txtMaxPoolSize, "txtMaxPoolSize")
+        Me.txtMaxPoolSize.Name = "txtMaxPoolSize"
+        Me.txtMaxPoolSize.Properties.Mask.MaskType = CType(resources.GetObject("txtMaxPoolSize.Properties.Mask.MaskType"), DevExpress.XtraEditors.Mask.MaskType)
+        Me.txtMaxPoolSize.StyleController = Me.lyctrlMaster
+        Me.txtMaxPoolSize.ToolTipController = Me.ToolTipController1
+        '
+        'txtPoolingBehavior
+        '
+        Me.txtPoolingBehavior.DataBindings.Add(New System.Windows.Forms.Binding("EditValue", Me.bsMaster, "PoolingBehavior", True))
+        resources.ApplyResources(Me.txtPoolingBehavior, "txtPoolingBehavior")
+        Me.txtPoolingBehavior.Name = "txtPoolingBehavior"
+        Me.txtPoolingBehavior.StyleController = Me.lyctrlMaster
+        Me.txtPoolingBehavior.ToolTipController = Me.ToolTipController1
+        '
+        'txtWaitIntervalSeconds
+        '
+        Me.txtWaitIntervalSeconds.DataBindings.Add(New System.Windows.Forms.Binding("EditValue", Me.bsMaster, "WaitIntervalSeconds", True))
+        resources.ApplyResources(Me.txtWaitIntervalSeconds, "txtWaitIntervalSeconds")
+        Me.txtWaitIntervalSeconds.Name = "txtWaitIntervalSeconds"
+        Me.txtWaitIntervalSeconds.Properties.Mask.MaskType = CType(resources.GetObject("txtWaitIntervalSeconds.Properties.Mask.MaskType"), DevExpress.XtraEditors.Mask.MaskType)
+        Me.txtWaitIntervalSeconds.StyleController = Me.lyctrlMaster
+        Me.txtWaitIntervalSeconds.ToolTipController = Me.ToolTipController1
+        '
+        'txtPoolingEnabled
+        '
+        Me.txtPoolingEnabled.DataBindings.Add(New System.Windows.Forms.Binding("EditValue", Me.bsMaster, "PoolingEnabled", True))
+        resources.ApplyResources(Me.txtPoolingEnabled, "txtPoolingEnabled")
+        Me.txtPoolingEnabled.Name = "txtPoolingEnabled"
+        Me.txtPoolingEnabled.Properties.Caption = resources.GetString("txtPoolingEnabled.Properties.Caption")
+        Me.txtPoolingEnabled.Properties.DisplayValueChecked = resources.GetString("txtPoolingEnabled.Properties.DisplayValueChecked")
+        Me.txtPoolingEnabled.Properties.DisplayValueUnchecked = resources.GetString("txtPoolingEnabled.Properties.DisplayValueUnchecked")
+        Me.txtPoolingEnabled.Properties.ValueChecked = "True"
+        Me.txtPoolingEnabled.Properties.ValueUnchecked = "False"
+        Me.txtPoolingEnabled.StyleController = Me.lyctrlMaster
+        '
+        'chkIsBindToSerialKey
+        '
+        resources.ApplyResources(Me.chkIsBindToSerialKey, "chkIsBindToSerialKey")
+        Me.chkIsBindToSerialKey.Name = "chkIsBindToSerialKey"
+        Me.chkIsBindToSerialKey.Properties.Caption = resources.GetString("chkIsBindToSerialKey.Properties.Caption")
+        Me.chkIsBindToSerialKey.Properties.ValueChecked = "Y"
+        Me.chkIsBindToSerialKey.Properties.ValueUnchecked = "N"
+        Me.chkIsBindToSerialKey.StyleController = Me.lyctrlMaster
+        '
+        'txtBindSerialKey
+        '
+        resources.ApplyResources(Me.txtBindSerialKey, "txtBindSerialKey")
+        Me.txtBindSerialKey.Name = "txtBindSerialKey"
+        Me.txtBindSerialKey.StyleController = Me.lyctrlMaster
+        '
+        'LayoutControlGroup1
+        '
+        resources.ApplyResources(Me.LayoutControlGroup1, "LayoutControlGroup1")
+        Me.LayoutControlGroup1.Items.AddRange(New DevExpress.XtraLayout.BaseLayoutItem() {Me.LayoutControlItem6, Me.LayoutControlItem7, Me.LayoutControlItem9, Me.LayoutControlItem8, Me.LayoutControlGroup2, Me.lcgSerial, Me.SimpleLabelItem1, Me.LayoutControlItem13, Me.lcgSSLConnectionConfiguration, Me.lcgAutoRestart})
+        Me.LayoutControlGroup1.Name = "LayoutControlGroup1"
+        Me.LayoutControlGroup1.OptionsToolTip.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType9"), DevExpress.Utils.ToolTipIconType)
+        Me.LayoutControlGroup1.Size = New System.Drawing.Size(840, 561)
+        Me.LayoutControlGroup1.TextVisible = False
+        '
+        'LayoutControlItem6
+        '
+        Me.LayoutControlItem6.Control = Me.grdMaster
+        resources.ApplyResources(Me.LayoutControlItem6, "LayoutControlItem6")
+        Me.LayoutControlItem6.Location = New System.Drawing.Point(0, 209)
+        Me.LayoutControlItem6.Name = "LayoutControlItem6"
+        Me.LayoutControlItem6.OptionsToolTip.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType"), DevExpress.Utils.ToolTipIconType)
+        Me.LayoutControlItem6.Size = New System.Drawing.Size(820, 306)
+        Me.LayoutControlItem6.TextSize = New System.Drawing.Size(0, 0)
+        Me.LayoutControlItem6.TextVisible = False
+        '
+        'LayoutControlItem7
+        '
+        Me.LayoutControlItem7.Control = Me.btnSaveSetting
+        resources.ApplyResources(Me.LayoutControlItem7, "LayoutControlItem7")
+        Me.LayoutControlItem7.Location = New System.Drawing.Point(310, 515)
+        Me.LayoutControlItem7.Name = "LayoutControlItem7"
+        Me.LayoutControlItem7.OptionsToolTip.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType1"), DevExpress.Utils.ToolTipIconType)
+        Me.LayoutControlItem7.Size = New System.Drawing.Size(510, 26)
+        Me.LayoutControlItem7.TextSize = New System.Drawing.Size(0, 0)
+        Me.LayoutControlItem7.TextVisible = False
+        '
+        'LayoutControlItem9
+        '
+        Me.LayoutControlItem9.Control = Me.btnUndoSettings
+        resources.ApplyResources(Me.LayoutControlItem9, "LayoutControlItem9")
+        Me.LayoutControlItem9.Location = New System.Drawing.Point(0, 515)
+        Me.LayoutControlItem9.Name = "LayoutControlItem9"
+        Me.LayoutControlItem9.OptionsToolTip.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType2"), DevExpress.Utils.ToolTipIconType)
+        Me.LayoutControlItem9.Size = New System.Drawing.Size(310, 26)
+        Me.LayoutControlItem9.TextSize = New System.Drawing.Size(0, 0)
+        Me.LayoutControlItem9.TextVisible = False
+        '
+        'LayoutControlItem8
+        '
+        Me.LayoutControlItem8.Control = Me.txtPort
+        resources.ApplyResources(Me.LayoutControlItem8, "LayoutControlItem8")
+        Me.LayoutControlItem8.Location = New System.Drawing.Point(0, 18)
+        Me.LayoutControlItem8.Name = "LayoutControlItem8"
+        Me.LayoutControlItem8.OptionsToolTip.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType3"), DevExpress.Utils.ToolTipIconType)
+        Me.LayoutControlItem8.Size = New System.Drawing.Size(322, 63)
+        Me.LayoutControlItem8.TextSize = New System.Drawing.Size(0, 0)
+        Me.LayoutControlItem8.TextVisible = False
+        '
+        'LayoutControlGroup2
+        '
+        resources.ApplyResources(Me.LayoutControlGroup2, "LayoutControlGroup2")
+        Me.LayoutControlGroup2.Items.AddRange(New DevExpress.XtraLayout.BaseLayoutItem() {Me.LayoutControlItem1, Me.LayoutControlItem10, Me.LayoutControlItem2, Me.LayoutControlItem4, Me.LayoutControlItem3, Me.LayoutControlItem5})
+        Me.LayoutControlGroup2.Location = New System.Drawing.Point(0, 81)
+        Me.LayoutControlGroup2.Name = "LayoutControlGroup2"
+        Me.LayoutControlGroup2.Padding = New DevExpress.XtraLayout.Utils.Padding(3, 3, 3, 3)
+        Me.LayoutControlGroup2.Size = New System.Drawing.Size(820, 81)
+        '
+        'LayoutControlItem1
+        '
+        Me.LayoutControlItem1.Control = Me.txtPoolingEnabled
+        resources.ApplyResources(Me.LayoutControlItem1, "LayoutControlItem1")
+        Me.LayoutControlItem1.Location = New System.Drawing.Point(0, 0)
+        Me.LayoutControlItem1.Name = "LayoutControlItem1"
+        Me.LayoutControlItem1.OptionsToolTip.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType4"), DevExpress.Utils.ToolTipIconType)
+        Me.LayoutControlItem1.Size = New System.Drawing.Size(404, 24)
+        Me.LayoutControlItem1.TextAlignMode = DevExpress.XtraLayout.TextAlignModeItem.CustomSize
+        Me.LayoutControlItem1.TextSize = New System.Drawing.Size(0, 0)
+        Me.LayoutControlItem1.TextToControlDistance = 0
+        Me.LayoutControlItem1.TextVisible = False
+        '
+        'LayoutControlItem10
+        '
+        Me.LayoutControlItem10.Control = Me.txtSessionTimeoutSeconds
+        Me.LayoutControlItem10.Location = New System.Drawing.Point(404, 0)
+        Me.LayoutControlItem10.Name = "LayoutControlItem10"
+        Me.LayoutControlItem10.Size = New System.Drawing.Size(404, 24)
+        resources.ApplyResources(Me.LayoutControlItem10, "LayoutControlItem10")
+        Me.LayoutControlItem10.TextAlignMode = DevExpress.XtraLayout.TextAlignModeItem.CustomSize
+        Me.LayoutControlItem10.TextSize = New System.Drawing.Size(120, 13)
+        Me.LayoutControlItem10.TextToControlDistance = 10
+        '
+        'LayoutControlItem2
+        '
+        Me.LayoutControlItem2.Control = Me.txtPoolingBehavior
+        resources.ApplyResources(Me.LayoutControlItem2, "LayoutControlItem2")
+        Me.LayoutControlItem2.Location = New System.Drawing.Point(0, 24)
+        Me.LayoutControlItem2.Name = "LayoutControlItem2"
+        Me.LayoutControlItem2.OptionsToolTip.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType5"), DevExpress.Utils.ToolTipIconType)
+        Me.LayoutControlItem2.Size = New System.Drawing.Size(202, 24)
+        Me.LayoutControlItem2.TextAlignMode = DevExpress.XtraLayout.TextAlignModeItem.CustomSize
+        Me.LayoutControlItem2.TextSize = New System.Drawing.Size(120, 13)
+        Me.LayoutControlItem2.TextToControlDistance = 5
+        '
+        'LayoutControlItem4
+        '
+        Me.LayoutControlItem4.Control = Me.txtWaitIntervalSeconds
+        resources.ApplyResources(Me.LayoutControlItem4, "LayoutControlItem4")
+        Me.LayoutControlItem4.Location = New System.Drawing.Point(202, 24)
+        Me.LayoutControlItem4.Name = "LayoutControlItem4"
+        Me.LayoutControlItem4.OptionsToolTip.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType6"), DevExpress.Utils.ToolTipIconType)
+        Me.LayoutControlItem4.Size = New System.Drawing.Size(202, 24)
+        Me.LayoutControlItem4.TextAlignMode = DevExpress.XtraLayout.TextAlignModeItem.CustomSize
+        Me.LayoutControlItem4.TextSize = New System.Drawing.Size(120, 13)
+        Me.LayoutControlItem4.TextToControlDistance = 5
+        '
+        'LayoutControlItem3
+        '
+        Me.LayoutControlItem3.Control = Me.txtMaxPoolSize
+        resources.ApplyResources(Me.LayoutControlItem3, "LayoutControlItem3")
+        Me.LayoutControlItem3.Location = New System.Drawing.Point(404, 24)
+        Me.LayoutControlItem3.Name = "LayoutControlItem3"
+        Me.LayoutControlItem3.OptionsToolTip.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType7"), DevExpress.Utils.ToolTipIconType)
+        Me.LayoutControlItem3.Size = New System.Drawing.Size(202, 24)
+        Me.LayoutControlItem3.TextAlignMode = DevExpress.XtraLayout.TextAlignModeItem.CustomSize
+        Me.LayoutControlItem3.TextSize = New System.Drawing.Size(120, 13)
+        Me.LayoutControlItem3.TextToControlDistance = 10
+        '
+        'LayoutControlItem5
+        '
+        Me.LayoutControlItem5.Control = Me.txtPoolTimeoutSeconds
+        resources.ApplyResources(Me.LayoutControlItem5, "LayoutControlItem5")
+        Me.LayoutControlItem5.Location = New System.Drawing.Point(606, 24)
+        Me.LayoutControlItem5.Name = "LayoutControlItem5"
+        Me.LayoutControlItem5.OptionsToolTip.ToolTipIconType = CType(resources.GetObject("resource.ToolTipIconType8"), DevExpress.Utils.ToolTipIconType)
+        Me.LayoutControlItem5.Size = New System.Drawing.Size(202, 24)
+        Me.LayoutControlItem5.TextAlignMode = DevExpress.XtraLayout.TextAlignModeItem.CustomSize
+        Me.LayoutControlItem5.TextSize = New System.Drawing.Size(120, 13)
+        Me.LayoutControlItem5.TextToControlDistance = 5
+        '
+        'lcgSerial
+        '
+        resources.ApplyResources(Me.lcgSerial, "lcgSerial")
+        Me.lcgSerial.Items.AddRange(New DevExpress.XtraLayout.BaseLayoutItem() {Me.LayoutControlItem12, Me.LayoutControlItem11})
+        Me.lcgSerial.Location = New System.Drawing.Point(484, 0)
+        Me.lcgSerial.Name = "lcgSerial"
+        Me.lcgSerial.OptionsItemText.TextToControlDistance = 3
+        Me.lcgSerial.Padding = New DevExpress.XtraLayout.Utils.Padding(3, 3, 3, 3)
+        Me.lcgSerial.Size = New System.Drawing.Size(336, 81)
+        Me.lcgSerial.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
+        '
+        'LayoutControlItem12
+        '
+        Me.LayoutControlItem12.Control = Me.chkIsBindToSerialKey
+        resources.ApplyResources(Me.LayoutControlItem12, "LayoutControlItem12")
+        Me.LayoutControlItem12.Location = New System.Drawing.Point(0, 0)
+        Me.LayoutControlItem12.Name = "LayoutControlItem12"
+        Me.LayoutControlItem12.Size = New System.Drawing.Size(324, 24)
+        Me.LayoutControlItem12.TextSize = New System.Drawing.Size(0, 0)
+        Me.LayoutControlItem12.TextVisible = False
+        '
+        'LayoutControlItem11
+        '
+        Me.LayoutControlItem11.Control = Me.txtBindSerialKey
+        resources.ApplyResources(Me.LayoutControlItem11, "LayoutControlItem11")
+        Me.LayoutControlItem11.Location = New System.Drawing.Point(0, 24)
+        Me.LayoutControlItem11.MaxSize = New System.Drawing.Size(324, 24)
+        Me.LayoutControlItem11.MinSize = New System.Drawing.Size(324, 24)
+        Me.LayoutControlItem11.Name = "LayoutControlItem11"
+        Me.LayoutControlItem11.Size = New System.Drawing.Size(324, 24)
+        Me.LayoutControlItem11.SizeConstraintsType = DevExpress.XtraLayout.SizeConstraintsType.Custom
+        Me.LayoutControlItem11.TextAlignMode = DevExpress.XtraLayout.TextAlignModeItem.CustomSize
+        Me.LayoutControlItem11.TextSize = New System.Drawing.Size(120, 13)
+        Me.LayoutControlItem11.TextToControlDistance = 10
+        '
+        'SimpleLabelItem1
+        '
+        Me.SimpleLabelItem1.AllowHotTrack = False
+        Me.SimpleLabelItem1.AppearanceItemCaption.Font = CType(resources.GetObject("SimpleLabelItem1.AppearanceItemCaption.Font"), System.Drawing.Font)
+        Me.SimpleLabelItem1.AppearanceItemCaption.Options.UseFont = True
+        Me.SimpleLabelItem1.Location = New System.Drawing.Point(0, 0)
+        Me.SimpleLabelItem1.Name = "SimpleLabelItem1"
+        Me.SimpleLabelItem1.Size = New System.Drawing.Size(322, 18)
+        resources.ApplyResources(Me.SimpleLabelItem1, "SimpleLabelItem1")
+        Me.SimpleLabelItem1.TextSize = New System.Drawing.Size(169, 14)
+        '
+        'LayoutControlItem13
+        '
+        Me.LayoutControlItem13.Control = Me.LabelControl2
+        Me.LayoutControlItem13.Location = New System.Drawing.Point(0, 192)
+        Me.LayoutControlItem13.Name = "LayoutControlItem13"
+        Me.LayoutControlItem13.Size = New System.Drawing.Size(820, 17)
+        Me.LayoutControlItem13.TextSize = New System.Drawing.Size(0, 0)
+        Me.LayoutControlItem13.TextVisible = False
+        '
+        'lcgSSLConnectionConfiguration
+        '
+        Me.lcgSSLConnectionConfiguration.ExpandButtonVisible = True
+        Me.lcgSSLConnectionConfiguration.Expanded = False
+        Me.lcgSSLConnectionConfiguration.Items.AddRange(New DevExpress.XtraLayout.BaseLayoutItem() {Me.LayoutControlItem14, Me.LayoutControlItem16, Me.LayoutControlItem15})
+        Me.lcgSSLConnectionConfiguration.Location = New System.Drawing.Point(0, 162)
+        Me.lcgSSLConnectionConfiguration.Name = "lcgSSLConnectionConfiguration"
+        Me.lcgSSLConnectionConfiguration.Size = New System.Drawing.Size(820, 30)
+        resources.ApplyResources(Me.lcgSSLConnectionConfiguration, "lcgSSLConnectionConfiguration")
+        '
+        'LayoutControlItem14
+        '
+        Me.LayoutControlItem14.Control = Me.chkIsEnableSSLConnection
+        Me.LayoutControlItem14.Location = New System.Drawing.Point(0, 0)
+        Me.LayoutControlItem14.Name = "LayoutControlItem14"
+        Me.LayoutControlItem14.Size = New System.Drawing.Size(828, 24)
+        Me.LayoutControlItem14.TextSize = New System.Drawing.Size(0, 0)
+        Me.LayoutControlItem14.TextVisible = False
+        '
+        'LayoutControlItem16
+        '
+        Me.LayoutControlItem16.Control = Me.txtSSLCertificateFileName
+        Me.LayoutControlItem16.Location = New System.Drawing.Point(0, 24)
+        Me.LayoutControlItem16.Name = "LayoutControlItem16"
+        Me.LayoutControlItem16.Size = New System.Drawing.Size(828, 28)
+        resources.ApplyResources(Me.LayoutControlItem16, "LayoutControlItem16")
+        Me.LayoutControlItem16.TextSize = New System.Drawing.Size(169, 13)
+        '
+        'LayoutControlItem15
+        '
+        Me.LayoutControlItem15.Control = Me.txtSSLCertificatePassword
+        Me.LayoutControlItem15.Location = New System.Drawing.Point(0, 52)
+        Me.LayoutControlItem15.Name = "LayoutControlItem15"
+        Me.LayoutControlItem15.Size = New System.Drawing.Size(828, 24)
+        resources.ApplyResources(Me.LayoutControlItem15, "LayoutControlItem15")
+        Me.LayoutControlItem15.TextSize = New System.Drawing.Size(169, 13)
+        '
+        'lcgAutoRestart
+        '
+        Me.lcgAutoRestart.Items.AddRange(New DevExpress.XtraLayout.BaseLayoutItem() {Me.LayoutControlItem17, Me.LayoutControlItem18})
+        Me.lcgAutoRestart.Location = New System.Drawing.Point(322, 0)
+        Me.lcgAutoRestart.Name = "lcgAutoRestart"
+        Me.lcgAutoRestart.Padding = New DevExpress.XtraLayout.Utils.Padding(3, 3, 3, 3)
+        Me.lcgAutoRestart.Size = New System.Drawing.Size(162, 81)
+        resources.ApplyResources(Me.lcgAutoRestart, "lcgAutoRestart")
+        '
+        'LayoutControlItem17
+        '
+        Me.LayoutControlItem17.Control = Me.chkEnableRestart
+        Me.LayoutControlItem17.Location = New System.Drawing.Point(0, 0)
+        Me.LayoutControlItem17.Name = "LayoutControlItem17"
+        Me.LayoutControlItem17.Size = New System.Drawing.Size(150, 24)
+        Me.LayoutControlItem17.TextSize = New System.Drawing.Size(0, 0)
+        Me.LayoutControlItem17.TextVisible = False
+        '
+        'LayoutControlItem18
+        '
+        Me.LayoutControlItem18.Control = Me.dtRestartTime
+        Me.LayoutControlItem18.Location = New System.Drawing.Point(0, 24)
+        Me.LayoutControlItem18.MaxSize = New System.Drawing.Size(150, 24)
+        Me.LayoutControlItem18.MinSize = New System.Drawing.Size(150, 24)
+        Me.LayoutControlItem18.Name = "LayoutControlItem18"
+        Me.LayoutControlItem18.Size = New System.Drawing.Size(150, 24)
+        Me.LayoutControlItem18.SizeConstraintsType = DevExpress.XtraLayout.SizeConstraintsType.Custom
+        resources.ApplyResources(Me.LayoutControlItem18, "LayoutControlItem18")
+        Me.LayoutControlItem18.TextSize = New System.Drawing.Size(0, 0)
+        Me.LayoutControlItem18.TextVisible = False
+        '
+        'openFDlg
+        '
+        resources.ApplyResources(Me.openFDlg, "openFDlg")
+        '
+        'svr20010SetupConnection
+        '
+        resources.ApplyResources(Me, "$this")
+        Me.Controls.Add(Me.lyctrlMaster)
+        Me.KeyPreview = True
+        Me.Name = "svr20010SetupConnection"
+        Me.ToolTipController1.SetToolTipIconType(Me, CType(resources.GetObject("$this.ToolTipIconType"), DevExpress.Utils.ToolTipIconType))
+        CType(Me.lyctrlMaster, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.lyctrlMaster.ResumeLayout(False)
+        CType(Me.dtRestartTime.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkEnableRestart.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSSLCertificateFileName.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSSLCertificatePassword.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkIsEnableSSLConnection.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSessionTimeoutSeconds.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtPort.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.grdMaster, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.bsDetail, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.dsMaster, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.dtConnectionMaster, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.dtConnectionDetail, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gvMaster, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.btnConnString, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.RepositoryItemCheckEdit1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.btnedtConnectionString, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtPoolTimeoutSeconds.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.bsMaster, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtMaxPoolSize.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtPoolingBehavior.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtWaitIntervalSeconds.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtPoolingEnabled.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.chkIsBindToSerialKey.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtBindSerialKey.Properties, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlGroup1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem6, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem7, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem9, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem8, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlGroup2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem10, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem4, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem3, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem5, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lcgSerial, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem12, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem11, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.SimpleLabelItem1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem13, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lcgSSLConnectionConfiguration, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem14, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem16, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem15, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.lcgAutoRestart, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem17, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.LayoutControlItem18, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents lyctrlMaster As DevExpress.XtraLayout.LayoutControl
+    Friend WithEvents LayoutControlGroup1 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents txtPoolingBehavior As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents LayoutControlItem2 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents txtWaitIntervalSeconds As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents txtMaxPoolSize As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents LayoutControlItem3 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem4 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents txtPoolTimeoutSeconds As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents LayoutControlItem5 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents grdMaster As DevExpress.XtraGrid.GridControl
+    Friend WithEvents gvMaster As DevExpress.XtraGrid.Views.Grid.GridView
+    Friend WithEvents LayoutControlItem6 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents txtPoolingEnabled As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents LayoutControlItem1 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents btnSaveSetting As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents LayoutControlItem7 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents btnUndoSettings As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents LayoutControlItem9 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents bsMaster As System.Windows.Forms.BindingSource
+    Friend WithEvents dsMaster As System.Data.DataSet
+    Friend WithEvents dtConnectionMaster As System.Data.DataTable
+    Friend WithEvents DataColumn1 As System.Data.DataColumn
+    Friend WithEvents DataColumn2 As System.Data.DataColumn
+    Friend WithEvents DataColumn3 As System.Data.DataColumn
+    Friend WithEvents DataColumn4 As System.Data.DataColumn
+    Friend WithEvents DataColumn5 As System.Data.DataColumn
+    Friend WithEvents dtConnectionDetail As System.Data.DataTable
+    Friend WithEvents DataColumn6 As System.Data.DataColumn
+    Friend WithEvents DataColumn7 As System.Data.DataColumn
+    Friend WithEvents DataColumn8 As System.Data.DataColumn
+    Friend WithEvents DataColumn9 As System.Data.DataColumn
+    Friend WithEvents DataColumn10 As System.Data.DataColumn
+    Friend WithEvents bsDetail As System.Windows.Forms.BindingSource
+    Friend WithEvents colName As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colConnectionString As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colDefault As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colDescription As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents colConnectionType As DevExpress.XtraGrid.Columns.GridColumn
+    Friend WithEvents RepositoryItemCheckEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemCheckEdit
+    Friend WithEvents btnedtConnectionString As DevExpress.XtraEditors.Repository.RepositoryItemButtonEdit
+    Friend WithEvents ToolTipController1 As DevExpress.Utils.ToolTipController
+    Friend WithEvents txtPort As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents LayoutControlItem8 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents btnConnString As DevExpress.XtraEditors.Repository.RepositoryItemButtonEdit
+    Friend WithEvents txtSessionTimeoutSeconds As DevExpress.XtraEditors.SpinEdit
+    Friend WithEvents LayoutControlItem10 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlGroup2 As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents chkIsBindToSerialKey As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents txtBindSerialKey As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents lcgSerial As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem12 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem11 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents SimpleLabelItem1 As DevExpress.XtraLayout.SimpleLabelItem
+    Friend WithEvents LabelControl2 As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents LayoutControlItem13 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents txtSSLCertificateFileName As DevExpress.XtraEditors.ButtonEdit
+    Friend WithEvents txtSSLCertificatePassword As DevExpress.XtraEditors.TextEdit
+    Friend WithEvents chkIsEnableSSLConnection As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lcgSSLConnectionConfiguration As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem14 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem16 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem15 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents openFDlg As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents dtRestartTime As DevExpress.XtraEditors.TimeEdit
+    Friend WithEvents chkEnableRestart As DevExpress.XtraEditors.CheckEdit
+    Friend WithEvents lcgAutoRestart As DevExpress.XtraLayout.LayoutControlGroup
+    Friend WithEvents LayoutControlItem17 As DevExpress.XtraLayout.LayoutControlItem
+    Friend WithEvents LayoutControlItem18 As DevExpress.XtraLayout.LayoutControlItem
+End Class
