@@ -110,4 +110,60 @@ Public Interface ISmartLicenseReader
   Sub AgentDeactivateLicense()
   Function AgentGetServerDateTime() As Date
   Function AgentCheckIsCoverDateValid(ByVal CoverSerialKey As String) As Boolean
+
+  ''' <summary>
+  ''' Added after the members above, in the order the server reads them; see the note on member order.
+  ''' </summary>
+  Function FindLicenseByNameBindSerialKey(ByVal strModuleName As String, ByVal strCompanyRemark As String, ByVal strBindSerialKey As String) As Boolean
+  Function FindLicenseByNameSkipDateBindSerialKey(ByVal strModuleName As String, ByVal strCompanyRemark As String, ByVal strBindSerialKey As String) As Boolean
+  Function CompanyInfo() As DataTable
+  Function ProductLiteKey() As Boolean
+  Function ProductMiddlewareKey() As Boolean
+  Function DynaMod_LITE_Accounting_UserCount() As Integer
+  Function DynaMod_LITE_Inventory_UserCount() As Integer
+  Function DynaMod_LITE_Full_UserCount() As Integer
+  Function DynaMod_Online_Store_ExpiryDate() As Date
+  Function DynaMod_Online_Store_StoreCount() As Integer
+  Function DynaMod_MarketPlace_ExpiryDate() As Date
+  Function DynaMod_MarketPlace_StoreCount() As Integer
+  Function DynaMod_SiteGiant_ERP_ExpiryDate() As Date
+  Function DynaMod_SiteGiant_ERP_StoreCount() As Integer
+  Function DynaMod_O2O_ECOM_ExpiryDate() As Date
+  Function DynaMod_O2O_ECOM_StoreCount() As Integer
+  Function DynaMod_Price_Checker_ExpiryDate() As Date
+  Function DynaMod_Price_Checker_StoreCount() As Integer
+  Function DynaMod_Shopify_ExpiryDate() As Date
+  Function DynaMod_Shopify_StoreCount() As Integer
+  Function DynaMod_Adidas_Integration() As Integer
+  Function DynaMod_Adidas_Integration_ExpiryDate() As Date
+  Function DynaMod_Karl_Lagerfeld_Integration() As Integer
+  Function DynaMod_Karl_Lagerfeld_Integration_ExpiryDate() As Date
+  Function DynaMod_i_Bank_Integration() As Integer
+  Function DynaMod_i_Bank_Integration_ExpiryDate() As Date
+  Function DynaMod_SQL_Accounting_Integration() As Integer
+  Function DynaMod_SQL_Accounting_Integration_ExpiryDate() As Date
+  Function DynaMod_WMS_BCS_Integration() As Integer
+  Function DynaMod_WMS_BCS_Integration_ExpiryDate() As Date
+  Function DynaMod_Web_API() As Integer
+  Function DynaMod_Web_API_ExpiryDate() As Date
+  Function DynaMod_BI_Plus() As Integer
+  Function DynaMod_BI_Plus_ExpiryDate() As Date
+  Function DynaMod_AutoCount_Integration() As Integer
+  Function DynaMod_AutoCount_Integration_ExpiryDate() As Date
+  Function DynaMod_BI_Plus_Standard() As Integer
+  Function DynaMod_BI_Plus_Standard_ExpiryDate() As Date
+  Function DynaMod_BI_Plus_Enterprise() As Integer
+  Function DynaMod_BI_Plus_Enterprise_ExpiryDate() As Date
+  Function DynaMod_SpecialModule_BatchEmail() As Boolean
+  Function DynaMod_SpecialModule_PriceBook() As Boolean
+  Function DynaMod_SpecialModule_ExtendedField() As Boolean
+  Function DynaMod_SpecialModule_OEM() As Boolean
+  Function DynaMod_SpecialModule_SiteGiantERPSerialNumber() As Boolean
+  Function DynaMod_SpecialModule_Meter_Reading() As Boolean
+  Function DynaMod_SpecialModule_Batch_Number() As Boolean
+  Function DynaMod_SpecialModule_Warranty() As Boolean
+  Function DynaMod_SpecialModule_Workshop() As Boolean
+  Function DynaMod_SpecialModule_AdvanceCost() As Boolean
+  Function DynaMod_SpecialModule_SupplyChain() As Boolean
+  Function DynaMod_SpecialModule_Optical() As Boolean
 End Interface

@@ -314,4 +314,168 @@ Public Class SmartLicenseReader
   End Function
 
 
+  ''' <summary>
+  ''' The bind-serial-key forms also refuse a licence whose product serial key is not the key the
+  ''' server settings bind to. As with the other Find methods, the previous manager is replaced.
+  ''' </summary>
+  Public Function FindLicenseByNameBindSerialKey(ByVal strModuleName As String, ByVal strCompanyRemark As String, ByVal strBindSerialKey As String) As Boolean Implements ISmartLicenseReader.FindLicenseByNameBindSerialKey
+    FLicenseManger = New SmartLicenseManager
+    Return FLicenseManger.FindLicenseByNameBindSerialKey(strModuleName, strCompanyRemark, strBindSerialKey)
+  End Function
+  Public Function FindLicenseByNameSkipDateBindSerialKey(ByVal strModuleName As String, ByVal strCompanyRemark As String, ByVal strBindSerialKey As String) As Boolean Implements ISmartLicenseReader.FindLicenseByNameSkipDateBindSerialKey
+    FLicenseManger = New SmartLicenseManager
+    Return FLicenseManger.FindLicenseByNameSkipDateBindSerialKey(strModuleName, strCompanyRemark, strBindSerialKey)
+  End Function
+
+  Public Function CompanyInfo() As DataTable Implements ISmartLicenseReader.CompanyInfo
+    Return FLicenseManger.SmartLicInfo.CompanyInfo
+  End Function
+  Public Function ProductLiteKey() As Boolean Implements ISmartLicenseReader.ProductLiteKey
+    Return FLicenseManger.SmartLicInfo.ProductLiteKey
+  End Function
+  Public Function ProductMiddlewareKey() As Boolean Implements ISmartLicenseReader.ProductMiddlewareKey
+    Return FLicenseManger.SmartLicInfo.ProductMiddlewareKey
+  End Function
+  Public Function DynaMod_LITE_Accounting_UserCount() As Integer Implements ISmartLicenseReader.DynaMod_LITE_Accounting_UserCount
+    Return FLicenseManger.SmartLicInfo.DynaMod_LITE_Accounting_UserCount
+  End Function
+  Public Function DynaMod_LITE_Inventory_UserCount() As Integer Implements ISmartLicenseReader.DynaMod_LITE_Inventory_UserCount
+    Return FLicenseManger.SmartLicInfo.DynaMod_LITE_Inventory_UserCount
+  End Function
+  Public Function DynaMod_LITE_Full_UserCount() As Integer Implements ISmartLicenseReader.DynaMod_LITE_Full_UserCount
+    Return FLicenseManger.SmartLicInfo.DynaMod_LITE_Full_UserCount
+  End Function
+  Public Function DynaMod_Online_Store_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_Online_Store_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_Online_Store_ExpiryDate
+  End Function
+  Public Function DynaMod_Online_Store_StoreCount() As Integer Implements ISmartLicenseReader.DynaMod_Online_Store_StoreCount
+    Return FLicenseManger.SmartLicInfo.DynaMod_Online_Store_StoreCount
+  End Function
+  Public Function DynaMod_MarketPlace_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_MarketPlace_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_MarketPlace_ExpiryDate
+  End Function
+  Public Function DynaMod_MarketPlace_StoreCount() As Integer Implements ISmartLicenseReader.DynaMod_MarketPlace_StoreCount
+    Return FLicenseManger.SmartLicInfo.DynaMod_MarketPlace_StoreCount
+  End Function
+  Public Function DynaMod_SiteGiant_ERP_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_SiteGiant_ERP_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_SiteGiant_ERP_ExpiryDate
+  End Function
+  Public Function DynaMod_SiteGiant_ERP_StoreCount() As Integer Implements ISmartLicenseReader.DynaMod_SiteGiant_ERP_StoreCount
+    Return FLicenseManger.SmartLicInfo.DynaMod_SiteGiant_ERP_StoreCount
+  End Function
+  Public Function DynaMod_O2O_ECOM_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_O2O_ECOM_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_O2O_ECOM_ExpiryDate
+  End Function
+  Public Function DynaMod_O2O_ECOM_StoreCount() As Integer Implements ISmartLicenseReader.DynaMod_O2O_ECOM_StoreCount
+    Return FLicenseManger.SmartLicInfo.DynaMod_O2O_ECOM_StoreCount
+  End Function
+  Public Function DynaMod_Price_Checker_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_Price_Checker_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_Price_Checker_ExpiryDate
+  End Function
+  Public Function DynaMod_Price_Checker_StoreCount() As Integer Implements ISmartLicenseReader.DynaMod_Price_Checker_StoreCount
+    Return FLicenseManger.SmartLicInfo.DynaMod_Price_Checker_StoreCount
+  End Function
+  Public Function DynaMod_Shopify_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_Shopify_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_Shopify_ExpiryDate
+  End Function
+  Public Function DynaMod_Shopify_StoreCount() As Integer Implements ISmartLicenseReader.DynaMod_Shopify_StoreCount
+    Return FLicenseManger.SmartLicInfo.DynaMod_Shopify_StoreCount
+  End Function
+  Public Function DynaMod_Adidas_Integration() As Integer Implements ISmartLicenseReader.DynaMod_Adidas_Integration
+    Return FLicenseManger.SmartLicInfo.DynaMod_Adidas_Integration
+  End Function
+  Public Function DynaMod_Adidas_Integration_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_Adidas_Integration_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_Adidas_Integration_ExpiryDate
+  End Function
+  Public Function DynaMod_Karl_Lagerfeld_Integration() As Integer Implements ISmartLicenseReader.DynaMod_Karl_Lagerfeld_Integration
+    Return FLicenseManger.SmartLicInfo.DynaMod_Karl_Lagerfeld_Integration
+  End Function
+  Public Function DynaMod_Karl_Lagerfeld_Integration_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_Karl_Lagerfeld_Integration_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_Karl_Lagerfeld_Integration_ExpiryDate
+  End Function
+  Public Function DynaMod_i_Bank_Integration() As Integer Implements ISmartLicenseReader.DynaMod_i_Bank_Integration
+    Return FLicenseManger.SmartLicInfo.DynaMod_i_Bank_Integration
+  End Function
+  Public Function DynaMod_i_Bank_Integration_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_i_Bank_Integration_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_i_Bank_Integration_ExpiryDate
+  End Function
+  Public Function DynaMod_SQL_Accounting_Integration() As Integer Implements ISmartLicenseReader.DynaMod_SQL_Accounting_Integration
+    Return FLicenseManger.SmartLicInfo.DynaMod_SQL_Accounting_Integration
+  End Function
+  Public Function DynaMod_SQL_Accounting_Integration_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_SQL_Accounting_Integration_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_SQL_Accounting_Integration_ExpiryDate
+  End Function
+  Public Function DynaMod_WMS_BCS_Integration() As Integer Implements ISmartLicenseReader.DynaMod_WMS_BCS_Integration
+    Return FLicenseManger.SmartLicInfo.DynaMod_WMS_BCS_Integration
+  End Function
+  Public Function DynaMod_WMS_BCS_Integration_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_WMS_BCS_Integration_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_WMS_BCS_Integration_ExpiryDate
+  End Function
+  Public Function DynaMod_Web_API() As Integer Implements ISmartLicenseReader.DynaMod_Web_API
+    Return FLicenseManger.SmartLicInfo.DynaMod_Web_API
+  End Function
+  Public Function DynaMod_Web_API_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_Web_API_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_Web_API_ExpiryDate
+  End Function
+  Public Function DynaMod_BI_Plus() As Integer Implements ISmartLicenseReader.DynaMod_BI_Plus
+    Return FLicenseManger.SmartLicInfo.DynaMod_BI_Plus
+  End Function
+  Public Function DynaMod_BI_Plus_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_BI_Plus_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_BI_Plus_ExpiryDate
+  End Function
+  Public Function DynaMod_AutoCount_Integration() As Integer Implements ISmartLicenseReader.DynaMod_AutoCount_Integration
+    Return FLicenseManger.SmartLicInfo.DynaMod_AutoCount_Integration
+  End Function
+  Public Function DynaMod_AutoCount_Integration_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_AutoCount_Integration_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_AutoCount_Integration_ExpiryDate
+  End Function
+  Public Function DynaMod_BI_Plus_Standard() As Integer Implements ISmartLicenseReader.DynaMod_BI_Plus_Standard
+    Return FLicenseManger.SmartLicInfo.DynaMod_BI_Plus_Standard
+  End Function
+  Public Function DynaMod_BI_Plus_Standard_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_BI_Plus_Standard_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_BI_Plus_Standard_ExpiryDate
+  End Function
+  Public Function DynaMod_BI_Plus_Enterprise() As Integer Implements ISmartLicenseReader.DynaMod_BI_Plus_Enterprise
+    Return FLicenseManger.SmartLicInfo.DynaMod_BI_Plus_Enterprise
+  End Function
+  Public Function DynaMod_BI_Plus_Enterprise_ExpiryDate() As Date Implements ISmartLicenseReader.DynaMod_BI_Plus_Enterprise_ExpiryDate
+    Return FLicenseManger.SmartLicInfo.DynaMod_BI_Plus_Enterprise_ExpiryDate
+  End Function
+  Public Function DynaMod_SpecialModule_BatchEmail() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_BatchEmail
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_BatchEmail
+  End Function
+  Public Function DynaMod_SpecialModule_PriceBook() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_PriceBook
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_PriceBook
+  End Function
+  Public Function DynaMod_SpecialModule_ExtendedField() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_ExtendedField
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_ExtendedField
+  End Function
+  Public Function DynaMod_SpecialModule_OEM() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_OEM
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_OEM
+  End Function
+  Public Function DynaMod_SpecialModule_SiteGiantERPSerialNumber() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_SiteGiantERPSerialNumber
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_SiteGiantERPSerialNumber
+  End Function
+  Public Function DynaMod_SpecialModule_Meter_Reading() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_Meter_Reading
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_Meter_Reading
+  End Function
+  Public Function DynaMod_SpecialModule_Batch_Number() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_Batch_Number
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_Batch_Number
+  End Function
+  Public Function DynaMod_SpecialModule_Warranty() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_Warranty
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_Warranty
+  End Function
+  Public Function DynaMod_SpecialModule_Workshop() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_Workshop
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_Workshop
+  End Function
+  Public Function DynaMod_SpecialModule_AdvanceCost() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_AdvanceCost
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_AdvanceCost
+  End Function
+  Public Function DynaMod_SpecialModule_SupplyChain() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_SupplyChain
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_SupplyChain
+  End Function
+  Public Function DynaMod_SpecialModule_Optical() As Boolean Implements ISmartLicenseReader.DynaMod_SpecialModule_Optical
+    Return FLicenseManger.SmartLicInfo.DynaMod_SpecialModule_Optical
+  End Function
+
 End Class
