@@ -7,18 +7,18 @@ Public Class FormActivation
 
   Private ReadOnly FAgent As SmartLicenseAgent
   Private ReadOnly FManager As SmartLicenseManager
-  Friend WithEvents lblProductActivation As New Label With {.Text = "Product Activation", .AutoSize = True, .Location = New Point(64, 12)}
-  Friend WithEvents lblProductSerialKey As New Label With {.AutoSize = True, .Location = New Point(150, 56)}
-  Friend WithEvents lblCoverSerialKey As New Label With {.AutoSize = True, .Location = New Point(150, 80)}
-  Friend WithEvents lblCoverExpiry As New Label With {.AutoSize = True, .Location = New Point(150, 104)}
-  Friend WithEvents PictureBox1 As New PictureBox With {.Size = New Size(40, 40), .Location = New Point(12, 6)}
-  Friend WithEvents txtLicenseFile As New TextBox With {.Location = New Point(12, 140), .Width = 330}
-  Friend WithEvents btnBrowse As New Button With {.Text = "Browse...", .Location = New Point(350, 138)}
-  Friend WithEvents buttonManualAct As New Button With {.Text = "Activate from File", .Location = New Point(12, 172), .Width = 130}
-  Friend WithEvents btnOnlineActivation As New Button With {.Text = "Online Activation", .Location = New Point(150, 172), .Width = 130}
-  Friend WithEvents btnRequest As New Button With {.Text = "Request License", .Location = New Point(288, 172), .Width = 130}
-  Friend WithEvents btnActivateCover As New Button With {.Text = "Activate Cover", .Location = New Point(12, 210), .Width = 130}
-  Friend WithEvents buttonClose As New Button With {.Text = "Close", .Location = New Point(344, 210), .DialogResult = DialogResult.Cancel}
+  Friend WithEvents lblProductActivation As New Label With {.Name = "lblProductActivation", .Text = "Product Activation", .AutoSize = True, .Location = New Point(64, 12)}
+  Friend WithEvents lblProductSerialKey As New Label With {.Name = "lblProductSerialKey", .AutoSize = True, .Location = New Point(150, 56)}
+  Friend WithEvents lblCoverSerialKey As New Label With {.Name = "lblCoverSerialKey", .AutoSize = True, .Location = New Point(150, 80)}
+  Friend WithEvents lblCoverExpiry As New Label With {.Name = "lblCoverExpiry", .AutoSize = True, .Location = New Point(150, 104)}
+  Friend WithEvents PictureBox1 As New PictureBox With {.Name = "PictureBox1", .Size = New Size(40, 40), .Location = New Point(12, 6)}
+  Friend WithEvents txtLicenseFile As New TextBox With {.Name = "txtLicenseFile", .Location = New Point(12, 140), .Width = 330}
+  Friend WithEvents btnBrowse As New Button With {.Name = "btnBrowse", .Text = "Browse...", .Location = New Point(350, 138)}
+  Friend WithEvents buttonManualAct As New Button With {.Name = "buttonManualAct", .Text = "Activate from File", .Location = New Point(12, 172), .Width = 130}
+  Friend WithEvents btnOnlineActivation As New Button With {.Name = "btnOnlineActivation", .Text = "Online Activation", .Location = New Point(150, 172), .Width = 130}
+  Friend WithEvents btnRequest As New Button With {.Name = "btnRequest", .Text = "Request License", .Location = New Point(288, 172), .Width = 130}
+  Friend WithEvents btnActivateCover As New Button With {.Name = "btnActivateCover", .Text = "Activate Cover", .Location = New Point(12, 210), .Width = 130}
+  Friend WithEvents buttonClose As New Button With {.Name = "buttonClose", .Text = "Close", .Location = New Point(344, 210), .DialogResult = DialogResult.Cancel}
 
   Public Sub New(ByVal objAgent As SmartLicenseAgent, ByVal objManager As SmartLicenseManager)
     FAgent = objAgent

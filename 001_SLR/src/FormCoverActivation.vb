@@ -7,21 +7,21 @@ Public Class FormCoverActivation
 
   Private ReadOnly FAgent As SmartLicenseAgent
   Private ReadOnly FManager As SmartLicenseManager
-  Friend WithEvents lblProductActivation As New Label With {.Text = "Cover Activation", .AutoSize = True, .Location = New Point(64, 12)}
-  Friend WithEvents lblProductSerialKey As New Label With {.AutoSize = True, .Location = New Point(150, 56)}
-  Friend WithEvents lblCoverSerialKey As New Label With {.AutoSize = True, .Location = New Point(150, 80)}
-  Friend WithEvents lblCoverExpiry As New Label With {.AutoSize = True, .Location = New Point(150, 104)}
-  Friend WithEvents PictureBox1 As New PictureBox With {.Size = New Size(40, 40), .Location = New Point(12, 6)}
-  Friend WithEvents TabControl1 As New TabControl With {.Location = New Point(12, 130), .Size = New Size(416, 110)}
-  Friend WithEvents TabPage1 As New TabPage With {.Text = "Online"}
-  Friend WithEvents TabPage2 As New TabPage With {.Text = "Offline"}
-  Friend WithEvents txtCoverSerialKey As New TextBox With {.Location = New Point(8, 8), .Width = 390}
-  Friend WithEvents txtCoverSecurityCode As New TextBox With {.Location = New Point(8, 40), .Width = 250}
-  Friend WithEvents btnOnlineActivation As New Button With {.Text = "Activate", .Location = New Point(270, 38), .Width = 128}
-  Friend WithEvents txtLicenseFile As New TextBox With {.Location = New Point(8, 8), .Width = 390}
-  Friend WithEvents btnBrowse As New Button With {.Text = "Browse...", .Location = New Point(160, 38), .Width = 100}
-  Friend WithEvents btnOfflineActivation As New Button With {.Text = "Activate", .Location = New Point(270, 38), .Width = 128}
-  Friend WithEvents buttonClose As New Button With {.Text = "Close", .Location = New Point(344, 250), .DialogResult = DialogResult.Cancel}
+  Friend WithEvents lblProductActivation As New Label With {.Name = "lblProductActivation", .Text = "Cover Activation", .AutoSize = True, .Location = New Point(64, 12)}
+  Friend WithEvents lblProductSerialKey As New Label With {.Name = "lblProductSerialKey", .AutoSize = True, .Location = New Point(150, 56)}
+  Friend WithEvents lblCoverSerialKey As New Label With {.Name = "lblCoverSerialKey", .AutoSize = True, .Location = New Point(150, 80)}
+  Friend WithEvents lblCoverExpiry As New Label With {.Name = "lblCoverExpiry", .AutoSize = True, .Location = New Point(150, 104)}
+  Friend WithEvents PictureBox1 As New PictureBox With {.Name = "PictureBox1", .Size = New Size(40, 40), .Location = New Point(12, 6)}
+  Friend WithEvents TabControl1 As New TabControl With {.Name = "TabControl1", .Location = New Point(12, 130), .Size = New Size(416, 110)}
+  Friend WithEvents TabPage1 As New TabPage With {.Name = "TabPage1", .Text = "Online"}
+  Friend WithEvents TabPage2 As New TabPage With {.Name = "TabPage2", .Text = "Offline"}
+  Friend WithEvents txtCoverSerialKey As New TextBox With {.Name = "txtCoverSerialKey", .Location = New Point(8, 8), .Width = 390}
+  Friend WithEvents txtCoverSecurityCode As New TextBox With {.Name = "txtCoverSecurityCode", .Location = New Point(8, 40), .Width = 250}
+  Friend WithEvents btnOnlineActivation As New Button With {.Name = "btnOnlineActivation", .Text = "Activate", .Location = New Point(270, 38), .Width = 128}
+  Friend WithEvents txtLicenseFile As New TextBox With {.Name = "txtLicenseFile", .Location = New Point(8, 8), .Width = 390}
+  Friend WithEvents btnBrowse As New Button With {.Name = "btnBrowse", .Text = "Browse...", .Location = New Point(160, 38), .Width = 100}
+  Friend WithEvents btnOfflineActivation As New Button With {.Name = "btnOfflineActivation", .Text = "Activate", .Location = New Point(270, 38), .Width = 128}
+  Friend WithEvents buttonClose As New Button With {.Name = "buttonClose", .Text = "Close", .Location = New Point(344, 250), .DialogResult = DialogResult.Cancel}
 
   Public Sub New(ByVal objAgent As SmartLicenseAgent, ByVal objManager As SmartLicenseManager)
     FAgent = objAgent

@@ -4,35 +4,35 @@
 ''' </summary>
 Public Class SmartLicInfo
   Public Property ProductSignatureID As String = ""
-  Public Property EldeNixWebSite As String
+  Public Property EldeNixWebSite As String = ""
   Public Property ProductIsActivate As Boolean
-  Public Property ProductSerialKey As String
-  Public Property ProductLicenseKey As String
-  Public Property ProductRegisteredToCompanyName As String
-  Public Property ProductRegisteredToCompanyROC As String
+  Public Property ProductSerialKey As String = ""
+  Public Property ProductLicenseKey As String = ""
+  Public Property ProductRegisteredToCompanyName As String = ""
+  Public Property ProductRegisteredToCompanyROC As String = ""
   Public Property ProductActivationDate As Date
-  Public Property ProductLicenseType As String
+  Public Property ProductLicenseType As String = ""
   Public Property ProductLicenseUserCount As Integer
   Public Property ProductIsBlock As Boolean
   Public Property ProductBlockFromDate As Date
-  Public Property ProductBlockMessage As String
+  Public Property ProductBlockMessage As String = ""
   Public Property ProductTwoInOneKey As Boolean
   Public Property CoverIsSubscribe As Boolean
   Public Property CoverIsCoverPlus As Boolean
-  Public Property CoverSerialKey As String
-  Public Property CoverProductSerialKey As String
+  Public Property CoverSerialKey As String = ""
+  Public Property CoverProductSerialKey As String = ""
   Public Property CoverActivationDate As Date
   Public Property CoverExpiryDate As Date
   Public Property CoverDaysToExpire As Integer
   Public Property CoverYearVersion As Integer
-  Public Property ServiceProviderName As String
-  Public Property ServiceProviderContactPerson As String
-  Public Property ServiceProviderTelephone As String
-  Public Property ServiceProviderFax As String
-  Public Property ServiceProviderEmail As String
-  Public Property ServiceProviderWebSite As String
-  Public Property SmartBizModuleName As String
-  Public Property ProductCountryName As String
+  Public Property ServiceProviderName As String = ""
+  Public Property ServiceProviderContactPerson As String = ""
+  Public Property ServiceProviderTelephone As String = ""
+  Public Property ServiceProviderFax As String = ""
+  Public Property ServiceProviderEmail As String = ""
+  Public Property ServiceProviderWebSite As String = ""
+  Public Property SmartBizModuleName As String = ""
+  Public Property ProductCountryName As String = ""
   Public Property ICenter_Allow_Business_Intelligence As Boolean
   Public Property ICenter_Allow_Promotion As Boolean
   Public Property POS_CCTV_Integration As Boolean
