@@ -3,7 +3,7 @@ Imports System.Data.Common
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Threading
-Imports RemObjects.DataAbstract.Server
+Imports IAbstractConnection = RemObjects.DataAbstract.Server.IAbstractConnection
 Imports RemObjects.DataAbstract.Server.Engine
 
 Public Class SmartReportPrepWorker
