@@ -1,6 +1,6 @@
 ' Stand-in for RemObjects Data Abstract for .NET: schemas. Schema.Schema.DeriveDataReaderSchema
 ' describes a data reader's columns; ServiceSchema holds the named commands of a service's
-' "<ServiceSchemaName>.daSchema" file beside the program. That file is plain XML:
+' "<ServiceSchemaName>.daSchema" file beside the program (ServiceSchema.SchemaFolder). It is plain XML:
 '   <Schema>
 '     <Commands>
 '       <Command Name="FindAcUser">
@@ -65,9 +65,12 @@ Namespace Server
     Public ReadOnly Property Name As String
     Public ReadOnly Property FileName As String
 
-    ''' <summary>The schema file for a name: &lt;program folder&gt;\&lt;name&gt;.daSchema.</summary>
+    ''' <summary>Folder of the .daSchema files: the program's folder unless set.</summary>
+    Public Shared Property SchemaFolder As String = AppDomain.CurrentDomain.BaseDirectory
+
+    ''' <summary>The schema file for a name: &lt;SchemaFolder&gt;\&lt;name&gt;.daSchema.</summary>
     Public Shared Function SchemaFile(schemaName As String) As String
-      Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, schemaName & ".daSchema")
+      Return Path.Combine(SchemaFolder, schemaName & ".daSchema")
     End Function
 
     ''' <summary>The loaded schema; read again when the file changed.</summary>
