@@ -9,6 +9,156 @@ Namespace SmartIMSLibrary
 	
 	#Region "ISmartIMSService"
 	
+    Public Interface ISmartIMSService
+        Function CustomSQLGetData(ByVal aSQLText As String, ByVal aIncludeSchema As Boolean, ByVal aMaxRecords As Integer) As Binary
+        Function CompressDataToFile(ByVal aSQLText As String, ByVal aFileName As String, ByVal aConnectionString As String) As Boolean
+        Function CompressDataToRecord(ByVal aSQLText As String, ByVal aFileName As String, ByVal aFileSource As String, ByVal aConnectionString As String) As Boolean
+        Function CustomSQLExecuteCommand(ByVal aSQLText As String) As Integer
+        Function GetFileList() As TFileInfo()
+        Function DownloadFilePart(ByVal FileName As String, ByVal PartNo As Integer, ByVal PartSize As Integer) As Binary
+        Function DownloadFile(ByVal FileName As String) As Binary
+        Sub RemoveFile(ByVal FileName As String)
+        Function GetSystemVersion() As String
+        Function CheckProductIsActivate() As Boolean
+        Function CheckProductRegisteredToCompanyName() As String
+        Function CheckProductRegisteredToCompanyROC() As String
+        Function CheckProductSerialKey() As String
+        Function CheckProductActivationDate() As DateTime
+        Function CheckProductExpiryDate() As DateTime
+        Function CheckProductIsExpired() As Boolean
+        Function CheckProductLicenseType() As String
+        Function CheckProductCountryName() As String
+        Function CheckProductLicenseUserCount() As Integer
+        Function CheckProductAllow_Business_Intelligence() As Boolean
+        Function CheckProductAllow_Promotion() As Boolean
+        Function CheckProductIsBlock() As Boolean
+        Function CheckProductBlockFromDate() As DateTime
+        Function CheckProductBlockMessage() As String
+        Function CheckCoverIsSubscribe() As Boolean
+        Function CheckCoverSerialKey() As String
+        Function CheckCoverActivateDate() As DateTime
+        Function CheckCoverExpiryDate() As DateTime
+        Function CheckCoverDaysToExpire() As Integer
+        Function CheckCoverYearVersion() As Integer
+        Function CheckServiceProviderName() As String
+        Function CheckServiceProviderContactPerson() As String
+        Function CheckServiceProviderTelephone() As String
+        Function CheckServiceProviderFax() As String
+        Function CheckServiceProviderEmail() As String
+        Function CheckServiceProviderWebSite() As String
+        Function CheckEldeNixWebSite() As String
+        Function CheckCoverDateIsValid() As Boolean
+        Function CheckLicense() As Integer
+        Function CheckLicenseUserCount() As Integer
+        Function CheckLicenseExpiryDate() As DateTime
+        Function GetSessionUserList() As TUserInfo()
+        Function GetSessionUserStringList() As String
+        Sub SendRequestForApproval(ByVal aTransactionID As String)
+        Sub SendRequestForApprovalForSupplierCreditLimit(ByVal aTransactionID As String)
+        Sub SendRespondForApproval(ByVal aTransactionID As String)
+        Sub SendRespondForApprovalForSupplierCreditLimit(ByVal aTransactionID As String)
+        Function CustomSQLGetXML(ByVal aSQLText As String, ByVal aConnectionString As String) As System.Xml.XmlNode
+        Function CustomSQLGetXMLString(ByVal aSQLText As String, ByVal aConnectionString As String) As String
+        Function CustomSQLClientCommand(ByVal aSQLText As String, ByVal aConnectionString As String) As String
+        Function CheckLicenseSTDAccountingUserCount() As Integer
+        Function CheckLicenseSTDInventoryUserCount() As Integer
+        Function CheckLicenseSTDFullUserCount() As Integer
+        Function CheckLicensePROAccountingUserCount() As Integer
+        Function CheckLicensePROInventoryUserCount() As Integer
+        Function CheckLicensePROFullUserCount() As Integer
+        Function CheckLicenseENTAccountingUserCount() As Integer
+        Function CheckLicenseENTInventoryUserCount() As Integer
+        Function CheckLicenseENTFullUserCount() As Integer
+        Function CheckProductAllow_Stock_Matrix() As Boolean
+        Function CheckProductAllow_Serial_Number() As Boolean
+        Function CheckProductAllow_Subsidiary_Company() As Boolean
+        Function CheckProductAllow_PurchaseGroupControl() As Boolean
+        Function CheckProductAllow_PurchaseRequestControl() As Boolean
+        Function CheckProductAllow_LocationControl() As Boolean
+        Function CheckProductAllow_AdvanceMultiCurrency() As Boolean
+        Function CheckProductAllow_MarketplaceShopify() As Boolean
+        Function CheckProductAllow_MarketplaceSmartShoppe() As Boolean
+        Function CheckProductAllow_MarketplaceLazada() As Boolean
+        Function CheckProductAllow_MarketplaceShopee() As Boolean
+        Function CheckProductAllow_Marketplace11Street() As Boolean
+        Function CheckProductAllow_MarketplaceSiteGiant() As Boolean
+        Function CheckProductAllow_MarketplaceOnlineStore() As Boolean
+        Function CheckProductAllow_MarketplaceShoppe2GoBasic() As Boolean
+        Function CheckProductAllow_MarketplaceShoppe2GoPlus() As Boolean
+        Function CheckProductAllow_MarketplaceShoppe2GoPremium() As Boolean
+        Function BackupDatabase(ByVal ConnectionName As String, ByRef DatabaseFileName As String, ByRef ErrorMessage As String) As Boolean
+        Function DatabaseBackupDirectory() As String
+        Function DatabaseBackupProgress() As Integer
+        Function GetDynamodLicenseInfo() As TDynamodLicenseInfo
+        Function CheckDynaMod_MarketPlace_ExpiryDate() As DateTime
+        Function CheckDynaMod_MarketPlace_StoreCount() As Integer
+        Function CheckDynaMod_Online_Store_ExpiryDate() As DateTime
+        Function CheckDynaMod_Online_Store_StoreCount() As Integer
+        Function CheckShowLicenseInfo() As Boolean
+        Function CheckProductAllow_Adidas_Integration() As Boolean
+        Function CheckProductAllow_Adidas_Integration_Expiry_Date() As DateTime
+        Function CheckProductAllow_Karl_Lagerfeld_Integration() As Boolean
+        Function CheckProductAllow_Karl_Lagerfeld_Integration_Expiry_Date() As DateTime
+        Function CheckProductAllow_i_Bank_Integration() As Boolean
+        Function CheckProductAllow_i_Bank_Integration_Expiry_Date() As DateTime
+        Function CheckProductAllow_SQL_Accounting_Integration() As Boolean
+        Function CheckProductAllow_SQL_Accounting_Integration_Expiry_Date() As DateTime
+        Function CheckProductAllow_WMS_BCS_Integration() As Boolean
+        Function CheckProductAllow_WMS_BCS_Integration_Expiry_Date() As DateTime
+        Function CheckProductAllow_Web_API() As Boolean
+        Function CheckProductAllow_Web_API_Expiry_Date() As DateTime
+        Function CheckProductAllow_AutoCount_Integration() As Boolean
+        Function CheckProductAllow_AutoCount_Expiry_Date() As DateTime
+        Function CheckProductAllow_BatchEmail() As Boolean
+        Function CheckProductAllow_Business_Intelligence_Plus() As Boolean
+        Function CheckProductAllow_Business_Intelligence_Plus_Expiry_Date() As DateTime
+        Function CheckProductAllow_PriceBook() As Boolean
+        Function CheckProductAllow_Business_Intelligence_Plus_Standard() As Boolean
+        Function CheckProductAllow_Business_Intelligence_Plus_Standard_Expiry_Date() As DateTime
+        Function CheckProductAllow_Business_Intelligence_Plus_Enterprise() As Boolean
+        Function CheckProductAllow_Business_Intelligence_Plus_Enterprise_Expiry_Date() As DateTime
+        Function CheckProductAllow_Extended_Field() As Boolean
+        Function CheckProductAllow_OEM() As Boolean
+        Function CheckProductAllow_SiteGiantERPSerialNumber() As Boolean
+        Function CheckProductAllow_Meter_Reading() As Boolean
+        Function CheckProductAllow_Batch_Number() As Boolean
+        Function CheckProductAllow_Workshop() As Boolean
+        Function CheckProductAllow_Warranty() As Boolean
+        Function CheckProductAllow_Advance_Cost() As Boolean
+        Function CheckDynaMod_Online_Store_SiteGiantERP_StoreCount() As Integer
+        Function CheckDynaMod_Online_Store_SiteGiantERP_ExpiryDate() As DateTime
+        Function CheckDynaMod_Online_Store_O2OECommerce_StoreCount() As Integer
+        Function CheckDynaMod_Online_Store_O2OECommerce_ExpiryDate() As DateTime
+        Function CheckDynaMod_Price_Checker_StoreCount() As Integer
+        Function CheckDynaMod_Price_Checker_ExpiryDate() As DateTime
+        Function GetServerDate() As DateTime
+        Function CustomSQLGetDataset(ByVal aSQLText As String) As Binary
+        Function CheckCompanyInfo() As System.Xml.XmlNode
+        Function DoEInvoiceUpdateBuyerInfo(ByVal DocumentType As String, ByVal DocumentNumber As String, ByVal EInvoiceRegName As String, ByVal EInvoiceRegTIN As String, ByVal EInvoiceRegNumber As String, ByVal EInvoiceIsMalaysian As String, ByVal EInvoiceRegType As String, ByVal EInvoiceRegNumber_NRIC As String, ByVal EInvoiceRegNumber_PASSPORT As String, ByVal EInvoiceRegNumber_BRN As String, ByVal EInvoiceRegNumber_ARMY As String, ByVal EInvoiceRegSSTNumber As String, ByVal EInvoiceRegEmail As String, ByVal EInvoiceRegContactNumber As String, ByVal EInvoiceAddressLine0 As String, ByVal EInvoiceAddressLine1 As String, ByVal EInvoiceAddressLine2 As String, ByVal EInvoiceAddressPostalZone As String, ByVal EInvoiceAddressCityName As String, ByVal AcEInvoiceAddressStateID As String, ByVal AcEInvoiceAddressCountryID As String) As Boolean
+        Function DoEInvoiceGetEInvoiceReportData(ByVal DocumentType As String, ByVal DocumentNumber As String) As Binary
+        Function DoEInvoiceGetDocumentStatus(ByVal DocumentType As String, ByVal DocumentNumber As String, ByRef AcEInvoiceDocumentFlowID As String, ByRef AcEInvoiceDocumentStatusID As String, ByRef AcEInvoiceDocumentOverallStatusID As String, ByRef EInvoiceValidationLink As String) As Boolean
+        Function DoEInvoiceTestSetDocumentFlow(ByVal DocumentType As String, ByVal DocumentNumber As String, ByVal AcEInvoiceDocumentFlowID As String) As Boolean
+        Function DoEInvoiceActions_SubmitDocument_UpdateData(ByVal AcEInvoiceTransactionMID As String, ByVal AcEInvoiceDocumentFlowID As String, ByVal AcEInvoiceDocumentStatusID As String, ByVal AcEInvoiceDocumentOverallStatusID As String, ByVal EInvoiceSubmissionUUID As String, ByVal EInvoiceValidationUUID As String, ByVal EInvoiceSubmissionDocumentUUID As String, ByVal EInvoiceSubmissionDocumentInvoiceCodeNumber As String, ByVal EInvoiceSubmissionDocumentIsRejected As String, ByVal EInvoiceSubmissionDocumentRejectedErrorCode As String, ByVal EInvoiceSubmissionDocumentRejectedErrorMessage As String, ByVal EInvoiceSubmissionDocumentRejectedErrorTarget As String, ByVal EInvoiceSubmissionDocumentRejectedErrorDetails As String, ByVal EInvoiceSubmissionRequestDate As DateTime, ByVal EInvoiceSubmissionRequestBy As String, ByVal EInvoiceSubmissionRequestBody As String, ByVal EInvoiceSubmissionResponseDate As DateTime, ByVal EInvoiceSubmissionResponseBy As String, ByVal EInvoiceSubmissionResponseBody As String, ByVal EInvoiceSubmissionResponseIsError As String, ByVal EInvoiceSubmissionResponseErrorHttpStatusCode As String, ByVal EInvoiceSubmissionResponseErrorCode As String, ByVal EInvoiceSubmissionResponseErrorMessage As String, ByVal EInvoiceSubmissionResponseErrorTarget As String, ByVal EInvoiceSubmissionResponseErrorDetails As String, ByVal EInvoiceProcessLog As String, ByVal EInvoiceProcessBy As String, ByVal EInvoiceProcessName As String, ByVal EInvoiceProcessStartDate As DateTime, ByVal EInvoiceProcessEndDate As DateTime) As Boolean
+        Function DoEInvoiceActions_GetSubmission_UpdateData(ByVal AcEInvoiceTransactionMID As String, ByVal AcEInvoiceDocumentFlowID As String, ByVal AcEInvoiceDocumentStatusID As String, ByVal AcEInvoiceDocumentOverallStatusID As String, ByVal EInvoiceSubmissionUUID As String, ByVal EInvoiceValidationUUID As String, ByVal EInvoiceValidationDateTime As DateTime, ByVal EInvoiceValidationDate As DateTime, ByVal EInvoiceValidationLink As String, ByVal EInvoiceGetSubmissionRequestDate As DateTime, ByVal EInvoiceGetSubmissionRequestBy As String, ByVal EInvoiceGetSubmissionRequestBody As String, ByVal EInvoiceGetSubmissionResponseDate As DateTime, ByVal EInvoiceGetSubmissionResponseBy As String, ByVal EInvoiceGetSubmissionResponseBody As String, ByVal EInvoiceGetSubmissionResponseIsError As String, ByVal EInvoiceGetSubmissionResponseErrorHttpStatusCode As String, ByVal EInvoiceGetSubmissionResponseErrorCode As String, ByVal EInvoiceGetSubmissionResponseErrorMessage As String, ByVal EInvoiceGetSubmissionResponseErrorTarget As String, ByVal EInvoiceGetSubmissionResponseErrorDetails As String, ByVal EInvoiceGetSubmissionOutputSubmissionUUID As String, ByVal EInvoiceGetSubmissionOutputDocumentCount As Integer, ByVal EInvoiceGetSubmissionOutputDateTimeReceived As DateTime, ByVal EInvoiceGetSubmissionOutputOverallStatus As String, ByVal EInvoiceGetSubmissionOutputDocumentUUID As String, ByVal EInvoiceGetSubmissionOutputDocumentSubmissionUUID As String, ByVal EInvoiceGetSubmissionOutputDocumentLongID As String, ByVal EInvoiceGetSubmissionOutputDocumentInternalID As String, ByVal EInvoiceGetSubmissionOutputDocumentTypeName As String, ByVal EInvoiceGetSubmissionOutputDocumentTypeVersionName As String, ByVal EInvoiceGetSubmissionOutputDocumentIssuerTIN As String, ByVal EInvoiceGetSubmissionOutputDocumentIssuerName As String, ByVal EInvoiceGetSubmissionOutputDocumentReceiverID As String, ByVal EInvoiceGetSubmissionOutputDocumentReceiverName As String, ByVal EInvoiceGetSubmissionOutputDocumentDateTimeIssued As DateTime, ByVal EInvoiceGetSubmissionOutputDocumentDateTimeReceived As DateTime, ByVal EInvoiceGetSubmissionOutputDocumentDateTimeValidated As DateTime, ByVal EInvoiceGetSubmissionOutputDocumentTotalSales As Decimal, ByVal EInvoiceGetSubmissionOutputDocumentTotalDiscount As Decimal, ByVal EInvoiceGetSubmissionOutputDocumentNetAmount As Decimal, ByVal EInvoiceGetSubmissionOutputDocumentTotal As Decimal, ByVal EInvoiceGetSubmissionOutputDocumentStatus As String, ByVal EInvoiceGetSubmissionOutputCancelDateTime As DateTime, ByVal EInvoiceGetSubmissionOutputRejectRequestDateTime As DateTime, ByVal EInvoiceGetSubmissionOutputDocumentStatusReason As String, ByVal EInvoiceGetSubmissionOutputDocumentCreatedByUserID As String, ByVal EInvoiceProcessLog As String, ByVal EInvoiceProcessBy As String, ByVal EInvoiceProcessName As String, ByVal EInvoiceProcessStartDate As DateTime, ByVal EInvoiceProcessEndDate As DateTime) As Boolean
+        Function DoEInvoiceActions_GetDocumentDetails_UpdateData(ByVal AcEInvoiceTransactionMID As String, ByVal EInvoiceProcessLog As String, ByVal EInvoiceProcessBy As String, ByVal EInvoiceProcessName As String, ByVal EInvoiceProcessStartDate As DateTime, ByVal EInvoiceProcessEndDate As DateTime) As Boolean
+        Function DoEInvoiceGet_IsRecordExists(ByVal DocumentType As String, ByVal DocumentNumber As String) As Boolean
+        Function DoEInvoiceGet_EInvoiceStoreForEInvoiceProcess(ByVal AcCompanyID As String) As Binary
+        Function DoEInvoiceGet_EInvoiceTransactionForEInvoiceProcess(ByVal DocumentType As String, ByVal DocumentNumber As String) As Binary
+        Function GetDynamodLicenseInfoFull() As String
+        Function CheckLicenseLITEAccountingUserCount() As Integer
+        Function CheckLicenseLITEInventoryUserCount() As Integer
+        Function CheckLicenseLITEFullUserCount() As Integer
+        Function CheckProductAllow_SupplyChain() As Boolean
+        Function CheckProductAllow_Optical() As Boolean
+        Function CheckProductLiteKey() As Boolean
+        Function CheckProductMiddlewareKey() As Boolean
+        Function CheckProductLiteAccountingUserCount() As Integer
+        Function CheckProductLiteInventoryUserCount() As Integer
+        Function CheckProductLiteFullUserCount() As Integer
+        Function CustomSQLExecuteScript(ByVal aScriptText As String) As String
+        Function DoEInvoiceActions_SubmitDocument_UpdateData_V2(ByVal AcEInvoiceTransactionMID As String, ByVal AcEInvoiceDocumentFlowID As String, ByVal AcEInvoiceDocumentStatusID As String, ByVal AcEInvoiceDocumentOverallStatusID As String, ByVal EInvoiceSubmissionUUID As String, ByVal EInvoiceValidationUUID As String, ByVal EInvoiceSubmissionDocumentUUID As String, ByVal EInvoiceSubmissionDocumentInvoiceCodeNumber As String, ByVal EInvoiceSubmissionDocumentIsRejected As String, ByVal EInvoiceSubmissionDocumentRejectedErrorCode As String, ByVal EInvoiceSubmissionDocumentRejectedErrorMessage As String, ByVal EInvoiceSubmissionDocumentRejectedErrorTarget As String, ByVal EInvoiceSubmissionDocumentRejectedErrorDetails As String, ByVal EInvoiceSubmissionRequestDate As DateTime, ByVal EInvoiceSubmissionRequestBy As String, ByVal EInvoiceSubmissionRequestBody As String, ByVal EInvoiceSubmissionResponseDate As DateTime, ByVal EInvoiceSubmissionResponseBy As String, ByVal EInvoiceSubmissionResponseBody As String, ByVal EInvoiceSubmissionResponseIsError As String, ByVal EInvoiceSubmissionResponseErrorHttpStatusCode As String, ByVal EInvoiceSubmissionResponseErrorCode As String, ByVal EInvoiceSubmissionResponseErrorMessage As String, ByVal EInvoiceSubmissionResponseErrorTarget As String, ByVal EInvoiceSubmissionResponseErrorDetails As String, ByVal EInvoiceProcessLog As String, ByVal EInvoiceProcessBy As String, ByVal EInvoiceProcessName As String, ByVal EInvoiceProcessStartDate As DateTime, ByVal EInvoiceProcessEndDate As DateTime, ByVal SubmissionPlatform As String) As Boolean
+    End Interface
+	
 	#End Region
 	
 	
@@ -2058,6 +2208,194 @@ Namespace SmartIMSLibrary
                 loc_message.FinalizeMessage()
                 ClientChannel.Dispatch(loc_message)
                 Return CType(loc_message.Read("Result", GetType(Binary), StreamingFormat.Default), Binary)
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function GetDynamodLicenseInfoFull() As String Implements ISmartIMSService.GetDynamodLicenseInfoFull
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "GetDynamodLicenseInfoFull")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadUtf8String("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CheckLicenseLITEAccountingUserCount() As Integer Implements ISmartIMSService.CheckLicenseLITEAccountingUserCount
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CheckLicenseLITEAccountingUserCount")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadInt32("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CheckLicenseLITEInventoryUserCount() As Integer Implements ISmartIMSService.CheckLicenseLITEInventoryUserCount
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CheckLicenseLITEInventoryUserCount")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadInt32("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CheckLicenseLITEFullUserCount() As Integer Implements ISmartIMSService.CheckLicenseLITEFullUserCount
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CheckLicenseLITEFullUserCount")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadInt32("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CheckProductAllow_SupplyChain() As Boolean Implements ISmartIMSService.CheckProductAllow_SupplyChain
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CheckProductAllow_SupplyChain")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadBoolean("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CheckProductAllow_Optical() As Boolean Implements ISmartIMSService.CheckProductAllow_Optical
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CheckProductAllow_Optical")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadBoolean("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CheckProductLiteKey() As Boolean Implements ISmartIMSService.CheckProductLiteKey
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CheckProductLiteKey")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadBoolean("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CheckProductMiddlewareKey() As Boolean Implements ISmartIMSService.CheckProductMiddlewareKey
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CheckProductMiddlewareKey")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadBoolean("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CheckProductLiteAccountingUserCount() As Integer Implements ISmartIMSService.CheckProductLiteAccountingUserCount
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CheckProductLiteAccountingUserCount")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadInt32("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CheckProductLiteInventoryUserCount() As Integer Implements ISmartIMSService.CheckProductLiteInventoryUserCount
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CheckProductLiteInventoryUserCount")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadInt32("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CheckProductLiteFullUserCount() As Integer Implements ISmartIMSService.CheckProductLiteFullUserCount
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CheckProductLiteFullUserCount")
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadInt32("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function CustomSQLExecuteScript(ByVal aScriptText As String) As String Implements ISmartIMSService.CustomSQLExecuteScript
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "CustomSQLExecuteScript")
+                loc_message.WriteUtf8String("aScriptText", aScriptText)
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadUtf8String("Result")
+            Finally
+                ___ClearMessage(loc_message)
+            End Try
+        End Function
+
+        Public Overridable Function DoEInvoiceActions_SubmitDocument_UpdateData_V2(ByVal AcEInvoiceTransactionMID As String, ByVal AcEInvoiceDocumentFlowID As String, ByVal AcEInvoiceDocumentStatusID As String, ByVal AcEInvoiceDocumentOverallStatusID As String, ByVal EInvoiceSubmissionUUID As String, ByVal EInvoiceValidationUUID As String, ByVal EInvoiceSubmissionDocumentUUID As String, ByVal EInvoiceSubmissionDocumentInvoiceCodeNumber As String, ByVal EInvoiceSubmissionDocumentIsRejected As String, ByVal EInvoiceSubmissionDocumentRejectedErrorCode As String, ByVal EInvoiceSubmissionDocumentRejectedErrorMessage As String, ByVal EInvoiceSubmissionDocumentRejectedErrorTarget As String, ByVal EInvoiceSubmissionDocumentRejectedErrorDetails As String, ByVal EInvoiceSubmissionRequestDate As DateTime, ByVal EInvoiceSubmissionRequestBy As String, ByVal EInvoiceSubmissionRequestBody As String, ByVal EInvoiceSubmissionResponseDate As DateTime, ByVal EInvoiceSubmissionResponseBy As String, ByVal EInvoiceSubmissionResponseBody As String, ByVal EInvoiceSubmissionResponseIsError As String, ByVal EInvoiceSubmissionResponseErrorHttpStatusCode As String, ByVal EInvoiceSubmissionResponseErrorCode As String, ByVal EInvoiceSubmissionResponseErrorMessage As String, ByVal EInvoiceSubmissionResponseErrorTarget As String, ByVal EInvoiceSubmissionResponseErrorDetails As String, ByVal EInvoiceProcessLog As String, ByVal EInvoiceProcessBy As String, ByVal EInvoiceProcessName As String, ByVal EInvoiceProcessStartDate As DateTime, ByVal EInvoiceProcessEndDate As DateTime, ByVal SubmissionPlatform As String) As Boolean Implements ISmartIMSService.DoEInvoiceActions_SubmitDocument_UpdateData_V2
+            Dim loc_message As IMessage = ___GetMessage()
+            Try
+                loc_message.InitializeRequestMessage(ClientChannel, "SmartIMSLibrary", Me.ActiveInterfaceName, "DoEInvoiceActions_SubmitDocument_UpdateData_V2")
+                loc_message.WriteAnsiString("AcEInvoiceTransactionMID", AcEInvoiceTransactionMID)
+                loc_message.WriteAnsiString("AcEInvoiceDocumentFlowID", AcEInvoiceDocumentFlowID)
+                loc_message.WriteAnsiString("AcEInvoiceDocumentStatusID", AcEInvoiceDocumentStatusID)
+                loc_message.WriteAnsiString("AcEInvoiceDocumentOverallStatusID", AcEInvoiceDocumentOverallStatusID)
+                loc_message.WriteAnsiString("EInvoiceSubmissionUUID", EInvoiceSubmissionUUID)
+                loc_message.WriteAnsiString("EInvoiceValidationUUID", EInvoiceValidationUUID)
+                loc_message.WriteAnsiString("EInvoiceSubmissionDocumentUUID", EInvoiceSubmissionDocumentUUID)
+                loc_message.WriteAnsiString("EInvoiceSubmissionDocumentInvoiceCodeNumber", EInvoiceSubmissionDocumentInvoiceCodeNumber)
+                loc_message.WriteAnsiString("EInvoiceSubmissionDocumentIsRejected", EInvoiceSubmissionDocumentIsRejected)
+                loc_message.WriteAnsiString("EInvoiceSubmissionDocumentRejectedErrorCode", EInvoiceSubmissionDocumentRejectedErrorCode)
+                loc_message.WriteWideString("EInvoiceSubmissionDocumentRejectedErrorMessage", EInvoiceSubmissionDocumentRejectedErrorMessage)
+                loc_message.WriteWideString("EInvoiceSubmissionDocumentRejectedErrorTarget", EInvoiceSubmissionDocumentRejectedErrorTarget)
+                loc_message.WriteWideString("EInvoiceSubmissionDocumentRejectedErrorDetails", EInvoiceSubmissionDocumentRejectedErrorDetails)
+                loc_message.WriteDateTime("EInvoiceSubmissionRequestDate", EInvoiceSubmissionRequestDate)
+                loc_message.WriteAnsiString("EInvoiceSubmissionRequestBy", EInvoiceSubmissionRequestBy)
+                loc_message.WriteWideString("EInvoiceSubmissionRequestBody", EInvoiceSubmissionRequestBody)
+                loc_message.WriteDateTime("EInvoiceSubmissionResponseDate", EInvoiceSubmissionResponseDate)
+                loc_message.WriteAnsiString("EInvoiceSubmissionResponseBy", EInvoiceSubmissionResponseBy)
+                loc_message.WriteWideString("EInvoiceSubmissionResponseBody", EInvoiceSubmissionResponseBody)
+                loc_message.WriteAnsiString("EInvoiceSubmissionResponseIsError", EInvoiceSubmissionResponseIsError)
+                loc_message.WriteAnsiString("EInvoiceSubmissionResponseErrorHttpStatusCode", EInvoiceSubmissionResponseErrorHttpStatusCode)
+                loc_message.WriteAnsiString("EInvoiceSubmissionResponseErrorCode", EInvoiceSubmissionResponseErrorCode)
+                loc_message.WriteWideString("EInvoiceSubmissionResponseErrorMessage", EInvoiceSubmissionResponseErrorMessage)
+                loc_message.WriteWideString("EInvoiceSubmissionResponseErrorTarget", EInvoiceSubmissionResponseErrorTarget)
+                loc_message.WriteWideString("EInvoiceSubmissionResponseErrorDetails", EInvoiceSubmissionResponseErrorDetails)
+                loc_message.WriteWideString("EInvoiceProcessLog", EInvoiceProcessLog)
+                loc_message.WriteAnsiString("EInvoiceProcessBy", EInvoiceProcessBy)
+                loc_message.WriteAnsiString("EInvoiceProcessName", EInvoiceProcessName)
+                loc_message.WriteDateTime("EInvoiceProcessStartDate", EInvoiceProcessStartDate)
+                loc_message.WriteDateTime("EInvoiceProcessEndDate", EInvoiceProcessEndDate)
+                loc_message.WriteAnsiString("SubmissionPlatform", SubmissionPlatform)
+                loc_message.FinalizeMessage()
+                ClientChannel.Dispatch(loc_message)
+                Return loc_message.ReadBoolean("Result")
             Finally
                 ___ClearMessage(loc_message)
             End Try

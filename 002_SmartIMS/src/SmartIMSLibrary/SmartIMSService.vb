@@ -1364,7 +1364,7 @@ Handles MyBase.AfterUpdateData
             FDatabaseBackupProgress = e.Percent
         End Sub
 
-        Public Function DatabaseBackupDirectory() As String
+        Public Function DatabaseBackupDirectory() As String Implements ISmartIMSService.DatabaseBackupDirectory
             Dim result As String = String.Empty
 
             Dim blnDifferentDriver As Boolean = False

@@ -1,4 +1,4 @@
-Imports SmartIMS.SmartIMSDefault
+Imports SmartIMS
 Imports RemObjects.SDK.Types
 Imports RemObjects.SDK
 Imports RemObjects.DataAbstract.Server
@@ -671,51 +671,51 @@ Public Class SmartIMSService_Invoker
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_GetGalsaroLicenseInfo(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+  Public Shared Sub Invoke_GetDynamodLicenseInfo(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
     Dim lObjectManager As New ObjectDisposer(1)
     Try
 
-      Dim lResult As TGalsaroLicenseInfo = DirectCast(___Instance, ISmartIMSService).GetGalsaroLicenseInfo()
+      Dim lResult As TDynamodLicenseInfo = DirectCast(___Instance, ISmartIMSService).GetDynamodLicenseInfo()
       lObjectManager.Add((lResult))
-      ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "GetGalsaroLicenseInfoResponse")
-      ___Message.Write("Result", lResult, GetType(TGalsaroLicenseInfo), StreamingFormat.[Default])
+      ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "GetDynamodLicenseInfoResponse")
+      ___Message.Write("Result", lResult, GetType(TDynamodLicenseInfo), StreamingFormat.[Default])
       ___Message.FinalizeMessage()
       ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
     Finally
       lObjectManager.Dispose()
     End Try
   End Sub
-  Public Shared Sub Invoke_GetGalsaroLicenseInfoFull(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As String = DirectCast(___Instance, ISmartIMSService).GetGalsaroLicenseInfoFull()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "GetGalsaroLicenseInfoFullResponse")
+  Public Shared Sub Invoke_GetDynamodLicenseInfoFull(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As String = DirectCast(___Instance, ISmartIMSService).GetDynamodLicenseInfoFull()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "GetDynamodLicenseInfoFullResponse")
     ___Message.WriteUtf8String("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_CheckGalsaRo_MarketPlace_ExpiryDate(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As DateTime = DirectCast(___Instance, ISmartIMSService).CheckGalsaRo_MarketPlace_ExpiryDate()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckGalsaRo_MarketPlace_ExpiryDateResponse")
+  Public Shared Sub Invoke_CheckDynaMod_MarketPlace_ExpiryDate(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As DateTime = DirectCast(___Instance, ISmartIMSService).CheckDynaMod_MarketPlace_ExpiryDate()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckDynaMod_MarketPlace_ExpiryDateResponse")
     ___Message.WriteDateTime("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_CheckGalsaRo_MarketPlace_StoreCount(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As Integer = DirectCast(___Instance, ISmartIMSService).CheckGalsaRo_MarketPlace_StoreCount()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckGalsaRo_MarketPlace_StoreCountResponse")
+  Public Shared Sub Invoke_CheckDynaMod_MarketPlace_StoreCount(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As Integer = DirectCast(___Instance, ISmartIMSService).CheckDynaMod_MarketPlace_StoreCount()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckDynaMod_MarketPlace_StoreCountResponse")
     ___Message.WriteInt32("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_CheckGalsaRo_Online_Store_ExpiryDate(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As DateTime = DirectCast(___Instance, ISmartIMSService).CheckGalsaRo_Online_Store_ExpiryDate()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckGalsaRo_Online_Store_ExpiryDateResponse")
+  Public Shared Sub Invoke_CheckDynaMod_Online_Store_ExpiryDate(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As DateTime = DirectCast(___Instance, ISmartIMSService).CheckDynaMod_Online_Store_ExpiryDate()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckDynaMod_Online_Store_ExpiryDateResponse")
     ___Message.WriteDateTime("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_CheckGalsaRo_Online_Store_StoreCount(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As Integer = DirectCast(___Instance, ISmartIMSService).CheckGalsaRo_Online_Store_StoreCount()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckGalsaRo_Online_Store_StoreCountResponse")
+  Public Shared Sub Invoke_CheckDynaMod_Online_Store_StoreCount(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As Integer = DirectCast(___Instance, ISmartIMSService).CheckDynaMod_Online_Store_StoreCount()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckDynaMod_Online_Store_StoreCountResponse")
     ___Message.WriteInt32("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
@@ -951,44 +951,44 @@ Public Class SmartIMSService_Invoker
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_CheckGalsaRo_Online_Store_SiteGiantERP_StoreCount(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As Integer = DirectCast(___Instance, ISmartIMSService).CheckGalsaRo_Online_Store_SiteGiantERP_StoreCount()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckGalsaRo_Online_Store_SiteGiantERP_StoreCountResponse")
+  Public Shared Sub Invoke_CheckDynaMod_Online_Store_SiteGiantERP_StoreCount(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As Integer = DirectCast(___Instance, ISmartIMSService).CheckDynaMod_Online_Store_SiteGiantERP_StoreCount()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckDynaMod_Online_Store_SiteGiantERP_StoreCountResponse")
     ___Message.WriteInt32("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_CheckGalsaRo_Online_Store_SiteGiantERP_ExpiryDate(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As DateTime = DirectCast(___Instance, ISmartIMSService).CheckGalsaRo_Online_Store_SiteGiantERP_ExpiryDate()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckGalsaRo_Online_Store_SiteGiantERP_ExpiryDateResponse")
+  Public Shared Sub Invoke_CheckDynaMod_Online_Store_SiteGiantERP_ExpiryDate(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As DateTime = DirectCast(___Instance, ISmartIMSService).CheckDynaMod_Online_Store_SiteGiantERP_ExpiryDate()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckDynaMod_Online_Store_SiteGiantERP_ExpiryDateResponse")
     ___Message.WriteDateTime("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_CheckGalsaRo_Online_Store_O2OECommerce_StoreCount(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As Integer = DirectCast(___Instance, ISmartIMSService).CheckGalsaRo_Online_Store_O2OECommerce_StoreCount()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckGalsaRo_Online_Store_O2OECommerce_StoreCountResponse")
+  Public Shared Sub Invoke_CheckDynaMod_Online_Store_O2OECommerce_StoreCount(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As Integer = DirectCast(___Instance, ISmartIMSService).CheckDynaMod_Online_Store_O2OECommerce_StoreCount()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckDynaMod_Online_Store_O2OECommerce_StoreCountResponse")
     ___Message.WriteInt32("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_CheckGalsaRo_Online_Store_O2OECommerce_ExpiryDate(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As DateTime = DirectCast(___Instance, ISmartIMSService).CheckGalsaRo_Online_Store_O2OECommerce_ExpiryDate()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckGalsaRo_Online_Store_O2OECommerce_ExpiryDateResponse")
+  Public Shared Sub Invoke_CheckDynaMod_Online_Store_O2OECommerce_ExpiryDate(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As DateTime = DirectCast(___Instance, ISmartIMSService).CheckDynaMod_Online_Store_O2OECommerce_ExpiryDate()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckDynaMod_Online_Store_O2OECommerce_ExpiryDateResponse")
     ___Message.WriteDateTime("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_CheckGalsaRo_Price_Checker_StoreCount(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As Integer = DirectCast(___Instance, ISmartIMSService).CheckGalsaRo_Price_Checker_StoreCount()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckGalsaRo_Price_Checker_StoreCountResponse")
+  Public Shared Sub Invoke_CheckDynaMod_Price_Checker_StoreCount(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As Integer = DirectCast(___Instance, ISmartIMSService).CheckDynaMod_Price_Checker_StoreCount()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckDynaMod_Price_Checker_StoreCountResponse")
     ___Message.WriteInt32("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
   End Sub
-  Public Shared Sub Invoke_CheckGalsaRo_Price_Checker_ExpiryDate(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
-    Dim lResult As DateTime = DirectCast(___Instance, ISmartIMSService).CheckGalsaRo_Price_Checker_ExpiryDate()
-    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckGalsaRo_Price_Checker_ExpiryDateResponse")
+  Public Shared Sub Invoke_CheckDynaMod_Price_Checker_ExpiryDate(ByVal ___Instance As IROService, ByVal ___Message As IMessage, ByVal ___ServerChannelInfo As RemObjects.SDK.Server.IServerChannelInfo, ByRef ___oResponseOptions As RemObjects.SDK.Server.ResponseOptions)
+    Dim lResult As DateTime = DirectCast(___Instance, ISmartIMSService).CheckDynaMod_Price_Checker_ExpiryDate()
+    ___Message.InitializeResponseMessage(___ServerChannelInfo, "SmartIMSLibrary", "SmartIMSService", "CheckDynaMod_Price_Checker_ExpiryDateResponse")
     ___Message.WriteDateTime("Result", lResult)
     ___Message.FinalizeMessage()
     ___oResponseOptions = RemObjects.SDK.Server.ResponseOptions.roDefault
