@@ -16,6 +16,28 @@ Module ServerMessageBox
   End Function
 
   ''' <summary>
+  ''' Packs one call into XtraMessageBox arguments: the buttons as their results, the icon as the
+  ''' matching system icon, the default button as its index, and StyleDialog for the font.
+  ''' </summary>
+  Private Function CreateArguments(owner As IWin32Window, text As String, caption As String, buttons As MessageBoxButtons, icon As MessageBoxIcon, defaultButton As MessageBoxDefaultButton) As XtraMessageBoxArgs
+    Dim image As Icon = Nothing
+    Select Case icon
+      Case MessageBoxIcon.Error
+        image = SystemIcons.Error
+      Case MessageBoxIcon.Question
+        image = SystemIcons.Question
+      Case MessageBoxIcon.Warning
+        image = SystemIcons.Warning
+      Case MessageBoxIcon.Information
+        image = SystemIcons.Information
+    End Select
+    ' Button1, Button2 and Button3 are 0, 256 and 512.
+    Dim args As New XtraMessageBoxArgs(owner, text, caption, GetButtons(buttons), image, CInt(defaultButton) \ 256)
+    AddHandler args.Showing, AddressOf StyleDialog
+    Return args
+  End Function
+
+  ''' <summary>
   ''' The array lists the results in the order the buttons are given. A value outside the six
   ''' defined combinations throws.
   ''' </summary>

@@ -152,4 +152,15 @@ Partial Class SmartCoverInfo
         ' The index equals the card count, so cards stack in the order they are added.
         container.Controls.Add(card, 0, container.Controls.Count)
     End Sub
+
+    ''' <summary>
+    ''' The header badge follows its check box: green "Activated"/"Subscribed" when checked,
+    ''' amber "Not activated"/"Not subscribed" otherwise.
+    ''' </summary>
+    Private Sub UpdateStatusBadge(badge As ServerStatusBadge, check As CheckEdit)
+        Dim isCover As Boolean = check.Name = "txtCoverValidSubscriber"
+        badge.IsPositive = check.Checked
+        badge.Text = If(check.Checked, If(isCover, "Subscribed", "Activated"), If(isCover, "Not subscribed", "Not activated"))
+        badge.Invalidate()
+    End Sub
 End Class

@@ -13,6 +13,7 @@ Partial Public Class SmartCoverInfo
     ''' </summary>
     Private Sub SmartCoverInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.AddShopifyLicenceGroup()
+        Me.AddLiteAndModuleFields()
 
         ' Every value below is read from this single shared licence instance.
         Dim lclsInfo As SmartLicenseInfo = SmartLicenseInfo.Instance()
@@ -116,10 +117,10 @@ Partial Public Class SmartCoverInfo
             txtDynaMod_O2O_ECOM_StoreCount.EditValue = .DynaMod_O2O_ECOM_StoreCount
             txtDynaMod_Price_Checker_ExpiryDate.EditValue = .DynaMod_Price_Checker_ExpiryDate
             txtDynaMod_Price_Checker_StoreCount.EditValue = .DynaMod_Price_Checker_StoreCount
-            txtNornenoIntegration.EditValue = .DynaMod_Norneno_Integration
-            dtNornenoIntegration.EditValue = .DynaMod_Norneno_Integration_ExpiryDate
-            txtKarlMirinorIntegration.EditValue = .DynaMod_Karl_Mirinor_Integration
-            dtKarlMirinorIntegration.EditValue = .DynaMod_Karl_Mirinor_Integration_ExpiryDate
+            txtAdidasIntegration.EditValue = .DynaMod_Adidas_Integration
+            dtAdidasIntegration.EditValue = .DynaMod_Adidas_Integration_ExpiryDate
+            txtKarlLagerfeldIntegration.EditValue = .DynaMod_Karl_Lagerfeld_Integration
+            dtKarlLagerfeldIntegration.EditValue = .DynaMod_Karl_Lagerfeld_Integration_ExpiryDate
             txtiBankIntegration.EditValue = .DynaMod_i_Bank_Integration
             dtiBankIntegration.EditValue = .DynaMod_i_Bank_Integration_ExpiryDate
             txtSQLAccountingIntegration.EditValue = .DynaMod_SQL_Accounting_Integration
@@ -194,6 +195,43 @@ Partial Public Class SmartCoverInfo
             Dim grpShopify As DevExpress.XtraLayout.LayoutControlGroup = CType(CType(Me.LayoutControlGroup8, DevExpress.XtraLayout.LayoutGroup).Parent, DevExpress.XtraLayout.LayoutControlGroup).AddGroup("Shopify", Me.LayoutControlGroup8, DevExpress.XtraLayout.Utils.InsertType.Right)
             grpShopify.AddItem("Expiry Date", Me.txtDynaMod_Shopify_ExpiryDate)
             grpShopify.AddItem("Store Count", Me.txtDynaMod_Shopify_StoreCount)
+        Finally
+            Me.lyMaster.EndUpdate()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The LITE and middleware keys, the LITE user counts and the Supply Chain and Optical modules
+    ''' are declared with the designer fields, but no designer part creates them. They are made
+    ''' here once, read-only like the other fields, and added to LayoutControlGroup4; the two
+    ''' module items start hidden, as the other optional modules do, until Load shows them.
+    ''' </summary>
+    Private Sub AddLiteAndModuleFields()
+        If chkLiteKey IsNot Nothing Then Exit Sub
+
+        chkLiteKey = New DevExpress.XtraEditors.CheckEdit() With {.Name = "chkLiteKey"}
+        chkMiddlewareKey = New DevExpress.XtraEditors.CheckEdit() With {.Name = "chkMiddlewareKey"}
+        txtProductLITEInventoryUserCount = New DevExpress.XtraEditors.TextEdit() With {.Name = "txtProductLITEInventoryUserCount"}
+        txtProductLITEFullUserCount = New DevExpress.XtraEditors.TextEdit() With {.Name = "txtProductLITEFullUserCount"}
+        txtIsSupplyChainEnabled = New DevExpress.XtraEditors.CheckEdit() With {.Name = "txtIsSupplyChainEnabled"}
+        txtIsOpticalEnabled = New DevExpress.XtraEditors.CheckEdit() With {.Name = "txtIsOpticalEnabled"}
+        txtIsSupplyChainEnabled.Properties.Caption = "Supply Chain"
+        txtIsOpticalEnabled.Properties.Caption = "Optical"
+        For Each editor As DevExpress.XtraEditors.BaseEdit In New DevExpress.XtraEditors.BaseEdit() {chkLiteKey, chkMiddlewareKey, txtProductLITEInventoryUserCount, txtProductLITEFullUserCount, txtIsSupplyChainEnabled, txtIsOpticalEnabled}
+            editor.StyleController = Me.lyMaster
+            editor.Properties.ReadOnly = True
+        Next
+
+        Me.lyMaster.BeginUpdate()
+        Try
+            LayoutControlItem75 = LayoutControlGroup4.AddItem("LITE Package", chkLiteKey)
+            LayoutControlItem76 = LayoutControlGroup4.AddItem("Middleware Package", chkMiddlewareKey)
+            LayoutControlItem77 = LayoutControlGroup4.AddItem("LITE - Inventory User", txtProductLITEInventoryUserCount)
+            LayoutControlItem78 = LayoutControlGroup4.AddItem("LITE - Full User", txtProductLITEFullUserCount)
+            lciSupplyChain = LayoutControlGroup4.AddItem("", txtIsSupplyChainEnabled)
+            lciOptical = LayoutControlGroup4.AddItem("", txtIsOpticalEnabled)
+            lciSupplyChain.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
+            lciOptical.Visibility = DevExpress.XtraLayout.Utils.LayoutVisibility.Never
         Finally
             Me.lyMaster.EndUpdate()
         End Try

@@ -956,23 +956,23 @@ Public Class SmartLicenseInfo
     ''' two are set separately. A True flag with a past date, or a future date with a False flag, is
     ''' stored as given, so a licence check must read both.
     ''' </summary>
-    Private FDynaMod_Norneno_Integration_ExpiryDate As Date
-    Public Property DynaMod_Norneno_Integration_ExpiryDate As Date
+    Private FDynaMod_Adidas_Integration_ExpiryDate As Date
+    Public Property DynaMod_Adidas_Integration_ExpiryDate As Date
         Get
-            Return FDynaMod_Norneno_Integration_ExpiryDate
+            Return FDynaMod_Adidas_Integration_ExpiryDate
         End Get
         Set(value As Date)
-            FDynaMod_Norneno_Integration_ExpiryDate = value
+            FDynaMod_Adidas_Integration_ExpiryDate = value
         End Set
     End Property
 
-    Private FDynaMod_Karl_Mirinor_Integration_ExpiryDate As Date
-    Public Property DynaMod_Karl_Mirinor_Integration_ExpiryDate As Date
+    Private FDynaMod_Karl_Lagerfeld_Integration_ExpiryDate As Date
+    Public Property DynaMod_Karl_Lagerfeld_Integration_ExpiryDate As Date
         Get
-            Return FDynaMod_Karl_Mirinor_Integration_ExpiryDate
+            Return FDynaMod_Karl_Lagerfeld_Integration_ExpiryDate
         End Get
         Set(value As Date)
-            FDynaMod_Karl_Mirinor_Integration_ExpiryDate = value
+            FDynaMod_Karl_Lagerfeld_Integration_ExpiryDate = value
         End Set
     End Property
 
@@ -1080,23 +1080,23 @@ Public Class SmartLicenseInfo
     ''' On/off flags matching the expiry dates above. Setting a flag neither sets nor checks its
     ''' date.
     ''' </summary>
-    Private FDynaMod_Norneno_Integration As Boolean
-    Public Property DynaMod_Norneno_Integration As Boolean
+    Private FDynaMod_Adidas_Integration As Boolean
+    Public Property DynaMod_Adidas_Integration As Boolean
         Get
-            Return FDynaMod_Norneno_Integration
+            Return FDynaMod_Adidas_Integration
         End Get
         Set(value As Boolean)
-            FDynaMod_Norneno_Integration = value
+            FDynaMod_Adidas_Integration = value
         End Set
     End Property
 
-    Private FDynaMod_Karl_Mirinor_Integration As Boolean
-    Public Property DynaMod_Karl_Mirinor_Integration As Boolean
+    Private FDynaMod_Karl_Lagerfeld_Integration As Boolean
+    Public Property DynaMod_Karl_Lagerfeld_Integration As Boolean
         Get
-            Return FDynaMod_Karl_Mirinor_Integration
+            Return FDynaMod_Karl_Lagerfeld_Integration
         End Get
         Set(value As Boolean)
-            FDynaMod_Karl_Mirinor_Integration = value
+            FDynaMod_Karl_Lagerfeld_Integration = value
         End Set
     End Property
 

@@ -1,6 +1,5 @@
 Imports SmartIMS
 Imports System.ComponentModel
-Namespace Global.BralaFen
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class svr00000
     Inherits DevExpress.XtraEditors.XtraForm
@@ -527,4 +526,3 @@ Partial Class svr00000
     Friend WithEvents biDownloadLicense As DevExpress.XtraBars.BarButtonItem
 
 End Class
-End Namespace

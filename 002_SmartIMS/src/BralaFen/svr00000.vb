@@ -6,7 +6,6 @@ Imports DevExpress.UserSkins
 Imports RemObjects.SDK
 Imports RemObjects.SDK.Server
 
-Namespace Global.BralaFen
 Public Class svr00000
 
     Public Shared SmartROConnectionChannel As String = "8000"
@@ -250,7 +249,7 @@ Public Class svr00000
 
     ' This sub will exec when everything had been load and user can view the form
     Private Sub svr00000_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Modern.SharedState.SmartServerStartupTelemetry.Instance.Mark("Server.Start")
+        SmartServerStartupTelemetry.Instance.Mark("Server.Start")
         ' Setting the edit value raises EditValueChanged, which applies the WXI skin and restyles
         ' the open forms and the tray menu.
         ddlBonusSkin.EditValue = "WXI"
@@ -280,8 +279,8 @@ Public Class svr00000
             ' The channel is closed before its port and TLS options are changed.
             serverChannel.Close()
             serverChannel.Active = False
-            Dim portText As String = Modern.SharedState.SmartServerEmbeddedDB.Instance.ServerPort
-            Dim portProblem As String = Modern.SharedState.SmartServerEmbeddedDB.PortProblem(portText)
+            Dim portText As String = SmartServerEmbeddedDB.Instance.ServerPort
+            Dim portProblem As String = SmartServerEmbeddedDB.PortProblem(portText)
             ' A rejected port throws out of the whole block. The channel stays closed, the licence
             ' is never read, and the outer handler shows the message. Startup then still hides to
             ' the tray and starts the timers.
@@ -297,15 +296,15 @@ Public Class svr00000
             ' accepted portText.
             serverChannel.Port = CInt(portText)
             RemObjects.DataAbstract.Server.Configuration.Load()
-            sessionManager.Timeout = Modern.SharedState.SmartServerEmbeddedDB.Instance.SessionTimeoutSeconds
+            sessionManager.Timeout = SmartServerEmbeddedDB.Instance.SessionTimeoutSeconds
             connectionManager.Load()
-            If Modern.SharedState.SmartServerEmbeddedDB.Instance.IsEnableSSLConnection() Then
+            If SmartServerEmbeddedDB.Instance.IsEnableSSLConnection() Then
                 With serverChannel.SslOptions
                     .UseTls = True
                     ' X509Certificate2 throws if the file is missing or the password does not
                     ' match. That ends startup in the outer handler with the channel closed.
-                    .Certificate = New System.Security.Cryptography.X509Certificates.X509Certificate2(Modern.SharedState.SmartServerEmbeddedDB.Instance.SSLCertificateFileName,
-                                                                                                  Modern.SharedState.SmartServerEmbeddedDB.Instance.SSLCertificatePassword)
+                    .Certificate = New System.Security.Cryptography.X509Certificates.X509Certificate2(SmartServerEmbeddedDB.Instance.SSLCertificateFileName,
+                                                                                                  SmartServerEmbeddedDB.Instance.SSLCertificatePassword)
                     .Enabled = True
                 End With
             Else ' disable SSL
@@ -320,7 +319,7 @@ Public Class svr00000
             CType(Me.serverChannel, HttpServerChannel).SecurityOptions.MaxRequestSize = 924288000
             CType(Me.serverChannel, HttpServerChannel).SecurityOptions.MaxRequestTime = 900
             Me.serverChannel.Open()
-            Modern.SharedState.SmartServerStartupTelemetry.Instance.Mark("Server.ChannelOpened", String.Format("port={0}", serverChannel.Port))
+            SmartServerStartupTelemetry.Instance.Mark("Server.ChannelOpened", String.Format("port={0}", serverChannel.Port))
             ' The status window opens only after the channel has opened. If startup fails before
             ' this point there is no status child, so SyncLicenseFallbackCommands leaves the
             ' ribbon licence commands visible.
@@ -347,15 +346,15 @@ Public Class svr00000
 
             Dim objLicenseReader As New SLR.SmartLicenseReader()
 
-            Modern.SharedState.SmartServerStartupTelemetry.Instance.Mark("Server.LicenseReader.Created")
+            SmartServerStartupTelemetry.Instance.Mark("Server.LicenseReader.Created")
 
-            If Modern.SharedState.SmartServerEmbeddedDB.Instance.IsBindSerialKey() Then
-                objLicenseReader.FindLicenseByNameBindSerialKey("DynaMod", stringBuilder.ToString, Modern.SharedState.SmartServerEmbeddedDB.Instance.BindSerialKey)
+            If SmartServerEmbeddedDB.Instance.IsBindSerialKey() Then
+                objLicenseReader.FindLicenseByNameBindSerialKey("DynaMod", stringBuilder.ToString, SmartServerEmbeddedDB.Instance.BindSerialKey)
             Else
                 objLicenseReader.FindLicenseByName("DynaMod", stringBuilder.ToString)
             End If
 
-            Modern.SharedState.SmartServerStartupTelemetry.Instance.Mark("Server.LicenseReader.Found", String.Format("activate={0}", objLicenseReader.ProductIsActivate))
+            SmartServerStartupTelemetry.Instance.Mark("Server.LicenseReader.Found", String.Format("activate={0}", objLicenseReader.ProductIsActivate))
             If objLicenseReader.ProductIsActivate = True Then
                 txtLicense.EditValue = "Valid"
                 txtUserCount.EditValue = objLicenseReader.ProductLicenseUserCount.ToString
@@ -398,12 +397,12 @@ Public Class svr00000
                     .ProductBlockFromDate = objLicenseReader.ProductBlockFromDate
                     .ProductBlockMessage = objLicenseReader.ProductBlockMessage
 
-                    .ProductExpiryDate = Modern.SharedState.SmartServerEmbeddedDB.Instance.LicenseExpiryDate
+                    .ProductExpiryDate = SmartServerEmbeddedDB.Instance.LicenseExpiryDate
                     ' Only the date parts are compared, and the expiry date comes from the local
                     ' settings rather than from the licence reader. With an expiry on the 10th,
                     ' the 10th still counts as valid and the 11th is expired.
-                    .ProductIsExpired = Now.Date > Modern.SharedState.SmartServerEmbeddedDB.Instance.LicenseExpiryDate()
-                    .ShowLicenseInfo = Modern.SharedState.SmartServerEmbeddedDB.Instance.ShowLicenseInfo
+                    .ProductIsExpired = Now.Date > SmartServerEmbeddedDB.Instance.LicenseExpiryDate()
+                    .ShowLicenseInfo = SmartServerEmbeddedDB.Instance.ShowLicenseInfo
 
                     .ProductCountryName = objLicenseReader.ProductCountryName()
                     .ProductTwoInOneKey = objLicenseReader.ProductTwoInOneKey
@@ -818,8 +817,8 @@ Public Class svr00000
         ' Pending window messages are handled before the background login starts.
         Application.DoEvents()
 
-        Modern.SharedState.SmartServerStartupTelemetry.Instance.Mark("Server.BeforeWarmup")
-        Modern.SharedState.SmartBackgroundLogin.Instance.DoTryLogin()
+        SmartServerStartupTelemetry.Instance.Mark("Server.BeforeWarmup")
+        SmartBackgroundLogin.Instance.DoTryLogin()
 
         ' 1000 * 21600 ms = 21,600,000 ms, which is 6 hours. The first clean therefore runs 6
         ' hours after start, not at start.
@@ -828,7 +827,7 @@ Public Class svr00000
 
         ' The check runs every 5 minutes, but only when restarting is enabled in the settings.
         timerRestart.Interval = 1000 * 300 ' 5 min
-        If Modern.SharedState.SmartServerEmbeddedDB.Instance.IsEnableRestartApplication() Then
+        If SmartServerEmbeddedDB.Instance.IsEnableRestartApplication() Then
             timerRestart.Enabled = True
         End If
 
@@ -837,7 +836,7 @@ Public Class svr00000
 
         timerReportPrep.Interval = 1000 * 2 ' 2 seconds
         timerReportPrep.Enabled = True
-        Modern.SharedState.SmartServerStartupTelemetry.Instance.Mark("Server.End")
+        SmartServerStartupTelemetry.Instance.Mark("Server.End")
 
     End Sub
 
@@ -861,14 +860,14 @@ Public Class svr00000
     ''' </summary>
     Private Sub timerReportPrep_Tick(sender As Object, e As EventArgs) Handles timerReportPrep.Tick
         Try
-            Modern.SharedState.SmartReportPrepWorker.Instance.Pump()
+            SmartReportPrepWorker.Instance.Pump()
         Catch ex As Exception
         End Try
     End Sub
 
     Private Sub timerWarmupRefresh_Tick(sender As Object, e As EventArgs) Handles timerWarmupRefresh.Tick
         Try
-            Modern.SharedState.SmartBackgroundLogin.Instance.DoTryLogin()
+            SmartBackgroundLogin.Instance.DoTryLogin()
         Catch ex As Exception
         End Try
     End Sub
@@ -1290,8 +1289,8 @@ Public Class svr00000
 
             ' This must use the same sorted connection-name list and bind-key choice as the
             ' startup check. Only the SkipDate variants differ.
-            If Modern.SharedState.SmartServerEmbeddedDB.Instance.IsBindSerialKey() Then
-                objLicenseReader.FindLicenseByNameSkipDateBindSerialKey("DynaMod", connectionNames.ToString, Modern.SharedState.SmartServerEmbeddedDB.Instance.BindSerialKey)
+            If SmartServerEmbeddedDB.Instance.IsBindSerialKey() Then
+                objLicenseReader.FindLicenseByNameSkipDateBindSerialKey("DynaMod", connectionNames.ToString, SmartServerEmbeddedDB.Instance.BindSerialKey)
             Else
                 objLicenseReader.FindLicenseByNameSkipDate("DynaMod", connectionNames.ToString)
             End If
@@ -1306,8 +1305,8 @@ Public Class svr00000
     ''' </summary>
     Private Sub timerRestart_Tick(sender As Object, e As EventArgs) Handles timerRestart.Tick
         Try
-            If Modern.SharedState.SmartServerEmbeddedDB.Instance.IsRequireRestartApplication() Then
-                If Modern.SharedState.SmartServerEmbeddedDB.Instance.UpdateLastRestartDate Then
+            If SmartServerEmbeddedDB.Instance.IsRequireRestartApplication() Then
+                If SmartServerEmbeddedDB.Instance.UpdateLastRestartDate Then
                     RetartApplication()
                 End If
             End If
@@ -1317,4 +1316,3 @@ Public Class svr00000
     End Sub
 
 End Class
-End Namespace
