@@ -140,10 +140,15 @@ Namespace Server
       Engine.Offer(Me)
     End Sub
 
+    ''' <summary>The program that places the manager on its form owns the .daConnections file.</summary>
+    <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
     Public Sub New(container As IContainer)
       Me.New()
+      FProgram = Reflection.Assembly.GetCallingAssembly()
       container?.Add(Me)
     End Sub
+
+    Private FProgram As Reflection.Assembly
 
     Public ReadOnly Property ConnectionDefinitions As New ConnectionDefinitionCollection
     Public Property PoolingEnabled As Boolean = True
@@ -152,12 +157,12 @@ Namespace Server
     Public Property PoolTimeoutSeconds As Integer
     Public ReadOnly Property LoadedFrom As String
 
-    ''' <summary>&lt;program folder&gt;\&lt;entry assembly name&gt;.daConnections.</summary>
-    Public Shared ReadOnly Property DefaultConnectionsFile As String
+    ''' <summary>&lt;program folder&gt;\&lt;program assembly name&gt;.daConnections.</summary>
+    Public ReadOnly Property DefaultConnectionsFile As String
       Get
-        Dim entry As Reflection.Assembly = Reflection.Assembly.GetEntryAssembly()
-        Dim name As String = If(entry Is Nothing, AppDomain.CurrentDomain.FriendlyName, entry.GetName().Name)
-        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name & ".daConnections")
+        Dim entry As Reflection.Assembly = If(FProgram, Reflection.Assembly.GetEntryAssembly())
+        If entry Is Nothing Then Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, AppDomain.CurrentDomain.FriendlyName & ".daConnections")
+        Return Path.Combine(Path.GetDirectoryName(entry.Location), entry.GetName().Name & ".daConnections")
       End Get
     End Property
 
