@@ -191,7 +191,7 @@ Friend NotInheritable Class ActivationDialogStyle
         tabs.Font = New Font("Segoe UI", 9)
         Dim tab1 = CType(controls("TabPage1"), TabPage)
         Dim tab2 = CType(controls("TabPage2"), TabPage)
-        For Each tab In New TabPage() {tab1, tab2}
+        For Each tab As TabPage In New TabPage() {tab1, tab2}
             tab.UseVisualStyleBackColor = False
             tab.BackColor = ServerUiStyle.SurfaceColor
             tab.Padding = New Padding(10, 8, 2, 8)
