@@ -182,7 +182,7 @@ Partial Public Class SmartCoverInfo
 
         Dim typeNames As String() = {"STD", "PRO", "ENT", "LITE"}
         Dim matrixFieldNames As New HashSet(Of String)(StringComparer.Ordinal) From {"txtProductSTDAccountingUserCount"}
-        For Each typeName In typeNames
+        For Each typeName As String In typeNames
             matrixFieldNames.Add("txtProduct" & typeName & "FullUserCount")
             matrixFieldNames.Add("txtProduct" & typeName & "InventoryUserCount")
         Next
@@ -209,7 +209,7 @@ Partial Public Class SmartCoverInfo
             ' The first column fits the longest row label plus 12 px. The four type columns split
             ' the rest equally.
             matrix.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, TextRenderer.MeasureText("Inventory users", Font).Width + 12))
-            For Each typeName In typeNames
+            For Each typeName As String In typeNames
                 matrix.ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 25))
             Next
 
