@@ -223,6 +223,14 @@ Namespace Utils
         Public Function GetToolTip(control As Control) As String
             Return FTip.GetToolTip(control)
         End Function
+        Public Sub SetToolTipIconType(target As Object, value As ToolTipIconType)
+        End Sub
+        Public Sub SetTitle(target As Object, value As String)
+        End Sub
+        Public Sub SetSuperTip(target As Object, value As SuperToolTip)
+            Dim c = TryCast(target, Control)
+            If c IsNot Nothing AndAlso value IsNot Nothing Then FTip.SetToolTip(c, value.ToString())
+        End Sub
         Public Sub SetAllowHtmlText(target As Object, value As DefaultBoolean)
             FHtml(target) = value
         End Sub

@@ -191,6 +191,7 @@ Namespace XtraEditors
         Protected Overridable Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItem()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public ReadOnly Property Properties As RepositoryItem
             Get
                 Return FProperties
@@ -318,6 +319,7 @@ Namespace XtraEditors
         Public Property ToolTipIconType As ToolTipIconType
         Public Property ToolTipController As ToolTipController
         Public Property AllowHtmlTextInToolTip As DefaultBoolean
+        Public Property ToolTipTitle As String
         Public Property ErrorText As String
 
         <Browsable(True), EditorBrowsable(EditorBrowsableState.Always), DesignerSerializationVisibility(DesignerSerializationVisibility.Visible)>
@@ -368,6 +370,7 @@ Namespace XtraEditors
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemTextEdit()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemTextEdit
             Get
                 Return DirectCast(FProperties, RepositoryItemTextEdit)
@@ -487,6 +490,7 @@ Namespace XtraEditors
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemButtonEdit()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemButtonEdit
             Get
                 Return DirectCast(FProperties, RepositoryItemButtonEdit)
@@ -589,6 +593,7 @@ Namespace XtraEditors
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemComboBox()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemComboBox
             Get
                 Return DirectCast(FProperties, RepositoryItemComboBox)
@@ -658,6 +663,7 @@ Namespace XtraEditors
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemDateEdit()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemDateEdit
             Get
                 Return DirectCast(FProperties, RepositoryItemDateEdit)
@@ -731,6 +737,7 @@ Namespace XtraEditors
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemTimeEdit()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemTimeEdit
             Get
                 Return DirectCast(FProperties, RepositoryItemTimeEdit)
@@ -781,6 +788,7 @@ Namespace XtraEditors
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemSpinEdit()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemSpinEdit
             Get
                 Return DirectCast(FProperties, RepositoryItemSpinEdit)
@@ -851,6 +859,7 @@ Namespace XtraEditors
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemMemoExEdit()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemMemoExEdit
             Get
                 Return DirectCast(FProperties, RepositoryItemMemoExEdit)
@@ -891,6 +900,7 @@ Namespace XtraEditors
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemHyperLinkEdit()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemHyperLinkEdit
             Get
                 Return DirectCast(FProperties, RepositoryItemHyperLinkEdit)
@@ -930,6 +940,7 @@ Namespace XtraEditors
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemCheckEdit()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemCheckEdit
             Get
                 Return DirectCast(FProperties, RepositoryItemCheckEdit)
@@ -1011,6 +1022,7 @@ Namespace XtraEditors
         Protected Overrides Function CreateRepositoryItem() As RepositoryItem
             Return New RepositoryItemProgressBar()
         End Function
+        <DesignerSerializationVisibility(DesignerSerializationVisibility.Content)>
         Public Shadows ReadOnly Property Properties As RepositoryItemProgressBar
             Get
                 Return DirectCast(FProperties, RepositoryItemProgressBar)
@@ -1055,6 +1067,7 @@ Namespace XtraEditors
     End Class
     Public Class ProgressBarControl
         Inherits ProgressBarBaseControl
+        Public Property ShowProgressInTaskBar As Boolean
     End Class
 
     ''' <summary>A caption label: applies its Appearance and can show a line beside the text.</summary>
@@ -1083,6 +1096,8 @@ Namespace XtraEditors
         Public Property ToolTip As String
         Public Property SuperTip As SuperToolTip
         Public Property ToolTipIconType As ToolTipIconType
+        Public Property ToolTipTitle As String
+        Public Property AllowHtmlTextInToolTip As DefaultBoolean
         Public Shadows Property AutoSizeMode As LabelAutoSizeMode
             Get
                 Return FAutoSizeMode
@@ -1198,6 +1213,28 @@ Namespace XtraEditors
         Public Property SuperTip As SuperToolTip
         Public Property ToolTipIconType As ToolTipIconType
         Public Property AutoWidthInLayoutControl As Boolean
+        Public Property ToolTipTitle As String
+        Public Property AllowHtmlTextInToolTip As DefaultBoolean
+        Public Property ImageLocation As ImageLocation
+            Get
+                Return ImageOptions.Location
+            End Get
+            Set(value As ImageLocation)
+                ImageOptions.Location = value
+            End Set
+        End Property
+        ''' <summary>NoBorder draws the button flat without a frame.</summary>
+        Public Property ButtonStyle As BorderStyles
+            Get
+                Return FButtonStyle
+            End Get
+            Set(value As BorderStyles)
+                FButtonStyle = value
+                FlatStyle = If(value = BorderStyles.NoBorder OrElse value = BorderStyles.Flat OrElse value = BorderStyles.UltraFlat OrElse value = BorderStyles.HotFlat, FlatStyle.Flat, FlatStyle.Standard)
+                If value = BorderStyles.NoBorder Then FlatAppearance.BorderSize = 0
+            End Set
+        End Property
+        Private FButtonStyle As BorderStyles
         Private Sub ApplyAppearance()
             If Appearance.HasFont Then Font = Appearance.Font
             If Not Appearance.ForeColor.IsEmpty Then ForeColor = Appearance.ForeColor
@@ -1522,6 +1559,8 @@ Namespace XtraEditors
         Public Property TextLocation As NavigatorButtonsTextLocation = NavigatorButtonsTextLocation.End
         Public Property TextStringFormat As String = "Record {0} of {1}"
         Public Property ShowToolTips As Boolean
+        Public Property AllowHtmlTextInToolTip As DefaultBoolean
+        Public Property ToolTipIconType As ToolTipIconType
         Public Property NavigatableControl As INavigatableControl
             Get
                 Return FTarget

@@ -111,6 +111,11 @@ Namespace XtraEditors.Controls
             Me.Shortcut = shortcut : Me.ToolTip = toolTip : Me.Tag = tag : Me.SuperTip = superTip : Me.ToolTipAnchor = toolTipAnchor
             If appearance IsNot Nothing Then Me.Appearance = appearance
         End Sub
+        Public Sub New(kind As ButtonPredefines, caption As String, width As Integer, enabled As Boolean, visible As Boolean, isLeft As Boolean,
+                       imageLocation As ImageLocation, image As Image, shortcut As KeyShortcut, appearance As AppearanceObject, toolTip As String, tag As Object,
+                       superTip As SuperToolTip, enableImageTransparency As Boolean)
+            Me.New(kind, caption, width, enabled, visible, isLeft, New EditorButtonImageOptions() With {.Image = image, .Location = imageLocation}, shortcut, appearance, Nothing, Nothing, Nothing, toolTip, tag, superTip, ToolTipAnchor.Default)
+        End Sub
         Public Property Kind As ButtonPredefines
         Public Property Width As Integer = -1
         Public Property IsLeft As Boolean
@@ -353,6 +358,7 @@ Namespace XtraEditors.Repository
         Public Property EditValueChangedDelay As Integer
         Public Property ExportMode As ExportMode
         Public Property AccessibleName As String
+        Public Property AccessibleRole As AccessibleRole
         Public Property Tag As Object
         Public Property [ReadOnly] As Boolean
             Get
@@ -424,6 +430,8 @@ Namespace XtraEditors.Repository
         Public ReadOnly Property Mask As New Mask.MaskProperties
         Public ReadOnly Property MaskSettings As New Mask.MaskSettings
         Public Property ValidateOnEnterKey As Boolean
+        Public Property NullValuePrompt As String
+        Public Property NullValuePromptShowForEmptyValue As Boolean
         Public Property HideSelection As Boolean = True
         Public Property AllowNullInput As DefaultBoolean
         Public Property PasswordChar As Char
@@ -566,6 +574,8 @@ Namespace XtraEditors.Repository
         Public Property MinValue As Date
         Public Property MaxValue As Date
         Public Property ShowToday As Boolean = True
+        Public Property ShowDropDown As ShowDropDown
+        Public Property PopupResizeMode As ResizeMode
         Public Property ShowClear As Boolean = True
         Public Property WeekNumberRule As WeekNumberRule
         Public Property VistaDisplayMode As DefaultBoolean
@@ -584,6 +594,7 @@ Namespace XtraEditors.Repository
     Public Class RepositoryItemTimeEdit
         Inherits RepositoryItemDateEdit
         Public Property TimeEditStyle As Integer
+        Public Property SpinStyle As SpinStyles
         Public Property TimeFormat As Integer
         Public Property HourFormat As Integer
         Public Overrides Function CreateEditor() As BaseEdit

@@ -283,6 +283,9 @@ Namespace XtraLayout
         Public Property GroupBordersVisible As Boolean = True
         Public Property EnableIndentsWithoutBorders As DefaultBoolean
         Public Property ExpandButtonVisible As Boolean
+        Public Property ExpandOnDoubleClick As Boolean
+        Public Property HeaderButtonsLocation As GroupElementLocation
+        Public ReadOnly Property CaptionImageOptions As New XtraEditors.LabelImageOptions
         Public Property Expanded As Boolean = True
         Public Property DefaultLayoutType As Integer
         Public Function AddItem() As LayoutControlItem
@@ -299,6 +302,23 @@ Namespace XtraLayout
             item.Size = New Size(Math.Max(Size.Width - Padding.Left - Padding.Right, 100), Math.Max(control.Height + 4, 24))
             Return item
         End Function
+        ''' <summary>Adds a group beside an item of this group: the item gives up half its room on that side.</summary>
+        Public Function AddGroup(text As String, baseItem As BaseLayoutItem, insertType As InsertType) As LayoutControlGroup
+            Dim g As New LayoutControlGroup() With {.Text = text}
+            Dim r = baseItem.Bounds
+            Select Case insertType
+                Case InsertType.Right
+                    baseItem.Size = New Size(r.Width \ 2, r.Height) : g.Location = New Point(r.X + r.Width \ 2, r.Y) : g.Size = New Size(r.Width - r.Width \ 2, r.Height)
+                Case InsertType.Left
+                    baseItem.Location = New Point(r.X + r.Width \ 2, r.Y) : baseItem.Size = New Size(r.Width - r.Width \ 2, r.Height) : g.Location = r.Location : g.Size = New Size(r.Width \ 2, r.Height)
+                Case InsertType.Bottom
+                    baseItem.Size = New Size(r.Width, r.Height \ 2) : g.Location = New Point(r.X, r.Y + r.Height \ 2) : g.Size = New Size(r.Width, r.Height - r.Height \ 2)
+                Case Else
+                    baseItem.Location = New Point(r.X, r.Y + r.Height \ 2) : baseItem.Size = New Size(r.Width, r.Height - r.Height \ 2) : g.Location = r.Location : g.Size = New Size(r.Width, r.Height \ 2)
+            End Select
+            Items.Add(g)
+            Return g
+        End Function
         Public Function AddGroup(text As String) As LayoutControlGroup
             Dim g As New LayoutControlGroup() With {.Text = text}
             Items.Add(g)
@@ -313,6 +333,15 @@ Namespace XtraLayout
 
     Public Class LayoutControlGroup
         Inherits LayoutGroup
+    End Class
+
+    Public Class LayoutAppearanceCollection
+        Inherits AppearanceObject
+        Public ReadOnly Property DisabledLayoutItem As New AppearanceObject
+        Public ReadOnly Property DisabledLayoutGroupCaption As New AppearanceObject
+        Public ReadOnly Property Control As New AppearanceObject
+        Public ReadOnly Property ControlFocused As New AppearanceObject
+        Public ReadOnly Property ControlReadOnly As New AppearanceObject
     End Class
 
     Public Class OptionsViewLayout
@@ -336,7 +365,12 @@ Namespace XtraLayout
             AutoScroll = True
             Root = New LayoutControlGroup() With {.Name = "Root", .TextVisible = False}
         End Sub
-        Public ReadOnly Property Appearance As New AppearanceObject Implements IStyleController.Appearance
+        Public ReadOnly Property Appearance As New LayoutAppearanceCollection
+        Private ReadOnly Property StyleAppearance As AppearanceObject Implements IStyleController.Appearance
+            Get
+                Return Appearance
+            End Get
+        End Property
         Public ReadOnly Property LookAndFeel As New UserLookAndFeel(UserLookAndFeel.Default) Implements IStyleController.LookAndFeel
         Public ReadOnly Property OptionsItemText As New OptionsItemText
         Public ReadOnly Property OptionsView As New OptionsViewLayout
