@@ -556,6 +556,7 @@ Namespace XtraEditors
         End Sub
         Protected Friend Overrides Sub OnPropertiesChanged()
             MyBase.OnPropertiesChanged()
+            If FButtonHost Is Nothing Then Return
             For Each b In FButtonHost
                 b.Enabled = Enabled AndAlso DirectCast(b.Tag, EditorButton).Enabled
             Next
@@ -1371,7 +1372,7 @@ Namespace XtraEditors
                 Dim b As New SimpleButton() With {.Text = ButtonText(result), .DialogResult = result, .MinimumSize = New Size(80, 26), .AutoSize = True}
                 ButtonMap(result) = b
                 flow.Controls.Add(b)
-                If i = Math.Max(0, Math.Min(args.DefaultButtonIndex, buttons.Length - 1)) Then AcceptButton = b : ActiveControl = b
+                If i = Math.Max(0, Math.Min(args.DefaultButtonIndex, buttons.Length - 1)) Then AcceptButton = b : FDefaultButton = b
             Next
             If ButtonMap.ContainsKey(DialogResult.Cancel) Then
                 CancelButton = ButtonMap(DialogResult.Cancel)
@@ -1382,6 +1383,11 @@ Namespace XtraEditors
             table.SetColumnSpan(flow, 2)
             Controls.Add(table)
             KeyPreview = True
+        End Sub
+        Private FDefaultButton As SimpleButton
+        Protected Overrides Sub OnShown(e As EventArgs)
+            MyBase.OnShown(e)
+            FDefaultButton?.Focus()
         End Sub
         Friend Shared Function ButtonText(result As DialogResult) As String
             Select Case result

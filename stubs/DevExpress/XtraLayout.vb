@@ -361,7 +361,7 @@ Namespace XtraLayout
         Private FArranging As Boolean
 
         Public Sub New()
-            SetStyle(ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.AllPaintingInWmPaint, True)
+            SetStyle(ControlStyles.ResizeRedraw, True)
             AutoScroll = True
             Root = New LayoutControlGroup() With {.Name = "Root", .TextVisible = False}
         End Sub

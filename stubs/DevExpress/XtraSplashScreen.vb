@@ -56,7 +56,7 @@ Namespace XtraSplashScreen
         Friend Sub New(owner As Control, options As OverlayWindowOptions)
             FOwner = owner
             FOptions = If(options, New OverlayWindowOptions())
-            SetStyle(ControlStyles.OptimizedDoubleBuffer Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint, True)
+            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.UserPaint, True)
             If owner.ClientSize.Width > 0 AndAlso owner.ClientSize.Height > 0 Then
                 Try
                     Dim full As New Bitmap(owner.Width, owner.Height)
