@@ -363,9 +363,13 @@ Namespace XtraBars
             RebuildUi()
         End Sub
         Friend Sub RebuildUi()
-            If FStrip Is Nothing Then Return
+            If FStrip Is Nothing OrElse FStrip.IsDisposed Then Return
             FStrip.SuspendLayout()
+            Dim old = FStrip.Items.Cast(Of ToolStripItem)().ToArray()
             FStrip.Items.Clear()
+            For Each i In old
+                i.Dispose()
+            Next
             For Each l In FLinks
                 If l.BeginGroup AndAlso FStrip.Items.Count > 0 Then FStrip.Items.Add(New ToolStripSeparator())
                 Dim isLarge = Large AndAlso (l.Item.RibbonStyle And RibbonItemStyles.Large) <> 0
@@ -379,7 +383,8 @@ Namespace XtraBars
                 FStrip.Items.Add(l.Ui)
                 l.Refresh()
             Next
-            FStrip.ResumeLayout(True)
+            FStrip.ResumeLayout(False)
+            FStrip.PerformLayout()
         End Sub
     End Class
 End Namespace
@@ -453,8 +458,8 @@ Namespace XtraBars.Ribbon
             End Set
         End Property
         Friend Function CreatePanel() As Panel
-            Dim strip As New ToolStrip() With {.GripStyle = ToolStripGripStyle.Hidden, .Dock = DockStyle.Fill, .LayoutStyle = ToolStripLayoutStyle.HorizontalStackWithOverflow,
-                .BackColor = Color.Transparent, .RenderMode = ToolStripRenderMode.System, .AutoSize = False, .CanOverflow = True}
+            Dim strip As New ToolStrip() With {.GripStyle = ToolStripGripStyle.Hidden, .Dock = DockStyle.Fill, .LayoutStyle = ToolStripLayoutStyle.Flow,
+                .RenderMode = ToolStripRenderMode.System, .AutoSize = False, .CanOverflow = False}
             CaptionLabel = New Label() With {.Text = FText, .Dock = DockStyle.Bottom, .Height = 18, .TextAlign = ContentAlignment.MiddleCenter, .ForeColor = SystemColors.GrayText}
             Panel = New Panel() With {.Height = 96, .Visible = FVisible, .Margin = New Padding(2, 2, 6, 2), .Tag = Me}
             Panel.Controls.Add(strip)
@@ -630,7 +635,11 @@ Namespace XtraBars.Ribbon
             If FInit > 0 Then Return
             Dim selected = SelectedPage
             FTabs.SuspendLayout()
+            Dim old = FTabs.TabPages.Cast(Of TabPage)().ToArray()
             FTabs.TabPages.Clear()
+            For Each oldPage In old
+                oldPage.Dispose()
+            Next
             For Each p In Pages
                 If Not p.Visible Then Continue For
                 p.Tab = New TabPage(p.Text) With {.Tag = p, .UseVisualStyleBackColor = True}

@@ -151,12 +151,6 @@ Namespace XtraEditors
         End Sub
     End Class
 
-    Public Class XtraUserControl
-        Inherits UserControl
-        Public ReadOnly Property LookAndFeel As New UserLookAndFeel(UserLookAndFeel.Default)
-        Public ReadOnly Property Appearance As New AppearanceObject
-    End Class
-
     Public Class ChangingEventArgs
         Inherits CancelEventArgs
         Public Sub New(oldValue As Object, newValue As Object)

@@ -210,6 +210,40 @@ Namespace XtraGrid
         End Sub
     End Class
 
+    ''' <summary>A check box cell that shows and stores its column editor's ValueChecked/ValueUnchecked.</summary>
+    Friend Class CheckEditCell
+        Inherits DataGridViewCheckBoxCell
+        Private ReadOnly Property Item As RepositoryItemCheckEdit
+            Get
+                Return TryCast(TryCast(OwningColumn?.Tag, Columns.GridColumn)?.ColumnEdit, RepositoryItemCheckEdit)
+            End Get
+        End Property
+        Protected Overrides Function GetFormattedValue(value As Object, rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, valueTypeConverter As TypeConverter, formattedValueTypeConverter As TypeConverter, context As DataGridViewDataErrorContexts) As Object
+            Dim i = Item
+            If i Is Nothing Then Return MyBase.GetFormattedValue(value, rowIndex, cellStyle, valueTypeConverter, formattedValueTypeConverter, context)
+            Dim state = i.StateOf(value)
+            Return If(ThreeState, CObj(state), CObj(state = CheckState.Checked))
+        End Function
+        Protected Overrides Sub Paint(graphics As Graphics, clipBounds As Rectangle, cellBounds As Rectangle, rowIndex As Integer, elementState As DataGridViewElementStates, value As Object, formattedValue As Object, errorText As String, cellStyle As DataGridViewCellStyle, advancedBorderStyle As DataGridViewAdvancedBorderStyle, paintParts As DataGridViewPaintParts)
+            Dim i = Item
+            If i Is Nothing Then
+                MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
+                Return
+            End If
+            MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts And Not DataGridViewPaintParts.ContentForeground)
+            Dim state = i.StateOf(value)
+            Dim glyph = CheckBoxRenderer.GetGlyphSize(graphics, VisualStyles.CheckBoxState.UncheckedNormal)
+            Dim at As New Point(cellBounds.X + (cellBounds.Width - glyph.Width) \ 2, cellBounds.Y + (cellBounds.Height - glyph.Height) \ 2)
+            CheckBoxRenderer.DrawCheckBox(graphics, at, If(state = CheckState.Checked, VisualStyles.CheckBoxState.CheckedNormal, If(state = CheckState.Indeterminate, VisualStyles.CheckBoxState.MixedNormal, VisualStyles.CheckBoxState.UncheckedNormal)))
+        End Sub
+        Public Overrides Function ParseFormattedValue(formattedValue As Object, cellStyle As DataGridViewCellStyle, formattedValueTypeConverter As TypeConverter, valueTypeConverter As TypeConverter) As Object
+            Dim i = Item
+            If i Is Nothing Then Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
+            Dim state = If(TypeOf formattedValue Is CheckState, DirectCast(formattedValue, CheckState), If(Convert.ToBoolean(formattedValue), CheckState.Checked, CheckState.Unchecked))
+            Return i.ValueOf(state)
+        End Function
+    End Class
+
     Public Class ViewCollection
         Inherits Collection(Of BaseView)
         Private ReadOnly FOwner As GridControl
@@ -369,12 +403,6 @@ Namespace XtraGrid.Columns
         Public Function AddField(fieldName As String) As GridColumn
             Dim c As New GridColumn() With {.FieldName = fieldName, .Name = "col" & fieldName}
             Add(c)
-            Return c
-        End Function
-        Public Function AddVisible(fieldName As String, Optional caption As String = "") As GridColumn
-            Dim c = AddField(fieldName)
-            c.Caption = caption
-            c.VisibleIndex = Count - 1
             Return c
         End Function
         Protected Overrides Sub InsertItem(index As Integer, item As GridColumn)
@@ -676,7 +704,7 @@ Namespace XtraGrid.Views.Base
             Dim check = TryCast(c.ColumnEdit, RepositoryItemCheckEdit)
             Dim gc As DataGridViewColumn
             If check IsNot Nothing Then
-                gc = New DataGridViewCheckBoxColumn() With {.TrueValue = check.ValueChecked, .FalseValue = check.ValueUnchecked, .IndeterminateValue = check.ValueGrayed, .ThreeState = check.AllowGrayed}
+                gc = New DataGridViewCheckBoxColumn() With {.CellTemplate = New CheckEditCell(), .ThreeState = check.AllowGrayed}
             Else
                 gc = New DataGridViewTextBoxColumn()
             End If
@@ -1104,6 +1132,11 @@ Namespace XtraGrid.Views.Base
             Try
                 Dim cm = GridControl?.Manager()
                 If cm IsNot Nothing Then cm.EndCurrentEdit() Else drv?.EndEdit()
+                Dim g = Dgv
+                If g IsNot Nothing AndAlso g.Rows.Count <> DataRowCount + If(g.AllowUserToAddRows, 1, 0) Then
+                    cm?.Refresh()
+                    FocusedRowHandle = handle
+                End If
             Catch ex As Exception When TypeOf ex Is DataException
                 Return HandleInvalidRow(New InvalidRowExceptionEventArgs(ex.Message, ex, handle, drv))
             End Try

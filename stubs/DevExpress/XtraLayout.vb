@@ -232,14 +232,6 @@ Namespace XtraLayout
         Inherits BaseLayoutItem
     End Class
 
-    ''' <summary>An empty item that takes space.</summary>
-    Public Class EmptySpaceItem
-        Inherits BaseLayoutItem
-        Public Sub New()
-            TextVisible = False
-        End Sub
-    End Class
-
     Public Class LayoutGroupItemCollection
         Inherits Collection(Of BaseLayoutItem)
         Private ReadOnly FGroup As LayoutGroup
