@@ -149,6 +149,27 @@ Namespace XtraEditors
         Protected Overrides Sub OnMdiChildActivate(e As EventArgs)
             MyBase.OnMdiChildActivate(e)
         End Sub
+        ''' <summary>Load is raised once: Mono calls OnLoad again when a form hidden during its Load is shown.</summary>
+        Private FLoaded As Boolean
+        Private FFirstShow As Boolean
+        Private FHiddenDuringLoad As Boolean
+        Protected Overrides Sub OnLoad(e As EventArgs)
+            If FLoaded Then Return
+            FLoaded = True
+            MyBase.OnLoad(e)
+        End Sub
+        ''' <summary>A form that hides itself while its first Show runs Load stays hidden (the tray start).</summary>
+        Protected Overrides Sub SetVisibleCore(value As Boolean)
+            If value AndAlso Not FLoaded AndAlso Not FFirstShow Then
+                FFirstShow = True
+                MyBase.SetVisibleCore(True)
+                FFirstShow = False
+                If FHiddenDuringLoad Then MyBase.SetVisibleCore(False)
+                Return
+            End If
+            If Not value AndAlso FFirstShow Then FHiddenDuringLoad = True
+            MyBase.SetVisibleCore(value)
+        End Sub
     End Class
 
     Public Class ChangingEventArgs

@@ -340,6 +340,7 @@ Namespace XtraLayout
         Public Property UseDefaultDragAndDropRendering As Boolean
         Public Property AlwaysScrollActiveControlIntoView As Boolean
         Public Property DrawItemBorders As Boolean
+        Public Property IsReadOnly As DevExpress.Utils.DefaultBoolean
     End Class
 
     ''' <summary>Places the controls of its items (Root and the groups under it) and draws group frames.</summary>

@@ -109,6 +109,13 @@ Namespace XtraTabbedMdi
     ''' <summary>While MdiParent is set, shows that form's MDI children as tabs above its client area.</summary>
     Public Class XtraTabbedMdiManager
         Inherits Component
+        Implements ISupportInitialize
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
         Private FParent As Form
         Private FStrip As TabControl
         Public Sub New()
