@@ -1366,7 +1366,7 @@ Namespace XtraEditors
     Public Class XtraMessageBoxForm
         Inherits XtraForm
         Friend ReadOnly ButtonMap As New Dictionary(Of DialogResult, SimpleButton)
-        Friend ReadOnly MessageLabel As LabelControl
+        Public ReadOnly MessageLabel As LabelControl
         Public Sub New(args As XtraMessageBoxArgs)
             Text = If(args.Caption, "")
             FormBorderStyle = FormBorderStyle.FixedDialog

@@ -1,3 +1,6 @@
+' Windows Forms under Mono shares one display connection: the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Answers the modal windows that a test's own call opens: each step waits for an open form that
 ''' fits, acts on it, and the next step waits for the next form.

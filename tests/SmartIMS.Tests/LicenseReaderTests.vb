@@ -43,34 +43,38 @@ Public Class LicenseReaderTests
 
   <Fact>
   Public Sub RegistrationIsRefusedByTheLicenceServer()
-    Dim objReader As New SLR.SmartLicenseReader()
-    objReader.FindLicenseByName("DynaMod")
-    Using objDialogs As New Dialogs
-      objDialogs.Answer(Function(f) TypeOf f Is SLR.FormActivation AndAlso f.Visible, Sub(f) Dialogs.Click(f, "btnOnlineActivation")) _
-                .CloseMessage(SLR.SmartLicenseAgent.ServerCaption) _
-                .Answer(Function(f) TypeOf f Is SLR.FormActivation AndAlso f.Visible, Sub(f) Dialogs.Click(f, "buttonClose"))
-      objReader.AgentRegisterLicense()
-      Assert.Equal(0, objDialogs.Pending)
-    End Using
-    Assert.False(File.Exists(SLR.SmartLicenseManager.LicenseFile("DynaMod")))
-    Assert.False(objReader.FindLicenseByName("DynaMod"))
+    Ui.Run(Sub()
+      Dim objReader As New SLR.SmartLicenseReader()
+      objReader.FindLicenseByName("DynaMod")
+      Using objDialogs As New Dialogs
+        objDialogs.Answer(Function(f) TypeOf f Is SLR.FormActivation AndAlso f.Visible, Sub(f) Dialogs.Click(f, "btnOnlineActivation")) _
+                  .CloseMessage(SLR.SmartLicenseAgent.ServerCaption) _
+                  .Answer(Function(f) TypeOf f Is SLR.FormActivation AndAlso f.Visible, Sub(f) Dialogs.Click(f, "buttonClose"))
+        objReader.AgentRegisterLicense()
+        Assert.Equal(0, objDialogs.Pending)
+      End Using
+      Assert.False(File.Exists(SLR.SmartLicenseManager.LicenseFile("DynaMod")))
+      Assert.False(objReader.FindLicenseByName("DynaMod"))
+    End Sub)
   End Sub
 
   <Fact>
   Public Sub DeactivationIsRefusedByTheLicenceServer()
-    Dim strFile = StoreLicence()
-    Try
-      Dim objReader As New SLR.SmartLicenseReader()
-      objReader.FindLicenseByNameReadOnly("SLRTestModule")
-      Using objDialogs As New Dialogs
-        objDialogs.CloseMessage(SLR.SmartLicenseAgent.ServerCaption)
-        objReader.AgentDeactivateLicense()
-        Assert.Equal(0, objDialogs.Pending)
-      End Using
-      Assert.True(File.Exists(strFile))
-    Finally
-      File.Delete(strFile)
-    End Try
+    Ui.Run(Sub()
+      Dim strFile = StoreLicence()
+      Try
+        Dim objReader As New SLR.SmartLicenseReader()
+        objReader.FindLicenseByNameReadOnly("SLRTestModule")
+        Using objDialogs As New Dialogs
+          objDialogs.CloseMessage(SLR.SmartLicenseAgent.ServerCaption)
+          objReader.AgentDeactivateLicense()
+          Assert.Equal(0, objDialogs.Pending)
+        End Using
+        Assert.True(File.Exists(strFile))
+      Finally
+        File.Delete(strFile)
+      End Try
+    End Sub)
   End Sub
 
   <Fact>
