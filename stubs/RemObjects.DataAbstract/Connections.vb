@@ -189,6 +189,7 @@ Namespace Server
           .ConnectionType = Text(node, "ConnectionType")})
       Next
       _LoadedFrom = fileName
+      Engine.Use(Me)
     End Sub
 
     Private Shared Function Text(parent As XmlElement, name As String) As String
@@ -230,7 +231,7 @@ Namespace Server
     End Sub
   End Class
 
-  ''' <summary>The process-wide connection manager: the first one created, else one loaded on demand.</summary>
+  ''' <summary>The process-wide connection manager: the one loaded last, else the first one created, else one loaded on demand.</summary>
   Public NotInheritable Class Engine
     Private Shared FConnectionManager As ConnectionManager
     Private Shared ReadOnly FLock As New Object
@@ -240,6 +241,13 @@ Namespace Server
     Friend Shared Sub Offer(manager As ConnectionManager)
       SyncLock FLock
         If FConnectionManager Is Nothing Then FConnectionManager = manager
+      End SyncLock
+    End Sub
+
+    ''' <summary>A manager that loaded its definitions serves the services from now on.</summary>
+    Friend Shared Sub Use(manager As ConnectionManager)
+      SyncLock FLock
+        FConnectionManager = manager
       End SyncLock
     End Sub
 
