@@ -30,7 +30,11 @@ Friend NotInheritable Class ActivationDialogStyle
         visibilityCallback = AddressOf BeforeWindowProcedure
         ' Hook kind 4 with a zero module handle and this thread's id sees only windows of the
         ' calling thread. Create the instance on the UI thread that shows the dialogs.
-        visibilityHook = SetWindowsHookEx(SetHookVisibility, visibilityCallback, IntPtr.Zero, GetCurrentThreadId())
+        Try
+            visibilityHook = SetWindowsHookEx(SetHookVisibility, visibilityCallback, IntPtr.Zero, GetCurrentThreadId())
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+            ' No native hook where user32 is missing: the modal-entry and idle sweeps still style the dialogs.
+        End Try
         AddHandler Application.EnterThreadModal, AddressOf PrepareActivationDialog
         AddHandler Application.Idle, AddressOf StyleActivationForms
     End Sub

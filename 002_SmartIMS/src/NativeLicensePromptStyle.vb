@@ -30,7 +30,11 @@ Friend NotInheritable Class NativeLicensePromptStyle
         callback = New HookCallback(AddressOf OnDialogActivation)
         ' Hook type 5 is WH_CBT. It is installed for the current thread only, with no module
         ' handle, so it sees dialogs created on the thread that constructs this object.
-        hookHandle = NativeLicensePromptStyle.SetWindowsHookEx(5, callback, IntPtr.Zero, NativeLicensePromptStyle.GetCurrentThreadId())
+        Try
+            hookHandle = NativeLicensePromptStyle.SetWindowsHookEx(5, callback, IntPtr.Zero, NativeLicensePromptStyle.GetCurrentThreadId())
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+            ' No native hook where user32 is missing: the prompt keeps its own look.
+        End Try
 
     End Sub
 

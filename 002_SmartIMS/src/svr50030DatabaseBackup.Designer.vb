@@ -166,6 +166,7 @@ Partial Class svr50030DatabaseBackup
         '
         Me.dsMaster.DataSetName = "ConnectionMaster"
         Me.dsMaster.Tables.AddRange(New System.Data.DataTable() {Me.dtConnectionMaster, Me.dtConnectionDetail})
+        Me.bsDetail.DataMember = "ConnectionDetail" ' again now the table exists: Mono drops a DataMember it cannot find yet
         '
         'dtConnectionMaster
         '

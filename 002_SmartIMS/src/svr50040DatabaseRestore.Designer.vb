@@ -167,6 +167,7 @@ Partial Public Class svr50040DatabaseRestore
         '
         Me.dsMaster.DataSetName = "ConnectionMaster"
         Me.dsMaster.Tables.AddRange(New System.Data.DataTable() {Me.dtConnectionMaster, Me.dtConnectionDetail})
+        Me.bsDetail.DataMember = "ConnectionDetail" ' again now the table exists: Mono drops a DataMember it cannot find yet
         '
         'dtConnectionMaster
         '

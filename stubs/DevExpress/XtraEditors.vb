@@ -1275,6 +1275,13 @@ Namespace XtraEditors
     ''' <summary>A panel with a DevExpress-style border setting.</summary>
     Public Class PanelControl
         Inherits Panel
+        Implements ISupportInitialize
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            SuspendLayout()
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            ResumeLayout()
+        End Sub
         Private FBorderStyle As BorderStyles = BorderStyles.Default
         Public Sub New()
             MyBase.BorderStyle = Windows.Forms.BorderStyle.FixedSingle
@@ -1297,6 +1304,13 @@ Namespace XtraEditors
     ''' <summary>A captioned group box.</summary>
     Public Class GroupControl
         Inherits GroupBox
+        Implements ISupportInitialize
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            SuspendLayout()
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            ResumeLayout()
+        End Sub
         Public Sub New()
             AddHandler Appearance.Changed, Sub() Appearance.ApplyTo(Me)
         End Sub
@@ -1311,6 +1325,13 @@ Namespace XtraEditors
     ''' <summary>A list box with DevExpress appearance settings.</summary>
     Public Class ListBoxControl
         Inherits ListBox
+        Implements ISupportInitialize
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            SuspendLayout()
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+            ResumeLayout()
+        End Sub
         Public Sub New()
             IntegralHeight = False
             AddHandler Appearance.Changed, Sub() Appearance.ApplyTo(Me)

@@ -1,0 +1,247 @@
+Imports SmartIMS
+Imports DevExpress.XtraEditors
+
+''' <summary>
+''' The main window's commands, each pressed through the window's own buttons, links, tray menu,
+''' keys and timers, with the server started as the program starts it.
+''' </summary>
+Public Class MainWindowTests
+
+  Private Shared Sub WithServer(ByVal body As Action(Of svr00000))
+    Ui.Run(Sub()
+      Assert.True(SmartServerEmbeddedDB.Instance.UpdatePort(ServerStartTests.FreePort().ToString))
+      Dim objForm As New svr00000
+      objForm.Show()
+      Application.DoEvents()
+      Try
+        body(objForm)
+      Finally
+        ServerStartTests.StopServer(objForm)
+      End Try
+    End Sub)
+  End Sub
+
+  ''' <summary>Answers a message box with the given caption, keeping its text.</summary>
+  Private Shared Function Reply(ByVal objDialogs As Dialogs, ByVal strCaption As String, ByVal texts As List(Of String), Optional ByVal eAnswer As DialogResult = DialogResult.No) As Dialogs
+    Return objDialogs.Answer(Function(f) TypeOf f Is XtraMessageBoxForm AndAlso f.Text = strCaption AndAlso f.Visible,
+                             Sub(f)
+                               texts.Add(CType(f, XtraMessageBoxForm).MessageLabel.Text)
+                               f.DialogResult = eAnswer
+                             End Sub)
+  End Function
+
+  Private Shared Function Shown(Of T As Form)(ByVal objDialogs As Dialogs, Optional ByVal act As Action(Of Form) = Nothing) As Dialogs
+    Return objDialogs.Answer(Function(f) TypeOf f Is T AndAlso f.Visible, If(act, Sub(f) f.Close()))
+  End Function
+
+  ''' <summary>A link of the status screen, with the window brought up from the tray as a user does.</summary>
+  Private Shared Function Link(ByVal objForm As svr00000, ByVal strCommand As String) As SimpleButton
+    objForm.PropertiesToolStripMenuItem.PerformClick()
+    Dim objStatus = objForm.MdiChildren.OfType(Of svr50010CurrentConnectionStatus).First()
+    Return CType(objStatus.Controls.Find("license" & strCommand & "Link", True)(0), SimpleButton)
+  End Function
+
+  ''' <summary>
+  ''' A key reaching the shown window: with no window manager under Xvfb no window is ever active,
+  ''' so the key is handed to the form as its key preview hands it on.
+  ''' </summary>
+  Private Shared Sub Press(ByVal objForm As svr00000, ByVal eKeys As Keys)
+    objForm.PropertiesToolStripMenuItem.PerformClick()
+    GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(objForm, {New KeyEventArgs(eKeys)})
+    Application.DoEvents()
+  End Sub
+
+  <Fact>
+  Public Sub TrayMenuShowsAndHidesTheWindow()
+    WithServer(Sub(objForm)
+      objForm.PropertiesToolStripMenuItem.PerformClick()
+      Assert.True(objForm.Visible)
+      objForm.biClose.PerformClick()
+      Assert.False(objForm.Visible)
+      Assert.True(objForm.nfiMain.Visible)
+      objForm.PropertiesToolStripMenuItem.PerformClick()
+      objForm.MinimizeToTrayToolStripMenuItem.PerformClick()
+      Assert.False(objForm.Visible)
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub StopAndStartServiceCloseAndOpenTheChannel()
+    WithServer(Sub(objForm)
+      Dim intPort = CInt(SmartServerEmbeddedDB.Instance.ServerPort)
+      objForm.biConnectionStop.PerformClick()
+      Assert.False(ServerStartTests.Listening(intPort))
+      Assert.True(objForm.biConnectionStart.Enabled)
+      Assert.False(objForm.biConnectionStop.Enabled)
+      objForm.biConnectionStart.PerformClick()
+      Assert.True(ServerStartTests.Listening(intPort))
+      Assert.False(objForm.biConnectionStart.Enabled)
+      Assert.True(objForm.biConnectionStop.Enabled)
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub ConnectionSetupOpensAndTheStatusScreenRereadsTheSavedSettings()
+    WithServer(Sub(objForm)
+      Dim intSeconds = SmartServerEmbeddedDB.Instance.SessionTimeoutSeconds()
+      Try
+        Using objDialogs As New Dialogs
+          ' Saved while the screen is open, as its Save does; its own validation holds a plain close
+          ' back under Mono (issue 8), so the dialog is cancelled.
+          Shown(Of svr20010SetupConnection)(objDialogs, Sub(f)
+                                                          SmartServerEmbeddedDB.Instance.UpdateSessionTimeoutSeconds(1234)
+                                                          f.DialogResult = DialogResult.Cancel
+                                                        End Sub)
+          objForm.biSetupConnection.PerformClick()
+          Assert.Equal(0, objDialogs.Pending)
+        End Using
+        Dim objStatus = objForm.MdiChildren.OfType(Of svr50010CurrentConnectionStatus).First()
+        Assert.Equal(1234, CInt(objStatus.txtSessionTimeoutSeconds.EditValue))
+      Finally
+        SmartServerEmbeddedDB.Instance.UpdateSessionTimeoutSeconds(intSeconds)
+      End Try
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub ActivateLinkReachesTheLicenceServer()
+    WithServer(Sub(objForm)
+      Dim texts As New List(Of String)
+      Using objDialogs As New Dialogs
+        objDialogs.Answer(Function(f) TypeOf f Is SLR.FormActivation AndAlso f.Visible, Sub(f) Dialogs.Click(f, "btnOnlineActivation"))
+        objDialogs.CloseMessage(SLR.SmartLicenseAgent.ServerCaption)
+        objDialogs.Answer(Function(f) TypeOf f Is SLR.FormActivation AndAlso f.Visible, Sub(f) Dialogs.Click(f, "buttonClose"))
+        Reply(objDialogs, "License Activation", texts)
+        Link(objForm, "Activate").PerformClick()
+        Assert.Equal(0, objDialogs.Pending)
+      End Using
+      Assert.Contains("restart", texts(0))
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub DetailsLinkOpensLicenceInformation()
+    WithServer(Sub(objForm)
+      Using objDialogs As New Dialogs
+        Shown(Of svr00010LicenseInformation)(objDialogs, Sub(f)
+                                                           Assert.NotEmpty(f.Controls.OfType(Of SmartCoverInfo))
+                                                           f.Close()
+                                                         End Sub)
+        Link(objForm, "Details").PerformClick()
+        Assert.Equal(0, objDialogs.Pending)
+      End Using
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub DownloadLinkIsRefusedWhileEvaluation()
+    WithServer(Sub(objForm)
+      Dim texts As New List(Of String)
+      Using objDialogs As New Dialogs
+        Reply(objDialogs, "Download License File", texts, DialogResult.OK)
+        Link(objForm, "Download").PerformClick()
+        Assert.Equal(0, objDialogs.Pending)
+      End Using
+      Assert.Equal("The license is not activated.", texts(0))
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub DeactivateShowsWithShiftF1AndRefusesAWrongPassword()
+    WithServer(Sub(objForm)
+      objForm.PropertiesToolStripMenuItem.PerformClick()
+      Press(objForm, Keys.Shift Or Keys.F1)
+      Assert.Equal(DevExpress.XtraBars.BarItemVisibility.Always, objForm.biDeactivateLicense.Visibility)
+      Dim texts As New List(Of String)
+      Using objDialogs As New Dialogs
+        objDialogs.Answer(Function(f) f.Text = "License De-Activation" AndAlso f.Visible, Sub(f)
+                                                                                          Dialogs.Click(f, "btnCancel")
+                                                                                        End Sub)
+        Reply(objDialogs, "Error", texts, DialogResult.OK)
+        objForm.biDeactivateLicense.PerformClick()
+        Assert.Equal(0, objDialogs.Pending)
+      End Using
+      Assert.StartsWith("Incorrect password.", texts(0))
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub CtrlLAsksForThePasswordOfTheExpiryDate()
+    WithServer(Sub(objForm)
+      Dim texts As New List(Of String)
+      Using objDialogs As New Dialogs
+        objDialogs.Answer(Function(f) f.Text = "Configure License Expiry Date" AndAlso f.Visible, Sub(f) Dialogs.Click(f, "btnCancel"))
+        Reply(objDialogs, "Error on Configure License Expiry Date", texts, DialogResult.OK)
+        Press(objForm, Keys.Control Or Keys.L)
+        Assert.Equal(0, objDialogs.Pending)
+      End Using
+      Assert.StartsWith("Incorrect password.", texts(0))
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub UpdatesAsksForTheUpdater()
+    WithServer(Sub(objForm)
+      Using objDialogs As New Dialogs
+        objDialogs.Answer(Function(f) f.Text = "Select Smart Updater" AndAlso f.Visible, Sub(f) f.Close())
+        objForm.biCheckUpdates.PerformClick()
+        Assert.Equal(0, objDialogs.Pending)
+      End Using
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub DatabaseAndSocketScreensOpen()
+    WithServer(Sub(objForm)
+      Using objDialogs As New Dialogs
+        Shown(Of svr50050DatabaseNew)(objDialogs)
+        objForm.btnDatabaseNew.PerformClick()
+        Shown(Of svr50030DatabaseBackup)(objDialogs)
+        objForm.btnDatabaseBackup.PerformClick()
+        Shown(Of svr50040DatabaseRestore)(objDialogs)
+        objForm.btnDatabaseRestore.PerformClick()
+        Shown(Of svr50060SocketNew)(objDialogs)
+        objForm.btnSocketNew.PerformClick()
+        Assert.Equal(0, objDialogs.Pending)
+      End Using
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub SessionListOpensInTheWindow()
+    WithServer(Sub(objForm)
+      objForm.PropertiesToolStripMenuItem.PerformClick()
+      objForm.biApplicationLog.PerformClick()
+      Dim objList = objForm.MdiChildren.OfType(Of svr50020SessionManagement).Single()
+      Assert.True(objList.Visible)
+      objList.Close()
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub AddDesktopShortcutWritesTheShortcut()
+    WithServer(Sub(objForm)
+      Dim strFile = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Desktop, "DynaMod Server Socket " & SmartServerEmbeddedDB.Instance.ServerPort & ".lnk")
+      Dim texts As New List(Of String)
+      Using objDialogs As New Dialogs
+        Reply(objDialogs, "Desktop Shortcut", texts, DialogResult.Yes)
+        objForm.btnSocketAddDesktopShortcut.PerformClick()
+        Assert.Equal(0, objDialogs.Pending)
+      End Using
+      Try
+        Assert.True(File.Exists(strFile))
+      Finally
+        File.Delete(strFile)
+      End Try
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub AppearanceListChangesTheSkin()
+    WithServer(Sub(objForm)
+      objForm.ddlBonusSkin.EditValue = "Office 2019 Colorful"
+      Assert.Equal("Office 2019 Colorful", objForm.DefaultLookAndFeel1.LookAndFeel.SkinName)
+    End Sub)
+  End Sub
+
+End Class
