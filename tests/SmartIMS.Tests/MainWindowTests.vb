@@ -47,9 +47,42 @@ Public Class MainWindowTests
   ''' </summary>
   Private Shared Sub Press(ByVal objForm As svr00000, ByVal eKeys As Keys)
     objForm.PropertiesToolStripMenuItem.PerformClick()
-    GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(objForm, {New KeyEventArgs(eKeys)})
+    Raise(GetType(Control), objForm, "OnKeyDown", New KeyEventArgs(eKeys))
     Application.DoEvents()
   End Sub
+
+  ''' <summary>Raises an event of a control or component as Windows Forms raises it (its On... method).</summary>
+  Private Shared Sub Raise(ByVal objType As Type, ByVal objTarget As Object, ByVal strMethod As String, ByVal objArgs As EventArgs)
+    objType.GetMethod(strMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(objTarget, {objArgs})
+  End Sub
+
+  ''' <summary>One tick of one of the main window's own timers.</summary>
+  Private Shared Sub Tick(ByVal objForm As svr00000, ByVal strTimer As String)
+    Raise(GetType(Timer), Clock(objForm, strTimer), "OnTick", EventArgs.Empty)
+  End Sub
+
+  Private Shared Function Clock(ByVal objForm As svr00000, ByVal strTimer As String) As Timer
+    Return CType(GetType(svr00000).GetField("_" & strTimer, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(objForm), Timer)
+  End Function
+
+  ''' <summary>
+  ''' Runs a command that ends the program. Mono's Application.Exit would end every message loop of
+  ''' the test process, so a form opened here refuses the exit's closing call; the forms before it
+  ''' (the main window among them) close as the exit closes them. Returns the close reasons it saw.
+  ''' </summary>
+  Private Shared Function Exiting(ByVal command As Action) As List(Of CloseReason)
+    Dim reasons As New List(Of CloseReason)
+    Using objGuard As New Form With {.ShowInTaskbar = False, .StartPosition = FormStartPosition.Manual, .Location = New Point(-2000, -2000)}
+      AddHandler objGuard.FormClosing, Sub(o, e)
+                                         reasons.Add(e.CloseReason)
+                                         e.Cancel = True
+                                       End Sub
+      objGuard.Show()
+      command()
+      RemoveHandler objGuard.FormClosing, Nothing
+    End Using
+    Return reasons
+  End Function
 
   <Fact>
   Public Sub TrayMenuShowsAndHidesTheWindow()
@@ -62,6 +95,104 @@ Public Class MainWindowTests
       objForm.PropertiesToolStripMenuItem.PerformClick()
       objForm.MinimizeToTrayToolStripMenuItem.PerformClick()
       Assert.False(objForm.Visible)
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub TrayDoubleClickRestoresAndHidesTheWindow()
+    WithServer(Sub(objForm)
+      Raise(GetType(NotifyIcon), objForm.nfiMain, "OnDoubleClick", EventArgs.Empty)
+      Assert.True(objForm.Visible)
+      Assert.Equal(FormWindowState.Normal, objForm.WindowState)
+      Raise(GetType(NotifyIcon), objForm.nfiMain, "OnDoubleClick", EventArgs.Empty)
+      Assert.False(objForm.Visible)
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub CloseApplicationClosesTheChannelAndEndsTheProgram()
+    WithServer(Sub(objForm)
+      Dim intPort = CInt(SmartServerEmbeddedDB.Instance.ServerPort)
+      Dim reasons = Exiting(Sub() objForm.CloseApplicationToolStripMenuItem.PerformClick())
+      Assert.Equal(CloseReason.ApplicationExitCall, Assert.Single(reasons))
+      Assert.True(objForm.IsDisposed)
+      Assert.False(ServerStartTests.Listening(intPort))
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub SwitchEndsTheProgramAndReportsTheMissingSwitcher()
+    WithServer(Sub(objForm)
+      Dim texts As New List(Of String)
+      Dim reasons As List(Of CloseReason) = Nothing
+      Using objDialogs As New Dialogs
+        Reply(objDialogs, "Confirmation", texts, DialogResult.Yes)
+        Reply(objDialogs, "Smart Switcher", texts, DialogResult.OK)
+        reasons = Exiting(Sub() objForm.biSwitch.PerformClick())
+        Assert.Equal(0, objDialogs.Pending)
+      End Using
+      Assert.Equal(CloseReason.ApplicationExitCall, Assert.Single(reasons))
+      Assert.True(objForm.IsDisposed)
+      Assert.Equal("Failed to start Smart Switcher Program. (SmartSwitcherX.exe)", texts(1))
+    End Sub)
+  End Sub
+
+  <Fact>
+  Public Sub CleanerDeletesDataSyncFilesOlderThanSevenDays()
+    WithServer(Sub(objForm)
+      Dim strFolder = Path.Combine(Application.StartupPath, "DataSync")
+      Directory.CreateDirectory(strFolder)
+      Dim strOld = Path.Combine(strFolder, "old.xml"), strNew = Path.Combine(strFolder, "new.xml")
+      File.WriteAllText(strOld, "") : File.WriteAllText(strNew, "")
+      File.SetLastWriteTime(strOld, Now.AddDays(-7.1))
+      File.SetLastWriteTime(strNew, Now.AddDays(-6.9))
+      Try
+        Tick(objForm, "timerCleaner")
+        Assert.False(File.Exists(strOld))
+        Assert.True(File.Exists(strNew))
+      Finally
+        Directory.Delete(strFolder, True)
+      End Try
+    End Sub)
+  End Sub
+
+  ''' <summary>
+  ''' The restart itself starts the program again (Application.Restart), which cannot happen inside
+  ''' the test run; here the timer is on when the setting asks for it and a tick on a day the server
+  ''' has already restarted leaves it running.
+  ''' </summary>
+  <Fact>
+  Public Sub ScheduledRestartTimerFollowsTheSetting()
+    Dim strDat = SmartServerEmbeddedDB.Instance.DatasetFile
+    Dim strSaved = File.ReadAllText(strDat)
+    Try
+      Assert.True(SmartServerEmbeddedDB.Instance.UpdateRestartSetting(True, "12:00 AM"))
+      Assert.True(SmartServerEmbeddedDB.Instance.UpdateLastRestartDate())
+      WithServer(Sub(objForm)
+        Assert.True(Clock(objForm, "timerRestart").Enabled)
+        Tick(objForm, "timerRestart")
+        Assert.True(ServerStartTests.Listening(CInt(SmartServerEmbeddedDB.Instance.ServerPort)))
+      End Sub)
+    Finally
+      File.WriteAllText(strDat, strSaved)
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub WarmupAndReportPumpRunInTheBackground()
+    WithServer(Sub(objForm)
+      Dim strCsv = SmartServerStartupTelemetry.Instance.CsvPath
+      Dim intLines = File.ReadAllLines(strCsv).Length
+      Tick(objForm, "timerWarmupRefresh")
+      Tick(objForm, "timerReportPrep")
+      Assert.True(SmartReportPrepWorker.Instance.IsBusy)
+      Dim datUntil = Now.AddSeconds(60)
+      While (SmartReportPrepWorker.Instance.IsBusy OrElse Not SmartBackgroundLogin.Instance.IsMyWorkerWorkDone) AndAlso Now < datUntil
+        Application.DoEvents()
+        Threading.Thread.Sleep(50)
+      End While
+      Assert.False(SmartReportPrepWorker.Instance.IsBusy)
+      Assert.Contains(File.ReadAllLines(strCsv).Skip(intLines), Function(l) l.Contains(",Warmup.End,"))
     End Sub)
   End Sub
 

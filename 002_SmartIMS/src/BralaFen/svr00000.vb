@@ -967,7 +967,7 @@ Public Class svr00000
     ''' handler.
     ''' </summary>
     Private Sub nfiMain_DoubleClick(sender As Object, e As EventArgs) Handles nfiMain.DoubleClick
-        If Me.WindowState = FormWindowState.Minimized Then
+        If Me.WindowState = FormWindowState.Minimized OrElse Not Me.Visible Then ' Mono reads a hidden window as Normal
             Me.Show()
             Me.ShowInTaskbar = True
             Me.WindowState = FormWindowState.Normal
