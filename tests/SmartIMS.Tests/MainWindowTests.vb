@@ -79,7 +79,6 @@ Public Class MainWindowTests
                                        End Sub
       objGuard.Show()
       command()
-      RemoveHandler objGuard.FormClosing, Nothing
     End Using
     Return reasons
   End Function
