@@ -5,6 +5,11 @@ Imports DevExpress.XtraEditors
 Public Class svr50030DatabaseBackup
     Inherits smartScreenBase
 
+    Public Sub New()
+        InitializeComponent()
+        DatabaseTransferStyle.Build(Me, False, LabelControl3, grdMaster, LabelControl1, lblName, LabelControl2, txtBackupDirectory, lblProgress, pbarProgress, btnBackup, btnClose)
+    End Sub
+
 #Region "User Implementation Private Methods"
 
     Private Sub DoBackup()

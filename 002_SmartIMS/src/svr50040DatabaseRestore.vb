@@ -4,6 +4,11 @@ Imports Microsoft.SqlServer.Management.Smo
 
 Public Class svr50040DatabaseRestore
 
+    Public Sub New()
+        InitializeComponent()
+        DatabaseTransferStyle.Build(Me, True, LabelControl3, grdMaster, LabelControl1, lblName, LabelControl2, txtRestoreFrom, lblProgress, pbarProgress, btnBackup, btnClose)
+    End Sub
+
     Private Sub svr50040DatabaseRestore_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         DoLoadData()
     End Sub

@@ -200,6 +200,7 @@ Namespace XtraEditors
         Public Sub New()
             FProperties = CreateRepositoryItem()
             FProperties.SetOwner(Me)
+            DesignerBindings.WatchBindings(Me)
             SetStyle(ControlStyles.Selectable Or ControlStyles.ContainerControl, True)
             Size = New Size(100, 20)
         End Sub
@@ -1092,6 +1093,7 @@ Namespace XtraEditors
         Private FAutoSizeMode As LabelAutoSizeMode = LabelAutoSizeMode.Default
         Public Sub New()
             AutoSize = True
+            DesignerBindings.WatchBindings(Me)
             AddHandler Appearance.Changed, Sub() ApplyAppearance()
         End Sub
         Public ReadOnly Property Appearance As New AppearanceObject
@@ -1275,6 +1277,11 @@ Namespace XtraEditors
     ''' <summary>A panel with a DevExpress-style border setting.</summary>
     Public Class PanelControl
         Inherits Panel
+        Implements ISupportInitialize
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
         Private FBorderStyle As BorderStyles = BorderStyles.Default
         Public Sub New()
             MyBase.BorderStyle = Windows.Forms.BorderStyle.FixedSingle
@@ -1297,6 +1304,11 @@ Namespace XtraEditors
     ''' <summary>A captioned group box.</summary>
     Public Class GroupControl
         Inherits GroupBox
+        Implements ISupportInitialize
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
         Public Sub New()
             AddHandler Appearance.Changed, Sub() Appearance.ApplyTo(Me)
         End Sub
@@ -1311,6 +1323,11 @@ Namespace XtraEditors
     ''' <summary>A list box with DevExpress appearance settings.</summary>
     Public Class ListBoxControl
         Inherits ListBox
+        Implements ISupportInitialize
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
         Public Sub New()
             IntegralHeight = False
             AddHandler Appearance.Changed, Sub() Appearance.ApplyTo(Me)

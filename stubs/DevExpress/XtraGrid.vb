@@ -89,7 +89,7 @@ Namespace XtraGrid
                 Return FDataSource
             End Get
             Set(value As Object)
-                FDataSource = value : Rebind()
+                FDataSource = value : DesignerBindings.Watch(value) : Rebind()
             End Set
         End Property
         Public Property DataMember As String
