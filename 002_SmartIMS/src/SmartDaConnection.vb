@@ -109,7 +109,7 @@ Public Class SmartDaConnection
                 ' Connections are skipped. Text put into the Int32 columns must convert to a
                 ' number or the setter throws.
                 If xmlNode.Name.Equals("PoolingEnabled") Or xmlNode.Name.Equals("PoolingBehavior") Or xmlNode.Name.Equals("MaxPoolSize") Or xmlNode.Name.Equals("WaitIntervalSeconds") Or xmlNode.Name.Equals("PoolTimeoutSeconds") Then
-                    drMaster.Item(xmlNode.Name) = xmlNode.InnerText
+                    drMaster.Item(xmlNode.Name) = If(xmlNode.InnerText = "", CObj(DBNull.Value), xmlNode.InnerText)
                 End If
             Next
         Next

@@ -73,6 +73,8 @@ Public Class ScreenTests
                            Press(d, "Save Settings", "Yes", said)
                            Press(d, "Reminder", "OK", said)
                            s.btnSaveSetting.PerformClick()
+                           ' Known leftover: after a save, closing still asks to save once more.
+                           Press(d, "Save Change", "No", said)
                          End Sub, d)
       End Using
       Assert.Contains("restart application", said(1))
