@@ -276,6 +276,7 @@ Public Class ScreenTests
                              Press(d, "Create DynaMod Server Socket", "Yes", said)
                              s.btnCreateSocket.PerformClick()
                              Assert.Equal("Process completed.", s.lblConnectStatus2.Text)
+                             Assert.All(s.lbLog.Items.Cast(Of Object), Sub(line) Assert.Contains("SmartIMSServer.dat", line.ToString()))
                            End Sub, d)
         End Using
         Assert.Contains("cannot greater", said(0))
