@@ -200,6 +200,7 @@ Namespace XtraEditors
         Public Sub New()
             FProperties = CreateRepositoryItem()
             FProperties.SetOwner(Me)
+            DesignerBindings.WatchBindings(Me)
             SetStyle(ControlStyles.Selectable Or ControlStyles.ContainerControl, True)
             Size = New Size(100, 20)
         End Sub
@@ -1092,6 +1093,7 @@ Namespace XtraEditors
         Private FAutoSizeMode As LabelAutoSizeMode = LabelAutoSizeMode.Default
         Public Sub New()
             AutoSize = True
+            DesignerBindings.WatchBindings(Me)
             AddHandler Appearance.Changed, Sub() ApplyAppearance()
         End Sub
         Public ReadOnly Property Appearance As New AppearanceObject
