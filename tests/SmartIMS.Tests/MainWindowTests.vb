@@ -9,6 +9,7 @@ Public Class MainWindowTests
 
   Private Shared Sub WithServer(ByVal body As Action(Of svr00000))
     Ui.Run(Sub()
+      Dim strSaved = SmartServerEmbeddedDB.Instance.ServerPort
       Assert.True(SmartServerEmbeddedDB.Instance.UpdatePort(ServerStartTests.FreePort().ToString))
       Dim objForm As New svr00000
       objForm.Show()
@@ -17,6 +18,7 @@ Public Class MainWindowTests
         body(objForm)
       Finally
         ServerStartTests.StopServer(objForm)
+        SmartServerEmbeddedDB.Instance.UpdatePort(strSaved)
       End Try
     End Sub)
   End Sub

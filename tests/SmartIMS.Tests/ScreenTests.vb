@@ -88,7 +88,7 @@ Public Class ScreenTests
   Public Sub ConnectionSetupRefusesADuplicateNameAndABadPortRevertsAndAsksOnClose()
     KeepingSettings(Sub()
       Dim said As New List(Of String)
-      Dim before = File.ReadAllText(ConnFile)
+      Dim before = File.ReadAllText(ConnFile), strPort = SmartServerEmbeddedDB.Instance.ServerPort()
       Using d As New Dialogs, screen As New svr20010SetupConnection
         InDialog(screen, Sub(s)
                            s.gvMaster.AddNewRow()
@@ -109,7 +109,7 @@ Public Class ScreenTests
       Assert.Contains("65535", said(1))
       Assert.Equal(3, said.Count)
       Assert.Equal(before, File.ReadAllText(ConnFile))
-      Assert.Equal("8000", SmartServerEmbeddedDB.Instance.ServerPort())
+      Assert.Equal(strPort, SmartServerEmbeddedDB.Instance.ServerPort())
     End Sub)
   End Sub
 

@@ -37,6 +37,7 @@ Public Class ServerStartTests
   <Fact>
   Public Sub ServerListensOnTheSavedPortReadsEvaluationAndGoesToTheTray()
     Ui.Run(Sub()
+      Dim strSaved = SmartServerEmbeddedDB.Instance.ServerPort
       Dim intPort = FreePort()
       Assert.True(SmartServerEmbeddedDB.Instance.UpdatePort(intPort.ToString))
       Dim objForm As New svr00000
@@ -50,6 +51,7 @@ Public Class ServerStartTests
         Assert.Contains(objForm.MdiChildren, Function(f) TypeOf f Is svr50010CurrentConnectionStatus)
       Finally
         StopServer(objForm)
+        SmartServerEmbeddedDB.Instance.UpdatePort(strSaved)
       End Try
       Assert.False(Listening(intPort))
     End Sub)
@@ -58,6 +60,7 @@ Public Class ServerStartTests
   <Fact>
   Public Sub BadPortShowsThePortMessageAndDoesNotListen()
     Ui.Run(Sub()
+      Dim strSaved = SmartServerEmbeddedDB.Instance.ServerPort
       Assert.True(SmartServerEmbeddedDB.Instance.UpdatePort("70000"))
       Dim strMessage As String = Nothing
       Dim objForm As New svr00000
@@ -75,6 +78,7 @@ Public Class ServerStartTests
         Assert.False(objForm.serverChannel.Active)
       Finally
         StopServer(objForm)
+        SmartServerEmbeddedDB.Instance.UpdatePort(strSaved)
       End Try
     End Sub)
   End Sub
