@@ -233,10 +233,6 @@ Namespace XtraBars
                 RaiseEvent EditValueChanged(Me, EventArgs.Empty)
             End Set
         End Property
-        ''' <summary>The editor shown for a link (Nothing if the link is not shown).</summary>
-        Public Function GetEditor(link As BarItemLink) As BaseEdit
-            Return TryCast(TryCast(link?.Ui, ToolStripControlHost)?.Control, BaseEdit)
-        End Function
         Friend Overrides Function CreateUi(link As BarItemLink, large As Boolean) As ToolStripItem
             Dim editor = If(FEdit?.CreateEditor(), New TextEdit())
             editor.EditValue = FEditValue
@@ -284,12 +280,6 @@ Namespace XtraBars
         Public ReadOnly Property CanVisible As Boolean
             Get
                 Return FVisible AndAlso Item.IsShown
-            End Get
-        End Property
-        ''' <summary>The tool strip item that shows this link (for tests and styling).</summary>
-        Public ReadOnly Property ToolStripItem As ToolStripItem
-            Get
-                Return Ui
             End Get
         End Property
         Friend Sub Refresh()
@@ -604,12 +594,6 @@ Namespace XtraBars.Ribbon
         Public Property RibbonStyle As Integer
         Public Property Minimized As Boolean
         Public Property ToolTipController As ToolTipController
-        ''' <summary>The tab control that shows the pages (for tests and styling).</summary>
-        Public ReadOnly Property PageTabs As TabControl
-            Get
-                Return FTabs
-            End Get
-        End Property
         Public Property StatusBar As RibbonStatusBar
             Get
                 Return FStatusBar

@@ -413,11 +413,6 @@ Namespace XtraEditors
                 FText.SelectionLength = value
             End Set
         End Property
-        Public ReadOnly Property MaskBox As TextBox
-            Get
-                Return FText
-            End Get
-        End Property
         Public Overrides Property Text As String
             Get
                 Return FText.Text

@@ -819,7 +819,7 @@ Namespace XtraGrid.Views.Base
             PressColumnButton(ColumnOf(e.ColumnIndex), item.Buttons(0))
         End Sub
         ''' <summary>Presses a button of the focused cell's button editor, as a click on it does.</summary>
-        Public Sub PressColumnButton(column As GridColumn, button As EditorButton)
+        Private Sub PressColumnButton(column As GridColumn, button As EditorButton)
             Dim item = TryCast(column?.ColumnEdit, RepositoryItemButtonEdit)
             If item Is Nothing Then Return
             FocusedColumn = column

@@ -542,11 +542,6 @@ Namespace XtraLayout
             l.Visible = True
             Return l
         End Function
-        ''' <summary>The label that shows an item's caption (Nothing if it has none).</summary>
-        Public Function GetCaptionLabel(item As BaseLayoutItem) As Label
-            Dim l As Label = Nothing
-            Return If(FCaptions.TryGetValue(item, l), l, Nothing)
-        End Function
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             MyBase.OnPaint(e)
