@@ -107,7 +107,7 @@ Public Class SmartDaConnection
                 End If
                 ' Only these five children are copied; Definitions and any other element under
                 ' Connections are skipped. Text put into the Int32 columns must convert to a
-                ' number or the setter throws.
+                ' number or the setter throws; an empty element reads as no value.
                 If xmlNode.Name.Equals("PoolingEnabled") Or xmlNode.Name.Equals("PoolingBehavior") Or xmlNode.Name.Equals("MaxPoolSize") Or xmlNode.Name.Equals("WaitIntervalSeconds") Or xmlNode.Name.Equals("PoolTimeoutSeconds") Then
                     drMaster.Item(xmlNode.Name) = If(xmlNode.InnerText = "", CObj(DBNull.Value), xmlNode.InnerText)
                 End If

@@ -963,11 +963,11 @@ Public Class svr00000
     End Sub
 
     ''' <summary>
-    ''' A double-click restores a minimised window. Otherwise it goes through the tray menu item's
+    ''' A double-click restores a minimised or hidden window. Otherwise it goes through the tray menu item's
     ''' handler.
     ''' </summary>
     Private Sub nfiMain_DoubleClick(sender As Object, e As EventArgs) Handles nfiMain.DoubleClick
-        If Me.WindowState = FormWindowState.Minimized OrElse Not Me.Visible Then ' Mono reads a hidden window as Normal
+        If Me.WindowState = FormWindowState.Minimized OrElse Not Me.Visible Then
             Me.Show()
             Me.ShowInTaskbar = True
             Me.WindowState = FormWindowState.Normal
