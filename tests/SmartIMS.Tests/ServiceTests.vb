@@ -104,7 +104,7 @@ Public Class Client
     Events.Add("ChatLogout " & a)
   End Sub
   Public Sub OnSendMessage(a As String, b As String, c As Boolean) Implements IHTTPChatEvents.OnSendMessage
-    Events.Add("ChatMessage " & a & " " & b)
+    Events.Add("ChatMessage " & a & " " & b & " " & c)
   End Sub
 End Class
 
@@ -294,16 +294,21 @@ Public Class ServiceTests
   End Sub
 
   <Fact>
-  Public Sub ChatLoginListsTheUserAndRaisesTheEventsOfTheOthers()
+  Public Sub ChatLoginListsTheUserAndMessagesReachAllOrOneUser()
     Dim objAnn As New Client(FServer.Url)
     Dim objBob As New Client(FServer.Url)
     Assert.Equal("{" & objAnn.Message.ClientID.ToString & "}", objAnn.Chat.Login("ann"))
     objBob.Chat.Login("bob")
     Assert.Contains("already logged in", Assert.Throws(Of ServerException)(Function() objBob.Chat.Login("BOB")).Message)
     Assert.Equal({"ann", "bob"}, objAnn.Chat.GetLoggedUsers().Select(Function(u) u.UserID & u.SessionID).OrderBy(Function(s) s))
+    Dim objCat As New Client(FServer.Url)
+    objCat.Chat.Login("cat")
     objBob.Chat.SendMessage("hello", "ann")
+    objBob.Chat.SendMessage("all", "")
     objBob.Chat.Logout()
-    Assert.Equal("ChatLogin ann;ChatLogin bob;ChatLogout BOB", objAnn.Received())
+    Assert.Equal("ChatLogin ann;ChatLogin bob;ChatLogin cat;ChatMessage BOB hello True;ChatMessage BOB all False;ChatLogout BOB", objAnn.Received())
+    Assert.Equal("ChatLogin cat;ChatMessage BOB all False;ChatLogout BOB", objCat.Received())
+    objCat.Chat.Logout()
     objAnn.Chat.Logout()
     Assert.Empty(objAnn.Chat.GetLoggedUsers())
   End Sub

@@ -106,7 +106,14 @@ Public Class SmartIMSChatService
     End Sub
 
     Public Overridable Sub SendMessage(aMessageText As String, aDestination As String) Implements ISmartIMSChatService.SendMessage
-
+        If String.IsNullOrEmpty(aDestination) Then
+            'broadcast the message to every chat user
+            Me.ChatEvents.OnSendMessage(Me.UserID, aMessageText, False)
+        Else
+            'send the message to the destination user's session only
+            Dim aEventSink As IEventSink = GetEventSink(GetType(IHTTPChatEvents), New Guid(m_UsersList(aDestination.ToUpper).SessionID))
+            CType(aEventSink, IHTTPChatEvents).OnSendMessage(Me.UserID, aMessageText, True)
+        End If
     End Sub
 
     Public Overridable Function GetLoggedUsers() As TUserInfo() Implements ISmartIMSChatService.GetLoggedUsers
