@@ -56,7 +56,7 @@ Public Class svr50040DatabaseRestore
                 If smartDB.IsIntegratedSecurity Then
                     svrConnection = New ServerConnection(smartDB.InstanceName)
                 Else
-                    svrConnection = New ServerConnection(smartDB.InstanceName, smartDB.UserName, smartDB.UserName)
+                    svrConnection = New ServerConnection(smartDB.InstanceName, smartDB.UserName, smartDB.Password)
                 End If
 
                 Dim svrServer As Microsoft.SqlServer.Management.Smo.Server = New Microsoft.SqlServer.Management.Smo.Server(svrConnection)

@@ -2,7 +2,8 @@
 ' CreateObject("WScript.Shell") to put a shortcut to the server on the desktop. The class carries
 ' the ProgId "WScript.Shell"; Mono's CreateObject finds it in this assembly beside the exe (the
 ' SmartIMS project references it so it is copied there). CreateShortcut(path) gives a shortcut whose
-' Save writes a text shortcut file (desktop-entry form) at that path.
+' Save writes a text shortcut file (desktop-entry form) at that path; on Linux it starts an .exe
+' as the README does, with Mono and MONO_IOMAP=all.
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Text
@@ -37,7 +38,7 @@ Public Class Shortcut
         Dim fileName As String = ToLocalPath(FPath)
         Dim target As String = ToLocalPath(TargetPath)
         Dim command As String = """" & target & """"
-        If Path.DirectorySeparatorChar = "/"c AndAlso target.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then command = "mono " & command
+        If Path.DirectorySeparatorChar = "/"c AndAlso target.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then command = "env MONO_IOMAP=all mono " & command
         Dim text As New StringBuilder()
         text.AppendLine("[Desktop Entry]")
         text.AppendLine("Type=Application")
