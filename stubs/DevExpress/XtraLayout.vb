@@ -447,7 +447,10 @@ Namespace XtraLayout
         End Sub
         Protected Overrides Sub OnLayout(e As LayoutEventArgs)
             MyBase.OnLayout(e)
-            If FInit = 0 Then Arrange()
+            ' A control on its way out (its parent already cleared) is not taken back in by its item.
+            Dim affected = TryCast(e.AffectedComponent, Control)
+            Dim leaving = e.AffectedProperty = "Parent" AndAlso affected IsNot Nothing AndAlso affected.Parent Is Nothing
+            If FInit = 0 AndAlso Not leaving Then Arrange()
         End Sub
 
         Private ReadOnly Property CaptionHeight As Integer

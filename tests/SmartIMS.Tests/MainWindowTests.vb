@@ -262,6 +262,8 @@ Public Class MainWindowTests
         Link(objForm, "Details").PerformClick()
         Assert.Equal(0, objDialogs.Pending)
       End Using
+      ' A letter typed afterwards is offered to the window's mnemonics, and the search comes back.
+      GetType(Form).GetMethod("ProcessMnemonic", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(objForm, {"l"c})
     End Sub)
   End Sub
 
