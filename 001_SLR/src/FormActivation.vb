@@ -5,14 +5,14 @@
 Public Class FormActivation
   Inherits FormLicenseBase
 
-  Friend WithEvents buttonManualAct As New Button With {.Name = "buttonManualAct", .Text = "Activate from File", .Location = New Point(12, 172), .Width = 130}
+  Friend WithEvents buttonManualAct As New Button With {.Name = "buttonManualAct", .Text = "Activate File", .Location = New Point(12, 172), .Width = 130}
   Friend WithEvents btnOnlineActivation As New Button With {.Name = "btnOnlineActivation", .Text = "Online Activation", .Location = New Point(150, 172), .Width = 130}
   Friend WithEvents btnRequest As New Button With {.Name = "btnRequest", .Text = "Request License", .Location = New Point(288, 172), .Width = 130}
   Friend WithEvents btnActivateCover As New Button With {.Name = "btnActivateCover", .Text = "Activate Cover", .Location = New Point(12, 210), .Width = 130}
 
   Public Sub New(ByVal objAgent As SmartLicenseAgent, ByVal objManager As SmartLicenseManager)
     MyBase.New("Product Activation", objAgent, objManager)
-    ClientSize = New Size(440, 250)
+    ClientSize = New Size(440, 290)
     txtLicenseFile.SetBounds(12, 140, 330, 0, BoundsSpecified.Location Or BoundsSpecified.Width)
     btnBrowse.Location = New Point(350, 138)
     buttonClose.Location = New Point(344, 210)

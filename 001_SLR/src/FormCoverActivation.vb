@@ -15,7 +15,7 @@ Public Class FormCoverActivation
 
   Public Sub New(ByVal objAgent As SmartLicenseAgent, ByVal objManager As SmartLicenseManager)
     MyBase.New("Cover Activation", objAgent, objManager)
-    ClientSize = New Size(440, 284)
+    ClientSize = New Size(440, 350)
     txtLicenseFile.SetBounds(8, 8, 390, 0, BoundsSpecified.Location Or BoundsSpecified.Width)
     btnBrowse.SetBounds(160, 38, 100, 0, BoundsSpecified.Location Or BoundsSpecified.Width)
     buttonClose.Location = New Point(344, 250)

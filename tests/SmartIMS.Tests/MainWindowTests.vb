@@ -239,8 +239,12 @@ Public Class MainWindowTests
   Public Sub ActivateLinkReachesTheLicenceServer()
     WithServer(Sub(objForm)
       Dim texts As New List(Of String)
+      Dim buttons As New List(Of Button)
       Using objDialogs As New Dialogs
-        objDialogs.Answer(Function(f) TypeOf f Is SLR.FormActivation AndAlso f.Visible, Sub(f) Dialogs.Click(f, "btnOnlineActivation"))
+        objDialogs.Answer(Function(f) TypeOf f Is SLR.FormActivation AndAlso f.Visible, Sub(f)
+                                                                                       buttons.AddRange({"btnActivateCover", "buttonManualAct"}.Select(Function(n) CType(f.Controls.Find(n, True)(0), Button)))
+                                                                                       Dialogs.Click(f, "btnOnlineActivation")
+                                                                                     End Sub)
         objDialogs.CloseMessage(SLR.SmartLicenseAgent.ServerCaption)
         objDialogs.Answer(Function(f) TypeOf f Is SLR.FormActivation AndAlso f.Visible, Sub(f) Dialogs.Click(f, "buttonClose"))
         Reply(objDialogs, "License Activation", texts)
@@ -248,6 +252,11 @@ Public Class MainWindowTests
         Assert.Equal(0, objDialogs.Pending)
       End Using
       Assert.Contains("restart", texts(0))
+      ' The dialog as the server lays it out gives each button the room its caption needs.
+      Assert.All(buttons, Sub(b)
+                            Dim objRoom = Size.Add(TextRenderer.MeasureText(b.Text, b.Font), New Size(8, 8))
+                            Assert.True(objRoom.Width <= b.Width AndAlso objRoom.Height <= b.Height, b.Name & " " & b.Size.ToString)
+                          End Sub)
     End Sub)
   End Sub
 
