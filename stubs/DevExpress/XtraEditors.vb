@@ -525,7 +525,7 @@ Namespace XtraEditors
             For Each eb In VisibleButtons().Reverse()
                 Dim captured = eb
                 Dim b As New Button() With {.Text = GlyphText(eb), .Width = If(eb.Width > 0, eb.Width, 22), .Dock = If(eb.IsLeft, DockStyle.Left, DockStyle.Right),
-                    .Enabled = eb.Enabled, .TabStop = False, .FlatStyle = FlatStyle.Flat, .Tag = eb, .Image = eb.ImageOptions.Image}
+                    .Enabled = eb.Enabled, .TabStop = False, .FlatStyle = FlatStyle.Flat, .Tag = eb, .Image = eb.ImageOptions.Image, .BackColor = Color.White}
                 b.FlatAppearance.BorderSize = 1
                 AddHandler b.Click, Sub() PerformButtonClick(captured)
                 FButtonHost.Add(b)
@@ -941,6 +941,9 @@ Namespace XtraEditors
         Public Event CheckedChanged As EventHandler
         Public Event CheckStateChanged As EventHandler
         Public Sub New()
+            ' The box and its caption show the background of the container they sit on.
+            SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+            BackColor = Color.Transparent
             FCheck.Dock = DockStyle.Fill
             FCheck.AutoSize = False
             Controls.Add(FCheck)
