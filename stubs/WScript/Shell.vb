@@ -37,6 +37,7 @@ Public Class Shortcut
     Public Sub Save()
         Dim fileName As String = ToLocalPath(FPath)
         Dim target As String = ToLocalPath(TargetPath)
+        If target.Length > 0 Then target = Path.GetFullPath(target)
         Dim command As String = """" & target & """"
         If Path.DirectorySeparatorChar = "/"c AndAlso target.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then command = "env MONO_IOMAP=all mono " & command
         Dim text As New StringBuilder()

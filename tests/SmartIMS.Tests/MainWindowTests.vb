@@ -372,7 +372,8 @@ Public Class MainWindowTests
         Assert.Equal(0, objDialogs.Pending)
       End Using
       Try
-        Assert.True(File.Exists(strFile))
+        ' It starts the program as the README does, from any folder.
+        Assert.Contains("Exec=env MONO_IOMAP=all mono ""/", File.ReadAllText(strFile))
       Finally
         File.Delete(strFile)
       End Try
