@@ -585,7 +585,7 @@ Namespace XtraEditors
         ''' <summary>Shows a control in a drop-down under the editor.</summary>
         Protected Function ShowDropDown(content As Control) As ToolStripDropDown
             Dim host As New ToolStripControlHost(content) With {.AutoSize = False, .Size = content.Size, .Margin = Padding.Empty, .Padding = Padding.Empty}
-            Dim dd As New ToolStripDropDown() With {.AutoClose = True, .Padding = Padding.Empty}
+            Dim dd As New EditorDropDown() With {.AutoClose = True, .Padding = Padding.Empty}
             dd.Items.Add(host)
             AddHandler dd.Closed, Sub() BeginInvokeDispose(dd)
             dd.Show(Me, New Point(0, Height))
@@ -595,6 +595,17 @@ Namespace XtraEditors
         Private Sub BeginInvokeDispose(dd As ToolStripDropDown)
             If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf dd.Dispose)) Else dd.Dispose()
         End Sub
+        ''' <summary>
+        ''' Mono keeps a drop-down closed by Close as its keyboard capture and uses it on the next click
+        ''' or key; closed by Close, this one lets go of the capture as Escape does, so it can be disposed.
+        ''' </summary>
+        Private Class EditorDropDown
+            Inherits ToolStripDropDown
+            Protected Overrides Sub OnClosed(e As ToolStripDropDownClosedEventArgs)
+                If e.CloseReason = ToolStripDropDownCloseReason.CloseCalled Then ProcessDialogKey(Keys.Escape)
+                MyBase.OnClosed(e)
+            End Sub
+        End Class
     End Class
 
     ''' <summary>A button edit whose drop-down button lists Properties.Items.</summary>
