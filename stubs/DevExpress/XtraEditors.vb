@@ -639,6 +639,7 @@ Namespace XtraEditors
             End Set
         End Property
         Protected Overrides Sub OnEditValueChanged()
+            RefreshDisplay()
             MyBase.OnEditValueChanged()
             RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
             RaiseEvent SelectedValueChanged(Me, EventArgs.Empty)

@@ -373,6 +373,11 @@ Public Class MainWindowTests
     WithServer(Sub(objForm)
       objForm.ddlBonusSkin.EditValue = "Office 2019 Colorful"
       Assert.Equal("Office 2019 Colorful", objForm.DefaultLookAndFeel1.LookAndFeel.SkinName)
+      ' Down in the status bar's box picks the next skin, and the box shows it.
+      Dim objBox = objForm.RibbonStatusBar1.Strip.Items.OfType(Of ToolStripControlHost).Select(Function(h) h.Control).OfType(Of ComboBoxEdit).Single()
+      Raise(GetType(Control), objBox, "OnKeyDown", New KeyEventArgs(Keys.Down))
+      Assert.NotEqual("Office 2019 Colorful", objForm.DefaultLookAndFeel1.LookAndFeel.SkinName)
+      Assert.Equal(objForm.DefaultLookAndFeel1.LookAndFeel.SkinName, objBox.Text)
     End Sub)
   End Sub
 
