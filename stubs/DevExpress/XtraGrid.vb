@@ -242,6 +242,19 @@ Namespace XtraGrid
             Dim state = If(TypeOf formattedValue Is CheckState, DirectCast(formattedValue, CheckState), If(Convert.ToBoolean(formattedValue), CheckState.Checked, CheckState.Unchecked))
             Return i.ValueOf(state)
         End Function
+        ''' <summary>
+        ''' Mono toggles a check cell from its Value read as a Boolean (a value such as "True" reads as
+        ''' unticked) and keeps the toggle uncommitted, so the cell is handed the shown state first and
+        ''' the toggle is committed at once.
+        ''' </summary>
+        Protected Overrides Sub OnContentClick(e As DataGridViewCellEventArgs)
+            If Item IsNot Nothing AndAlso Not [ReadOnly] AndAlso Not EditingCellValueChanged Then
+                EditingCellFormattedValue = GetFormattedValue(GetValue(e.RowIndex), e.RowIndex, Nothing, Nothing, Nothing, DataGridViewDataErrorContexts.Formatting)
+                EditingCellValueChanged = True
+            End If
+            MyBase.OnContentClick(e)
+            If Item IsNot Nothing AndAlso IsInEditMode Then DataGridView.CommitEdit(DataGridViewDataErrorContexts.Commit)
+        End Sub
     End Class
 
     Public Class ViewCollection

@@ -70,6 +70,12 @@ Public Class ScreenTests
                            s.gvMaster.AddNewRow()
                            s.gvMaster.SetFocusedRowCellValue("Name", "Second")
                            s.gvMaster.SetFocusedRowCellValue("ConnectionString", "PostgreSQL.NET?Server=localhost;Database=ims")
+                           ' Clicks on the Default cells tick Second's and untick Main's.
+                           Dim g = s.grdMaster.InnerGrid
+                           For Each row In {1, 0}
+                             g.CurrentCell = g("colDefault", row)
+                             GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, row)})
+                           Next
                            Press(d, "Save Settings", "Yes", said)
                            Press(d, "Reminder", "OK", said)
                            s.btnSaveSetting.PerformClick()
@@ -80,6 +86,7 @@ Public Class ScreenTests
       Assert.Contains("restart application", said(1))
       Assert.Contains("<Name>Second</Name>", File.ReadAllText(ConnFile))
       Assert.Contains("PostgreSQL.NET?Server=localhost;Database=ims", File.ReadAllText(ConnFile))
+      Assert.Equal(1, Text.RegularExpressions.Regex.Matches(File.ReadAllText(ConnFile), "<Default>True</Default>").Count)
       Assert.Equal("8123", SmartServerEmbeddedDB.Instance.ServerPort())
     End Sub)
   End Sub
