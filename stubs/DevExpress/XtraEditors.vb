@@ -554,7 +554,6 @@ Namespace XtraEditors
         End Function
         ''' <summary>Presses a button of this editor as the user would.</summary>
         Public Sub PerformButtonClick(button As EditorButton)
-            If Properties.ReadOnly AndAlso button.Kind <> ButtonPredefines.Glyph Then Return
             Dim e As New ButtonPressedEventArgs(button)
             RaiseEvent ButtonPressed(Me, e)
             Properties.RaiseButtonPressed(Me, e)
@@ -862,6 +861,7 @@ Namespace XtraEditors
             RefreshDisplay()
         End Sub
         Protected Overrides Sub OnButtonPressedDefault(button As EditorButton)
+            If Properties.ReadOnly Then Return
             If button Is UpButton Then Spin(1) Else If button Is DownButton Then Spin(-1)
         End Sub
         Private Sub Spin(direction As Integer)

@@ -284,6 +284,9 @@ Public Class ScreenTests
                              s.btnCreateSocket.PerformClick()
                              Assert.Equal("Process completed.", s.lblConnectStatus2.Text)
                              Assert.All(s.lbLog.Items.Cast(Of Object), Sub(line) Assert.Contains("SmartIMSServer.dat", line.ToString()))
+                             ' The read-only path box's button opens the folder picker.
+                             d.Answer(Function(f) f.Text = "Browse For Folder" AndAlso f.Visible, Sub(f) f.Close())
+                             s.txtDataFilePath.PerformButtonClick(s.txtDataFilePath.Properties.Buttons(0))
                            End Sub, d)
         End Using
         Assert.Contains("cannot greater", said(0))
