@@ -955,6 +955,8 @@ Namespace XtraEditors
         Public Sub New()
             FCheck.Dock = DockStyle.Fill
             FCheck.AutoSize = False
+            ' Mono draws no caption in a box lower than its font: the box keeps the font's height and the editor clips it.
+            AddHandler FCheck.FontChanged, Sub() FCheck.MinimumSize = New Size(0, FCheck.Font.Height)
             Controls.Add(FCheck)
             AddHandler FCheck.CheckStateChanged, AddressOf OnInnerChanged
             AddHandler FCheck.Click, Sub(s, e) OnClick(e)
