@@ -1166,6 +1166,7 @@ Namespace XtraEditors
                 Dim s = TextRenderer.MeasureText(DisplayText, Font, New Size(Width, Integer.MaxValue), TextFormatFlags.WordBreak)
                 Return New Size(Width, s.Height + Padding.Vertical)
             End If
+            If MaximumSize.Width > 0 Then Return TextRenderer.MeasureText(DisplayText, Font, New Size(MaximumSize.Width - Padding.Horizontal, Integer.MaxValue), TextFormatFlags.WordBreak) + New Size(Padding.Horizontal, Padding.Vertical)
             If AllowHtmlString Then Return TextRenderer.MeasureText(DisplayText, Font) + New Size(Padding.Horizontal, Padding.Vertical)
             Return MyBase.GetPreferredSize(proposedSize)
         End Function
