@@ -287,6 +287,8 @@ Namespace XtraBars
             Dim large = Owner IsNot Nothing AndAlso Owner.Large AndAlso (Item.RibbonStyle And RibbonItemStyles.Large) <> 0
             Item.RefreshUi(Ui, large)
             Ui.Visible = CanVisible
+            ' Mono lays the strip out as the item shows, before its group widens for it: a second layout places it.
+            Ui.Owner?.PerformLayout()
             If CaptionUi IsNot Nothing Then
                 CaptionUi.Text = Item.Caption
                 CaptionUi.Visible = CanVisible

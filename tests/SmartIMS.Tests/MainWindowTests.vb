@@ -282,8 +282,18 @@ Public Class MainWindowTests
   Public Sub DeactivateShowsWithShiftF1AndRefusesAWrongPassword()
     WithServer(Sub(objForm)
       objForm.PropertiesToolStripMenuItem.PerformClick()
-      Press(objForm, Keys.Shift Or Keys.F1)
+      Raise(GetType(Control), objForm, "OnKeyDown", New KeyEventArgs(Keys.Shift Or Keys.F1))
       Assert.Equal(DevExpress.XtraBars.BarItemVisibility.Always, objForm.biDeactivateLicense.Visibility)
+      ' The ribbon shows the item at once: its button lies within its group's strip.
+      Dim items As New List(Of ToolStripItem)
+      Dim walk As Action(Of Control) = Nothing
+      walk = Sub(c)
+               If TypeOf c Is ToolStrip Then items.AddRange(CType(c, ToolStrip).Items.Cast(Of ToolStripItem))
+               For Each objChild As Control In c.Controls : walk(objChild) : Next
+             End Sub
+      walk(objForm.RibbonControl1)
+      Dim objItem = items.Single(Function(i) i.Text = objForm.biDeactivateLicense.Caption)
+      Assert.True(objItem.Owner.ClientRectangle.Contains(objItem.Bounds))
       Dim texts As New List(Of String)
       Using objDialogs As New Dialogs
         objDialogs.Answer(Function(f) f.Text = "License De-Activation" AndAlso f.Visible, Sub(f)
