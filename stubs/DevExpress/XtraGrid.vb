@@ -727,7 +727,7 @@ Namespace XtraGrid.Views.Base
             Return gc
         End Function
 
-        ''' <summary>Listens to the list so a newly added row gets InitNewRow.</summary>
+        ''' <summary>Listens to the list so the navigator counts its rows and a newly added row gets InitNewRow.</summary>
         Private Sub WatchList()
             Dim bl = TryCast(List(), IBindingList)
             If bl Is FWatchedList Then Return
@@ -736,6 +736,7 @@ Namespace XtraGrid.Views.Base
             If bl IsNot Nothing Then AddHandler bl.ListChanged, AddressOf OnListChanged
         End Sub
         Private Sub OnListChanged(sender As Object, e As ListChangedEventArgs)
+            GridControl?.EmbeddedNavigator.UpdateText(GridControl, EventArgs.Empty)
             If e.ListChangedType <> ListChangedType.ItemAdded Then Return
             Dim list = DirectCast(sender, IList)
             If e.NewIndex < 0 OrElse e.NewIndex >= list.Count Then Return

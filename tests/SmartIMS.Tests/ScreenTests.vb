@@ -198,10 +198,12 @@ Public Class ScreenTests
     Ui.Run(Sub()
       Dim said As New List(Of String)
       Dim target = Path.Combine(Path.GetTempPath(), "scr8-backup.bak")
+      Dim shown As List(Of String) = Nothing
       Using d As New Dialogs, backup As New svr50030DatabaseBackup
         InDialog(backup, Sub(s)
                            Assert.Equal("Main", s.lblName.Text)
                            Assert.NotNull(s.Controls("databaseTransferContent"))
+                           shown = Texts(s)
                            Press(d, "Backup Database", "OK", said)
                            s.btnBackup.PerformClick()
                            s.txtBackupDirectory.Text = target
@@ -223,6 +225,7 @@ Public Class ScreenTests
                           End Sub, d)
       End Using
       Assert.Equal(6, said.Count)
+      Assert.Contains("Record 1 of 1", shown)
       Assert.False(File.Exists(target))
     End Sub)
   End Sub
