@@ -554,7 +554,6 @@ Namespace XtraEditors
         End Function
         ''' <summary>Presses a button of this editor as the user would.</summary>
         Public Sub PerformButtonClick(button As EditorButton)
-            If Properties.ReadOnly AndAlso button.Kind <> ButtonPredefines.Glyph Then Return
             Dim e As New ButtonPressedEventArgs(button)
             RaiseEvent ButtonPressed(Me, e)
             Properties.RaiseButtonPressed(Me, e)
@@ -585,7 +584,7 @@ Namespace XtraEditors
         ''' <summary>Shows a control in a drop-down under the editor.</summary>
         Protected Function ShowDropDown(content As Control) As ToolStripDropDown
             Dim host As New ToolStripControlHost(content) With {.AutoSize = False, .Size = content.Size, .Margin = Padding.Empty, .Padding = Padding.Empty}
-            Dim dd As New ToolStripDropDown() With {.AutoClose = True, .Padding = Padding.Empty}
+            Dim dd As New EditorDropDown() With {.AutoClose = True, .Padding = Padding.Empty}
             dd.Items.Add(host)
             AddHandler dd.Closed, Sub() BeginInvokeDispose(dd)
             dd.Show(Me, New Point(0, Height))
@@ -595,6 +594,17 @@ Namespace XtraEditors
         Private Sub BeginInvokeDispose(dd As ToolStripDropDown)
             If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf dd.Dispose)) Else dd.Dispose()
         End Sub
+        ''' <summary>
+        ''' Mono keeps a drop-down closed by Close as its keyboard capture and uses it on the next click
+        ''' or key; closed by Close, this one lets go of the capture as Escape does, so it can be disposed.
+        ''' </summary>
+        Private Class EditorDropDown
+            Inherits ToolStripDropDown
+            Protected Overrides Sub OnClosed(e As ToolStripDropDownClosedEventArgs)
+                If e.CloseReason = ToolStripDropDownCloseReason.CloseCalled Then ProcessDialogKey(Keys.Escape)
+                MyBase.OnClosed(e)
+            End Sub
+        End Class
     End Class
 
     ''' <summary>A button edit whose drop-down button lists Properties.Items.</summary>
@@ -628,6 +638,7 @@ Namespace XtraEditors
             End Set
         End Property
         Protected Overrides Sub OnEditValueChanged()
+            RefreshDisplay()
             MyBase.OnEditValueChanged()
             RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
             RaiseEvent SelectedValueChanged(Me, EventArgs.Empty)
@@ -850,6 +861,7 @@ Namespace XtraEditors
             RefreshDisplay()
         End Sub
         Protected Overrides Sub OnButtonPressedDefault(button As EditorButton)
+            If Properties.ReadOnly Then Return
             If button Is UpButton Then Spin(1) Else If button Is DownButton Then Spin(-1)
         End Sub
         Private Sub Spin(direction As Integer)
@@ -946,6 +958,8 @@ Namespace XtraEditors
             BackColor = Color.Transparent
             FCheck.Dock = DockStyle.Fill
             FCheck.AutoSize = False
+            ' Mono draws no caption in a box lower than its font: the box keeps the font's height and the editor clips it.
+            AddHandler FCheck.FontChanged, Sub() FCheck.MinimumSize = New Size(0, FCheck.Font.Height)
             Controls.Add(FCheck)
             AddHandler FCheck.CheckStateChanged, AddressOf OnInnerChanged
             AddHandler FCheck.Click, Sub(s, e) OnClick(e)
@@ -1155,6 +1169,7 @@ Namespace XtraEditors
                 Dim s = TextRenderer.MeasureText(DisplayText, Font, New Size(Width, Integer.MaxValue), TextFormatFlags.WordBreak)
                 Return New Size(Width, s.Height + Padding.Vertical)
             End If
+            If MaximumSize.Width > 0 Then Return TextRenderer.MeasureText(DisplayText, Font, New Size(MaximumSize.Width - Padding.Horizontal, Integer.MaxValue), TextFormatFlags.WordBreak) + New Size(Padding.Horizontal, Padding.Vertical)
             If AllowHtmlString Then Return TextRenderer.MeasureText(DisplayText, Font) + New Size(Padding.Horizontal, Padding.Vertical)
             Return MyBase.GetPreferredSize(proposedSize)
         End Function

@@ -242,6 +242,19 @@ Namespace XtraGrid
             Dim state = If(TypeOf formattedValue Is CheckState, DirectCast(formattedValue, CheckState), If(Convert.ToBoolean(formattedValue), CheckState.Checked, CheckState.Unchecked))
             Return i.ValueOf(state)
         End Function
+        ''' <summary>
+        ''' Mono toggles a check cell from its Value read as a Boolean (a value such as "True" reads as
+        ''' unticked) and keeps the toggle uncommitted, so the cell is handed the shown state first and
+        ''' the toggle is committed at once.
+        ''' </summary>
+        Protected Overrides Sub OnContentClick(e As DataGridViewCellEventArgs)
+            If Item IsNot Nothing AndAlso Not [ReadOnly] AndAlso Not EditingCellValueChanged Then
+                EditingCellFormattedValue = GetFormattedValue(GetValue(e.RowIndex), e.RowIndex, Nothing, Nothing, Nothing, DataGridViewDataErrorContexts.Formatting)
+                EditingCellValueChanged = True
+            End If
+            MyBase.OnContentClick(e)
+            If Item IsNot Nothing AndAlso IsInEditMode Then DataGridView.CommitEdit(DataGridViewDataErrorContexts.Commit)
+        End Sub
     End Class
 
     Public Class ViewCollection
@@ -714,7 +727,7 @@ Namespace XtraGrid.Views.Base
             Return gc
         End Function
 
-        ''' <summary>Listens to the list so a newly added row gets InitNewRow.</summary>
+        ''' <summary>Listens to the list so the navigator counts its rows and a newly added row gets InitNewRow.</summary>
         Private Sub WatchList()
             Dim bl = TryCast(List(), IBindingList)
             If bl Is FWatchedList Then Return
@@ -723,6 +736,7 @@ Namespace XtraGrid.Views.Base
             If bl IsNot Nothing Then AddHandler bl.ListChanged, AddressOf OnListChanged
         End Sub
         Private Sub OnListChanged(sender As Object, e As ListChangedEventArgs)
+            GridControl?.EmbeddedNavigator.UpdateText(GridControl, EventArgs.Empty)
             If e.ListChangedType <> ListChangedType.ItemAdded Then Return
             Dim list = DirectCast(sender, IList)
             If e.NewIndex < 0 OrElse e.NewIndex >= list.Count Then Return

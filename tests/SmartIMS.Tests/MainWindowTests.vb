@@ -293,8 +293,18 @@ Public Class MainWindowTests
   Public Sub DeactivateShowsWithShiftF1AndRefusesAWrongPassword()
     WithServer(Sub(objForm)
       objForm.PropertiesToolStripMenuItem.PerformClick()
-      Press(objForm, Keys.Shift Or Keys.F1)
+      Raise(GetType(Control), objForm, "OnKeyDown", New KeyEventArgs(Keys.Shift Or Keys.F1))
       Assert.Equal(DevExpress.XtraBars.BarItemVisibility.Always, objForm.biDeactivateLicense.Visibility)
+      ' The ribbon shows the item at once: its button lies within its group's strip.
+      Dim items As New List(Of ToolStripItem)
+      Dim walk As Action(Of Control) = Nothing
+      walk = Sub(c)
+               If TypeOf c Is ToolStrip Then items.AddRange(CType(c, ToolStrip).Items.Cast(Of ToolStripItem))
+               For Each objChild As Control In c.Controls : walk(objChild) : Next
+             End Sub
+      walk(objForm.RibbonControl1)
+      Dim objItem = items.Single(Function(i) i.Text = objForm.biDeactivateLicense.Caption)
+      Assert.True(objItem.Owner.ClientRectangle.Contains(objItem.Bounds))
       Dim texts As New List(Of String)
       Using objDialogs As New Dialogs
         objDialogs.Answer(Function(f) f.Text = "License De-Activation" AndAlso f.Visible, Sub(f)
@@ -385,6 +395,11 @@ Public Class MainWindowTests
     WithServer(Sub(objForm)
       objForm.ddlBonusSkin.EditValue = "Office 2019 Colorful"
       Assert.Equal("Office 2019 Colorful", objForm.DefaultLookAndFeel1.LookAndFeel.SkinName)
+      ' Down in the status bar's box picks the next skin, and the box shows it.
+      Dim objBox = objForm.RibbonStatusBar1.Strip.Items.OfType(Of ToolStripControlHost).Select(Function(h) h.Control).OfType(Of ComboBoxEdit).Single()
+      Raise(GetType(Control), objBox, "OnKeyDown", New KeyEventArgs(Keys.Down))
+      Assert.NotEqual("Office 2019 Colorful", objForm.DefaultLookAndFeel1.LookAndFeel.SkinName)
+      Assert.Equal(objForm.DefaultLookAndFeel1.LookAndFeel.SkinName, objBox.Text)
     End Sub)
   End Sub
 

@@ -70,6 +70,12 @@ Public Class ScreenTests
                            s.gvMaster.AddNewRow()
                            s.gvMaster.SetFocusedRowCellValue("Name", "Second")
                            s.gvMaster.SetFocusedRowCellValue("ConnectionString", "PostgreSQL.NET?Server=localhost;Database=ims")
+                           ' Clicks on the Default cells tick Second's and untick Main's.
+                           Dim g = s.grdMaster.InnerGrid
+                           For Each row In {1, 0}
+                             g.CurrentCell = g("colDefault", row)
+                             GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, {New DataGridViewCellEventArgs(g.CurrentCell.ColumnIndex, row)})
+                           Next
                            Press(d, "Save Settings", "Yes", said)
                            Press(d, "Reminder", "OK", said)
                            s.btnSaveSetting.PerformClick()
@@ -80,6 +86,7 @@ Public Class ScreenTests
       Assert.Contains("restart application", said(1))
       Assert.Contains("<Name>Second</Name>", File.ReadAllText(ConnFile))
       Assert.Contains("PostgreSQL.NET?Server=localhost;Database=ims", File.ReadAllText(ConnFile))
+      Assert.Equal(1, Text.RegularExpressions.Regex.Matches(File.ReadAllText(ConnFile), "<Default>True</Default>").Count)
       Assert.Equal("8123", SmartServerEmbeddedDB.Instance.ServerPort())
     End Sub)
   End Sub
@@ -191,10 +198,12 @@ Public Class ScreenTests
     Ui.Run(Sub()
       Dim said As New List(Of String)
       Dim target = Path.Combine(Path.GetTempPath(), "scr8-backup.bak")
+      Dim shown As List(Of String) = Nothing
       Using d As New Dialogs, backup As New svr50030DatabaseBackup
         InDialog(backup, Sub(s)
                            Assert.Equal("Main", s.lblName.Text)
                            Assert.NotNull(s.Controls("databaseTransferContent"))
+                           shown = Texts(s)
                            Press(d, "Backup Database", "OK", said)
                            s.btnBackup.PerformClick()
                            s.txtBackupDirectory.Text = target
@@ -216,6 +225,7 @@ Public Class ScreenTests
                           End Sub, d)
       End Using
       Assert.Equal(6, said.Count)
+      Assert.Contains("Record 1 of 1", shown)
       Assert.False(File.Exists(target))
     End Sub)
   End Sub
@@ -277,6 +287,9 @@ Public Class ScreenTests
                              s.btnCreateSocket.PerformClick()
                              Assert.Equal("Process completed.", s.lblConnectStatus2.Text)
                              Assert.All(s.lbLog.Items.Cast(Of Object), Sub(line) Assert.Contains("SmartIMSServer.dat", line.ToString()))
+                             ' The read-only path box's button opens the folder picker.
+                             d.Answer(Function(f) f.Text = "Browse For Folder" AndAlso f.Visible, Sub(f) f.Close())
+                             s.txtDataFilePath.PerformButtonClick(s.txtDataFilePath.Properties.Buttons(0))
                            End Sub, d)
         End Using
         Assert.Contains("cannot greater", said(0))
