@@ -146,9 +146,6 @@ Namespace XtraEditors
         Public Property ShowMdiChildCaptionInParentTitle As Boolean = True
         Public Property AllowFormSkin As Boolean = True
         Public Property FormBorderEffect As Integer
-        Protected Overrides Sub OnMdiChildActivate(e As EventArgs)
-            MyBase.OnMdiChildActivate(e)
-        End Sub
         ''' <summary>Load is raised once: Mono calls OnLoad again when a form hidden during its Load is shown.</summary>
         Private FLoaded As Boolean
         Private FFirstShow As Boolean
@@ -1281,9 +1278,6 @@ Namespace XtraEditors
                 Case ImageLocation.BottomCenter : TextImageRelation = TextImageRelation.TextAboveImage : ImageAlign = ContentAlignment.BottomCenter
                 Case Else : TextImageRelation = TextImageRelation.ImageBeforeText : ImageAlign = ContentAlignment.MiddleLeft
             End Select
-        End Sub
-        Protected Overrides Sub OnGotFocus(e As EventArgs)
-            MyBase.OnGotFocus(e)
         End Sub
     End Class
 
