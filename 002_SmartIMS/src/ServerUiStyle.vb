@@ -107,6 +107,9 @@ Friend NotInheritable Class ServerUiStyle
                 Else
                     ' Colours taken from either palette follow the current one; others are kept.
                     Dim back = Translate(control.BackColor, True)
+                    ' A read-only box's system grey turns to the window colour in a dark palette, and back.
+                    Dim box = TryCast(control, TextBoxBase)
+                    If box IsNot Nothing AndAlso box.ReadOnly AndAlso (back.ToArgb() = SystemColors.Control.ToArgb() OrElse back.ToArgb() = LightPalette(0).ToArgb()) Then back = If(IsDark, WindowColor, SystemColors.Control)
                     If back <> control.BackColor Then control.BackColor = back
                     Dim fore = Translate(control.ForeColor, False)
                     If fore <> control.ForeColor Then control.ForeColor = fore
