@@ -108,6 +108,8 @@ Friend NotInheritable Class ActivationDialogStyle
             styledForms.Remove(form)
             Throw
         End Try
+        ' The record goes when the form is disposed, so closed dialogs can be collected.
+        AddHandler form.Disposed, Sub(sender, args) styledForms.Remove(form)
     End Sub
 
     ''' <summary>
