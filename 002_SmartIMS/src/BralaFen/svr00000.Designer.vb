@@ -8,6 +8,9 @@ Partial Class svr00000
     Protected Overrides Sub Dispose(isDisposing As Boolean)
         If isDisposing Then
             nfiMain.Dispose()
+            If components IsNot Nothing Then
+                components.Dispose()
+            End If
         End If
         MyBase.Dispose(isDisposing)
     End Sub
