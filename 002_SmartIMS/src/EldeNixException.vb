@@ -20,7 +20,7 @@ Public Class EldeNixException
     End Sub
 
     Protected Sub New(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
-        MyBase.New()
+        MyBase.New(info, context)
     End Sub
 
     ''' <summary>
