@@ -26,9 +26,9 @@ Public Class EldeNixStringCollection
         End Get
         Set(ByVal Value As String)
             Clear()
-            ' A null separator splits on every whitespace character, so a message containing
-            ' spaces comes back as several items.
-            AddRange(Value.Split(CType(Nothing, Char())))
+            ' Split on line feeds only, matching the getter, so an item containing
+            ' spaces comes back as one item.
+            AddRange(Value.Split(ControlChars.Lf))
         End Set
     End Property
 
