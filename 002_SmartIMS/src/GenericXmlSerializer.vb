@@ -67,7 +67,7 @@ Public Class GenericXmlSerializer
             Dim memoryStream As New MemoryStream
 
             Dim blahSerializer As XmlSerializer = New XmlSerializer(GetType(T))
-            Dim xmlTextWriter As XmlTextWriter = New XmlTextWriter(memoryStream, System.Text.Encoding.UTF8)
+            Dim xmlTextWriter As XmlTextWriter = New XmlTextWriter(memoryStream, New UTF8Encoding(False))
             blahSerializer.Serialize(xmlTextWriter, obj)
 
             ' BaseStream is the same MemoryStream the writer was created on.
