@@ -32,6 +32,7 @@ Public Class SmartBackgroundLogin
         ' A call while a run is still in progress does nothing. A new worker is created only
         ' after WorkerCompleted has reset the flag.
         If Me.FIsMyWorkerWorkDone Then
+            Me.FIsMyWorkerWorkDone = False
             MyWorker = New BackgroundWorker()
 
             MyWorker.WorkerReportsProgress = True
@@ -46,7 +47,7 @@ Public Class SmartBackgroundLogin
     End Sub
 
     Private Sub WorkerDoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
-        ' Cleared on the worker thread. WorkerCompleted sets it back even when this method
+        ' Already cleared by DoTryLogin before the run starts. WorkerCompleted sets it back even when this method
         ' throws.
         Me.FIsMyWorkerWorkDone = False
         Try
