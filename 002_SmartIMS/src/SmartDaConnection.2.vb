@@ -144,7 +144,7 @@ Public Class SmartDaConnection
         Dim xmlTextWriter As XmlTextWriter = Nothing
 
         Try
-            xmlTextWriter = New XmlTextWriter(stFilepath, System.Text.Encoding.UTF8)
+            xmlTextWriter = New XmlTextWriter(stFilepath & ".tmp", System.Text.Encoding.UTF8)
             xmlTextWriter.Formatting = Formatting.Indented
             xmlTextWriter.Indentation = 4
 
@@ -162,6 +162,7 @@ Public Class SmartDaConnection
             ' tag name at any depth.
             xmlTextWriter.WriteStartElement("Definitions")
             For Each dr As DataRow In dsData.Tables("ConnectionDetail").Rows()
+                If dr.RowState = DataRowState.Deleted Then Continue For
                 xmlTextWriter.WriteStartElement("Definition")
                 xmlTextWriter.WriteElementString("Name", dr("Name").ToString)
                 xmlTextWriter.WriteElementString("ConnectionString", dr("ConnectionString").ToString)
@@ -176,9 +177,10 @@ Public Class SmartDaConnection
 
             xmlTextWriter.Flush()
         Finally
-            xmlTextWriter.Close()
+            If xmlTextWriter IsNot Nothing Then xmlTextWriter.Close()
             xmlTextWriter = Nothing
         End Try
+        My.Computer.FileSystem.MoveFile(stFilepath & ".tmp", stFilepath, True)
 
         ' This second pass runs only after the writer is closed, so it reads the complete file.
         Try
