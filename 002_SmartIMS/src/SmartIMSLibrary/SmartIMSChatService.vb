@@ -63,9 +63,6 @@ Public Class SmartIMSChatService
     Public Overridable Function Login(aUserID As String) As String Implements ISmartIMSChatService.Login
         'check if user already logged in
         Dim aUserIDIndex As String = aUserID.ToUpper
-        If m_UsersList.ContainsKey(aUserIDIndex) Then
-            Throw New Exception($"User {aUserID} already logged in!")
-        End If
 
         'store user UserID/Session in session variables
         Dim aUserInfo As New TUserInfo
@@ -73,7 +70,10 @@ Public Class SmartIMSChatService
         aUserInfo.SessionID = Me.SessionID.ToString
         Dim aSessionStr As String = "{" & aUserInfo.SessionID & "}"
 
-        SyncLock Me
+        SyncLock m_UsersList
+            If m_UsersList.ContainsKey(aUserIDIndex) Then
+                Throw New Exception($"User {aUserID} already logged in!")
+            End If
             m_UsersList.Add(aUserIDIndex, aUserInfo)
             Me.UserID = aUserIDIndex
         End SyncLock
@@ -93,7 +93,7 @@ Public Class SmartIMSChatService
         'brodcast the user is logging out
         Me.ChatEvents.OnLogout(Me.UserID)
 
-        SyncLock Me
+        SyncLock m_UsersList
             m_UsersList.Remove(Me.UserID)
         End SyncLock
 
@@ -117,13 +117,15 @@ Public Class SmartIMSChatService
     End Sub
 
     Public Overridable Function GetLoggedUsers() As TUserInfo() Implements ISmartIMSChatService.GetLoggedUsers
-        Dim aUserInfo(m_UsersList.Values.Count - 1) As TUserInfo
-        Dim aIndex As Integer = 0
-        For Each aEntry As TUserInfo In m_UsersList.Values
-            aUserInfo(aIndex) = PublicUserInfo(aEntry)
-            aIndex += 1
-        Next
-        Return aUserInfo
+        SyncLock m_UsersList
+            Dim aUserInfo(m_UsersList.Values.Count - 1) As TUserInfo
+            Dim aIndex As Integer = 0
+            For Each aEntry As TUserInfo In m_UsersList.Values
+                aUserInfo(aIndex) = PublicUserInfo(aEntry)
+                aIndex += 1
+            Next
+            Return aUserInfo
+        End SyncLock
     End Function
 
     Private Shared Function PublicUserInfo(aSource As TUserInfo) As TUserInfo
