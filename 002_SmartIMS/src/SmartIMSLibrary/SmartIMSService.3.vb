@@ -38,7 +38,7 @@ Namespace SmartIMSLibrary
         ' after the call to InitializeComponent
         Private components As IContainer
 
-        Private FDatabaseBackupProgress As Integer
+        Private Shared FDatabaseBackupProgress As Integer
 
 #End Region
 
@@ -831,103 +831,107 @@ Namespace SmartIMSLibrary
 #Region "Functions for triggerring SmartIMSApprovalEvents"
 
         Public Overridable Sub SendRequestForApproval(ByVal strTransactionID As String) Implements ISmartIMSService.SendRequestForApproval
-            Dim Approverreader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindApproverRecordByTransactionID", New String() {"AcCusApprovalID"}, New String() {strTransactionID}).ExecuteReader()
+            Using Approverreader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindApproverRecordByTransactionID", New String() {"AcCusApprovalID"}, New String() {strTransactionID}).ExecuteReader()
 
-            With Approverreader
-                While .Read()
-                    Dim uid As String = Approverreader.GetValue(0).ToString()
-                    Dim allSessions As New List(Of Guid)
+                With Approverreader
+                    While .Read()
+                        Dim uid As String = Approverreader.GetValue(0).ToString()
+                        Dim allSessions As New List(Of Guid)
 
-                    allSessions = SessionManager.GetAllSessions
+                        allSessions = SessionManager.GetAllSessions
 
-                    For i As Integer = 0 To allSessions.Count - 1
+                        For i As Integer = 0 To allSessions.Count - 1
 
-                        If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
+                            If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
 
-                            Dim SmartApprovalEventsImpl As ISmartIMSApprovalEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalEvents), allSessions(i)), ISmartIMSApprovalEvents)
+                                Dim SmartApprovalEventsImpl As ISmartIMSApprovalEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalEvents), allSessions(i)), ISmartIMSApprovalEvents)
 
-                            SmartApprovalEventsImpl.OnRequestApproval(strTransactionID, uid)
-                        End If
-                    Next
-                End While
-                .Close()
-            End With
+                                SmartApprovalEventsImpl.OnRequestApproval(strTransactionID, uid)
+                            End If
+                        Next
+                    End While
+                    .Close()
+                End With
+            End Using
         End Sub
 
         Public Overridable Sub SendRequestForApprovalForSupplierCreditLimit(ByVal strTransactionID As String) Implements ISmartIMSService.SendRequestForApprovalForSupplierCreditLimit
-            Dim reader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindApproverRecordByTransactionID_SupCreditLimit", New String() {"AcSupApprovalID"}, New String() {strTransactionID}).ExecuteReader()
+            Using reader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindApproverRecordByTransactionID_SupCreditLimit", New String() {"AcSupApprovalID"}, New String() {strTransactionID}).ExecuteReader()
 
-            With reader
+                With reader
 
-                While .Read()
-                    Dim uid As String = reader.GetValue(0).ToString()
-                    Dim allSessions As New List(Of Guid)
+                    While .Read()
+                        Dim uid As String = reader.GetValue(0).ToString()
+                        Dim allSessions As New List(Of Guid)
 
-                    allSessions = SessionManager.GetAllSessions
-                    For i As Integer = 0 To allSessions.Count - 1
+                        allSessions = SessionManager.GetAllSessions
+                        For i As Integer = 0 To allSessions.Count - 1
 
-                        If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
+                            If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
 
-                            Dim SmartApprovalEventsImpl As ISmartIMSApprovalEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalEvents), allSessions(i)), ISmartIMSApprovalEvents)
+                                Dim SmartApprovalEventsImpl As ISmartIMSApprovalEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalEvents), allSessions(i)), ISmartIMSApprovalEvents)
 
-                            SmartApprovalEventsImpl.OnRequestApproval(strTransactionID, uid)
+                                SmartApprovalEventsImpl.OnRequestApproval(strTransactionID, uid)
 
-                        End If
+                            End If
 
-                    Next
-                End While
-                .Close()
-            End With
+                        Next
+                    End While
+                    .Close()
+                End With
+            End Using
         End Sub
 
         Public Overridable Sub SendRespondForApproval(ByVal strTransactionID As String) Implements ISmartIMSService.SendRespondForApproval
-            Dim reader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindRequestorRecordByTransactionID", New String() {"AcCusApprovalID"}, New String() {strTransactionID}).ExecuteReader()
+            Using reader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindRequestorRecordByTransactionID", New String() {"AcCusApprovalID"}, New String() {strTransactionID}).ExecuteReader()
 
-            With reader
-                While .Read()
-                    Dim uid As String = reader.GetValue(0).ToString()
-                    Dim allSessions As New List(Of Guid)
+                With reader
+                    While .Read()
+                        Dim uid As String = reader.GetValue(0).ToString()
+                        Dim allSessions As New List(Of Guid)
 
-                    allSessions = SessionManager.GetAllSessions
+                        allSessions = SessionManager.GetAllSessions
 
-                    For i As Integer = 0 To allSessions.Count - 1
+                        For i As Integer = 0 To allSessions.Count - 1
 
-                        If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
+                            If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
 
-                            Dim SmartApprovalRespondEventsImpl As ISmartIMSApprovalRespondEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalRespondEvents), allSessions(i)), ISmartIMSApprovalRespondEvents)
+                                Dim SmartApprovalRespondEventsImpl As ISmartIMSApprovalRespondEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalRespondEvents), allSessions(i)), ISmartIMSApprovalRespondEvents)
 
-                            SmartApprovalRespondEventsImpl.OnRespondApproval(strTransactionID, uid)
-                        End If
+                                SmartApprovalRespondEventsImpl.OnRespondApproval(strTransactionID, uid)
+                            End If
 
-                    Next
-                End While
-                .Close()
-            End With
+                        Next
+                    End While
+                    .Close()
+                End With
+            End Using
         End Sub
 
         Public Overridable Sub SendRespondForApprovalForSupplierCreditLimit(ByVal strTransactionID As String) Implements ISmartIMSService.SendRespondForApprovalForSupplierCreditLimit
-            Dim reader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindRequestorRecordByTransactionID_SupCreditLimit", New String() {"AcSupApprovalID"}, New String() {strTransactionID}).ExecuteReader()
+            Using reader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindRequestorRecordByTransactionID_SupCreditLimit", New String() {"AcSupApprovalID"}, New String() {strTransactionID}).ExecuteReader()
 
-            With reader
+                With reader
 
-                While .Read()
-                    Dim uid As String = reader.GetValue(0).ToString()
-                    Dim allSessions As New List(Of Guid)
+                    While .Read()
+                        Dim uid As String = reader.GetValue(0).ToString()
+                        Dim allSessions As New List(Of Guid)
 
-                    allSessions = SessionManager.GetAllSessions
-                    For i As Integer = 0 To allSessions.Count - 1
+                        allSessions = SessionManager.GetAllSessions
+                        For i As Integer = 0 To allSessions.Count - 1
 
-                        If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
+                            If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
 
-                            Dim SmartApprovalRespondEventsImpl As ISmartIMSApprovalRespondEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalRespondEvents), allSessions(i)), ISmartIMSApprovalRespondEvents)
+                                Dim SmartApprovalRespondEventsImpl As ISmartIMSApprovalRespondEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalRespondEvents), allSessions(i)), ISmartIMSApprovalRespondEvents)
 
-                            SmartApprovalRespondEventsImpl.OnRespondApproval(strTransactionID, uid)
-                        End If
+                                SmartApprovalRespondEventsImpl.OnRespondApproval(strTransactionID, uid)
+                            End If
 
-                    Next
-                End While
-                .Close()
-            End With
+                        Next
+                    End While
+                    .Close()
+                End With
+            End Using
         End Sub
 
 #End Region
@@ -967,6 +971,7 @@ Namespace SmartIMSLibrary
 #Region "Functions for Files"
 
         Public Overridable Function GetFileList() As TFileInfo() Implements ISmartIMSService.GetFileList
+            If Not Directory.Exists(FDataSyncFolder) Then Directory.CreateDirectory(FDataSyncFolder)
             Dim infodir As New DirectoryInfo(FDataSyncFolder)
             Dim folderInfo As IO.FileInfo() = infodir.GetFiles("*.*")
             Dim folderLength As Integer = folderInfo.GetLength(0)
@@ -1063,6 +1068,7 @@ Namespace SmartIMSLibrary
                 End Using
 
             Catch ex As Exception
+                Throw
             End Try
         End Function
 
@@ -1212,7 +1218,10 @@ Namespace SmartIMSLibrary
 
             'Check C:\EldeNix\DynaMod Database Backup Folder Exists
             If Not IO.Directory.Exists(PreferFolderPath) Then
-                IO.Directory.CreateDirectory(PreferFolderPath)
+                Try
+                    IO.Directory.CreateDirectory(PreferFolderPath)
+                Catch ex As Exception
+                End Try
                 If IO.Directory.Exists(PreferFolderPath) Then
                     CheckCFolderExists = True
                 Else
