@@ -66,8 +66,9 @@ Partial Public Class SmartIMSService
 error1:
 		' Deletes the partly written backup so that a failed run leaves no file that looks
 		' complete.
-		Dim lFilePath As String = DatabaseBackupDirectory & "\" & DatabaseFileName
-		If File.Exists(lFilePath) = True Then File.Delete(lFilePath)
+		Dim lBackupFolder As String = Path.GetFullPath(DatabaseBackupDirectory & "\")
+		Dim lFilePath As String = Path.GetFullPath(DatabaseBackupDirectory & "\" & DatabaseFileName)
+		If lFilePath.StartsWith(lBackupFolder, StringComparison.OrdinalIgnoreCase) AndAlso File.Exists(lFilePath) = True Then File.Delete(lFilePath)
 		iResult = False
 		' The error text reaches the client through ErrorMessage. The log entry holds only a fixed
 		' message.
