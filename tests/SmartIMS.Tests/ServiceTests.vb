@@ -265,6 +265,8 @@ Public Class ServiceTests
   Public Sub DataSyncFilesAreListedDownloadedAndRemovedInsideTheirFolder()
     Dim objService = LoggedIn("BOB").Service
     Dim strFolder = Path.Combine(My.Application.Info.DirectoryPath, "DataSync")
+    If Directory.Exists(strFolder) Then Directory.Delete(strFolder, True)
+    Assert.Empty(objService.GetFileList())
     Directory.CreateDirectory(strFolder)
     File.WriteAllText(Path.Combine(strFolder, "sync.txt"), "abcdefgh")
     Try
@@ -321,7 +323,7 @@ Public Class ServiceTests
     Dim strCurrent = Environment.CurrentDirectory
     Environment.CurrentDirectory = strFolder ' the backup folder is a Windows path, made relative here
     Try
-      Assert.Null(objService.CustomSQLGetXML("SELECT 1", strSqlServer))
+      Assert.Throws(Of ServerException)(Function() objService.CustomSQLGetXML("SELECT 1", strSqlServer))
       Assert.NotEmpty(objService.CustomSQLGetXMLString("SELECT 1", strSqlServer))
       Assert.NotEmpty(objService.CustomSQLClientCommand("SELECT 1", strSqlServer))
       Assert.False(objService.CompressDataToRecord("SELECT 1", "f", "s", strSqlServer))

@@ -756,7 +756,7 @@ Handles MyBase.AfterUpdateData
                 End If
                 Using command As System.Data.IDbCommand = Connection.NewCommand(aSQLText, System.Data.CommandType.Text)
                     command.CommandTimeout = 86400
-                    Using reader As Object = command.ExecuteReader
+                    Using reader As System.Data.IDataReader = command.ExecuteReader
                         result = New RemObjects.SDK.Types.Binary
                         ServiceDataStreamer.InitializeStreamer(result, RemObjects.DataAbstract.StreamerInitialization.ReadWrite)
                         Try
@@ -1005,22 +1005,24 @@ Handles MyBase.AfterUpdateData
             ' Search the current session list by user id
             Dim vReader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindApproverRecordByTransactionID", New String() {"AcCusApprovalID"}, New String() {strTransactionID}).ExecuteReader()
 
-            While vReader.Read
+            Try
+                While vReader.Read
 
-                Dim strUserID As String = vReader.GetValue(0).ToString
-                Dim sessions As List(Of Guid) = New List(Of Guid)
+                    Dim strUserID As String = vReader.GetValue(0).ToString
+                    Dim sessions As List(Of Guid) = New List(Of Guid)
 
-                ' get current sessions
-                sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
-                For i As Integer = 0 To sessions.Count - 1
-                    If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
-                        ' invoke
-                        CType(GetEventSink(GetType(ISmartIMSApprovalEvents), sessions.Item(i)), ISmartIMSApprovalEvents).OnRequestApproval(strTransactionID, strUserID)
-                    End If
-                Next
-            End While
-
-            vReader.Close()
+                    ' get current sessions
+                    sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
+                    For i As Integer = 0 To sessions.Count - 1
+                        If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
+                            ' invoke
+                            CType(GetEventSink(GetType(ISmartIMSApprovalEvents), sessions.Item(i)), ISmartIMSApprovalEvents).OnRequestApproval(strTransactionID, strUserID)
+                        End If
+                    Next
+                End While
+            Finally
+                vReader.Close()
+            End Try
             vReader = Nothing
         End Sub
 
@@ -1028,22 +1030,24 @@ Handles MyBase.AfterUpdateData
             ' Search the current session list by user id
             Dim vReader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindApproverRecordByTransactionID_SupCreditLimit", New String() {"AcSupApprovalID"}, New String() {strTransactionID}).ExecuteReader()
 
-            While vReader.Read
+            Try
+                While vReader.Read
 
-                Dim strUserID As String = vReader.GetValue(0).ToString
-                Dim sessions As List(Of Guid) = New List(Of Guid)
+                    Dim strUserID As String = vReader.GetValue(0).ToString
+                    Dim sessions As List(Of Guid) = New List(Of Guid)
 
-                ' get current sessions
-                sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
-                For i As Integer = 0 To sessions.Count - 1
-                    If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
-                        ' invoke
-                        CType(GetEventSink(GetType(ISmartIMSApprovalEvents), sessions.Item(i)), ISmartIMSApprovalEvents).OnRequestApproval(strTransactionID, strUserID)
-                    End If
-                Next
-            End While
-
-            vReader.Close()
+                    ' get current sessions
+                    sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
+                    For i As Integer = 0 To sessions.Count - 1
+                        If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
+                            ' invoke
+                            CType(GetEventSink(GetType(ISmartIMSApprovalEvents), sessions.Item(i)), ISmartIMSApprovalEvents).OnRequestApproval(strTransactionID, strUserID)
+                        End If
+                    Next
+                End While
+            Finally
+                vReader.Close()
+            End Try
             vReader = Nothing
         End Sub
 
@@ -1051,22 +1055,24 @@ Handles MyBase.AfterUpdateData
             ' Search the current session list by user id
             Dim vReader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindRequestorRecordByTransactionID", New String() {"AcCusApprovalID"}, New String() {strTransactionID}).ExecuteReader()
 
-            While vReader.Read
+            Try
+                While vReader.Read
 
-                Dim strUserID As String = vReader.GetValue(0).ToString
-                Dim sessions As List(Of Guid) = New List(Of Guid)
+                    Dim strUserID As String = vReader.GetValue(0).ToString
+                    Dim sessions As List(Of Guid) = New List(Of Guid)
 
-                ' get current sessions
-                sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
-                For i As Integer = 0 To sessions.Count - 1
-                    If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
-                        ' invoke
-                        CType(GetEventSink(GetType(ISmartIMSApprovalRespondEvents), sessions.Item(i)), ISmartIMSApprovalRespondEvents).OnRespondApproval(strTransactionID, strUserID)
-                    End If
-                Next
-            End While
-
-            vReader.Close()
+                    ' get current sessions
+                    sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
+                    For i As Integer = 0 To sessions.Count - 1
+                        If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
+                            ' invoke
+                            CType(GetEventSink(GetType(ISmartIMSApprovalRespondEvents), sessions.Item(i)), ISmartIMSApprovalRespondEvents).OnRespondApproval(strTransactionID, strUserID)
+                        End If
+                    Next
+                End While
+            Finally
+                vReader.Close()
+            End Try
             vReader = Nothing
         End Sub
 
@@ -1074,22 +1080,24 @@ Handles MyBase.AfterUpdateData
             ' Search the current session list by user id
             Dim vReader As IDataReader = ServiceSchema.NewDataReaderCommand(Connection, "FindRequestorRecordByTransactionID_SupCreditLimit", New String() {"AcSupApprovalID"}, New String() {strTransactionID}).ExecuteReader()
 
-            While vReader.Read
+            Try
+                While vReader.Read
 
-                Dim strUserID As String = vReader.GetValue(0).ToString
-                Dim sessions As List(Of Guid) = New List(Of Guid)
+                    Dim strUserID As String = vReader.GetValue(0).ToString
+                    Dim sessions As List(Of Guid) = New List(Of Guid)
 
-                ' get current sessions
-                sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
-                For i As Integer = 0 To sessions.Count - 1
-                    If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
-                        ' invoke
-                        CType(GetEventSink(GetType(ISmartIMSApprovalRespondEvents), sessions.Item(i)), ISmartIMSApprovalRespondEvents).OnRespondApproval(strTransactionID, strUserID)
-                    End If
-                Next
-            End While
-
-            vReader.Close()
+                    ' get current sessions
+                    sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
+                    For i As Integer = 0 To sessions.Count - 1
+                        If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
+                            ' invoke
+                            CType(GetEventSink(GetType(ISmartIMSApprovalRespondEvents), sessions.Item(i)), ISmartIMSApprovalRespondEvents).OnRespondApproval(strTransactionID, strUserID)
+                        End If
+                    Next
+                End While
+            Finally
+                vReader.Close()
+            End Try
             vReader = Nothing
         End Sub
 
@@ -1128,6 +1136,9 @@ Handles MyBase.AfterUpdateData
         Public Overridable Function GetFileList() As TFileInfo() Implements ISmartIMSService.GetFileList
             Dim vRtn() As TFileInfo
 
+            If Not System.IO.Directory.Exists(FDataSyncFolder) Then
+                System.IO.Directory.CreateDirectory(FDataSyncFolder)
+            End If
             Dim Info As New System.IO.DirectoryInfo(FDataSyncFolder)
             Dim FileInfo() As System.IO.FileInfo = Info.GetFiles("*.*")
             Dim size As Integer = FileInfo.GetLength(0)
@@ -1230,6 +1241,7 @@ Handles MyBase.AfterUpdateData
                     End Using
                 End Using
             Catch ex As Exception
+                Throw New Exception(ex.Message)
 
             End Try
 
@@ -1293,7 +1305,7 @@ Handles MyBase.AfterUpdateData
             Return vRtn
         End Function
 
-        Private FDatabaseBackupProgress As Integer
+        Private Shared FDatabaseBackupProgress As Integer
 
         ''' <summary>
         ''' Backup Database
@@ -1316,7 +1328,7 @@ Handles MyBase.AfterUpdateData
             Try
                 Dim DatabaseInfo As New SmartDBInfo(daConnectionString)
                 Dim strFolderName As String = DatabaseBackupDirectory()
-                DatabaseFileName = String.Format("{0}_{1}.bak", DatabaseInfo.DatabaseName, Now.ToString("yyyyMMdd_hhmmss"))
+                DatabaseFileName = String.Format("{0}_{1}.bak", DatabaseInfo.DatabaseName, Now.ToString("yyyyMMdd_HHmmss"))
                 Dim strFileName As String = String.Format("{0}\{1}", strFolderName, DatabaseFileName)
 
                 Dim sqlServerConnection As ServerConnection
@@ -1375,7 +1387,10 @@ Handles MyBase.AfterUpdateData
 
             Dim strFolderName As String = vBackupDirectory
             If System.IO.Directory.Exists(strFolderName) = False Then
-                System.IO.Directory.CreateDirectory(strFolderName)
+                Try
+                    System.IO.Directory.CreateDirectory(strFolderName)
+                Catch ex As Exception
+                End Try
             End If
             If System.IO.Directory.Exists(strFolderName) Then
                 blnDifferentDriver = True
