@@ -74,13 +74,16 @@ Namespace SmartIMSLibrary
 						Dim currentFailCount, allowedFailCount As Integer
 						Dim currentPwdStatus As String
 						Dim barredDate As Date
-						While drBarredRecord.Read
-							currentFailCount = CInt(drBarredRecord.GetValue(0).ToString)
-							currentPwdStatus = drBarredRecord.GetValue(1).ToString
-							allowedFailCount = CInt(drBarredRecord.GetValue(2).ToString)
-							barredDate = CDate(drBarredRecord.GetValue(3))
-						End While
-						drBarredRecord.Close()
+						Try
+							While drBarredRecord.Read
+								currentFailCount = CInt(drBarredRecord.GetValue(0).ToString)
+								currentPwdStatus = drBarredRecord.GetValue(1).ToString
+								allowedFailCount = CInt(drBarredRecord.GetValue(2).ToString)
+								barredDate = CDate(drBarredRecord.GetValue(3))
+							End While
+						Finally
+							drBarredRecord.Close()
+						End Try
 
 						'Bar the user only if not already barred
 						If currentPwdStatus <> "" And currentPwdStatus <> "BARRED" Then
