@@ -89,14 +89,16 @@ Public Class SmartMultiDBLoginService
 
                     Dim lPwdStatus As String, lNoOfFails As Integer, lFailsAllowed As Integer
                     Dim lFailDate As Date
-                    Do While lDR2.Read
-                        lNoOfFails = CType(lDR2.GetValue(0).ToString(), Integer)
-                        lPwdStatus = lDR2.GetValue(1).ToString
-                        lFailsAllowed = CType(lDR2.GetValue(2).ToString(), Integer)
-                        lFailDate = CDate(lDR2.GetValue(3))
-                    Loop
-
-                    lDR2.Close()
+                    Try
+                        Do While lDR2.Read
+                            lNoOfFails = CType(lDR2.GetValue(0).ToString(), Integer)
+                            lPwdStatus = lDR2.GetValue(1).ToString
+                            lFailsAllowed = CType(lDR2.GetValue(2).ToString(), Integer)
+                            lFailDate = CDate(lDR2.GetValue(3))
+                        Loop
+                    Finally
+                        lDR2.Close()
+                    End Try
                     If lPwdStatus <> "" And lPwdStatus <> "BARRED" Then
                         If lNoOfFails >= lFailsAllowed Then
                             Dim ldc1 As IDbCommand = ServiceSchema.NewCommand(Connection, "Insert_AcUserBarred", _
