@@ -94,7 +94,7 @@ Public Class SmartLib
     Public Shared Function GetGridViewLayoutData(grdView As GridView) As Byte()
         Using MemoryStream As MemoryStream = New MemoryStream()
             grdView.SaveLayoutToStream(MemoryStream)
-            Return MemoryStream.GetBuffer()
+            Return MemoryStream.ToArray()
         End Using
     End Function
     Public Shared Sub SetGridViewLayoutData(grdView As GridView, data As Byte())
@@ -115,7 +115,7 @@ Public Class SmartLib
     Public Shared Function GetCardViewLayoutData(crdView As CardView) As Byte()
         Using MemoryStream As MemoryStream = New MemoryStream()
             crdView.SaveLayoutToStream(MemoryStream)
-            Return MemoryStream.GetBuffer()
+            Return MemoryStream.ToArray()
         End Using
     End Function
     Public Shared Sub SetCardViewLayoutData(crdView As CardView, data As Byte())
@@ -133,7 +133,7 @@ Public Class SmartLib
     Public Shared Function GetLayoutViewLayoutData(lyView As LayoutView) As Byte()
         Using MemoryStream As MemoryStream = New MemoryStream()
             lyView.SaveLayoutToStream(MemoryStream)
-            Return MemoryStream.GetBuffer()
+            Return MemoryStream.ToArray()
         End Using
     End Function
     Public Shared Sub SetLayoutViewLayoutData(lyView As LayoutView, data As Byte())
