@@ -119,7 +119,7 @@ Public Class SmartLib
     Public Shared Function GetGridViewLayoutData(ByVal grdView As GridView) As Byte()
         Using stream As New MemoryStream()
             grdView.SaveLayoutToStream(stream)
-            Return stream.GetBuffer()
+            Return stream.ToArray()
         End Using
     End Function
 
@@ -140,7 +140,7 @@ Public Class SmartLib
     Public Shared Function GetCardViewLayoutData(ByVal crdView As CardView) As Byte()
         Using stream As New MemoryStream()
             crdView.SaveLayoutToStream(stream)
-            Return stream.GetBuffer()
+            Return stream.ToArray()
         End Using
     End Function
 
@@ -159,7 +159,7 @@ Public Class SmartLib
     Public Shared Function GetLayoutViewLayoutData(ByVal lyView As LayoutView) As Byte()
         Using stream As New MemoryStream()
             lyView.SaveLayoutToStream(stream)
-            Return stream.GetBuffer()
+            Return stream.ToArray()
         End Using
     End Function
 
