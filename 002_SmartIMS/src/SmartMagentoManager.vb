@@ -201,12 +201,10 @@ Public Class SmartMagentoManager
 
                 Try
 
-                    ' On .NET Framework, Encoding.Default is the machine's ANSI code page. The
-                    ' bytes sent for non-ASCII text therefore depend on the host's regional
-                    ' setting, and responses are decoded with the same code page.
-                    data = System.Text.Encoding.Default.GetBytes(strParamJSON.ToString)
+                    ' The store reads and writes its JSON as UTF-8.
+                    data = System.Text.Encoding.UTF8.GetBytes(strParamJSON.ToString)
                     response = client.UploadData(strMagentoUrl, POST_METHOD, data)
-                    responsebody = System.Text.Encoding.Default.GetString(response)
+                    responsebody = System.Text.Encoding.UTF8.GetString(response)
                     strJsonResult.AppendLine(responsebody)
                     ' The blank line separates the response body from any exception message
                     ' appended after it.
@@ -217,16 +215,15 @@ Public Class SmartMagentoManager
                     strResult = JsonConvert.DeserializeObject(responsebody).ToString
 
                 Catch ex As Exception
-                    ' When the token request fails the token is empty. The caller's request then
-                    ' goes out with the header "Bearer " and nothing after it, and no separate
-                    ' error is reported from here.
-                    strResult = String.Empty
+                    ' When the token request fails the exception is passed on, so the caller's
+                    ' request is not sent and the caller reports the cause.
+                    Throw
                 End Try
 
             End Using
         Catch ex As Exception
             strJsonResult.AppendLine(ex.Message)
-            strResult = False
+            Throw
         End Try
 
         Return strResult
@@ -254,6 +251,7 @@ Public Class SmartMagentoManager
         setting.MissingMemberHandling = MissingMemberHandling.Ignore
         Dim strJsonResult As New StringBuilder
         strMagentoUrl = String.Format("{0}", MyAPIUrl(MagentoAPI.ProductAPI_AddProduct))
+        paramRequestUrl = strMagentoUrl
 
         Try
             Dim client As System.Net.WebClient
@@ -275,9 +273,9 @@ Public Class SmartMagentoManager
 
                 Try
 
-                    data = System.Text.Encoding.Default.GetBytes(strParamJSON.ToString)
+                    data = System.Text.Encoding.UTF8.GetBytes(strParamJSON.ToString)
                     response = client.UploadData(strMagentoUrl, POST_METHOD, data)
-                    responsebody = System.Text.Encoding.Default.GetString(response)
+                    responsebody = System.Text.Encoding.UTF8.GetString(response)
                     strJsonResult.AppendLine(responsebody)
                     strJsonResult.AppendLine(String.Empty)
                     ' Parsing into an untyped token first makes a non-JSON body throw, and the
@@ -325,7 +323,8 @@ Public Class SmartMagentoManager
         Dim strJsonResult As New StringBuilder
         ' The SKU is appended directly after the endpoint's trailing slash. For SKU "AB-100" the
         ' address ends in "/rest/all/V1/products/AB-100".
-        strMagentoUrl = String.Format("{0}{1}", MyAPIUrl(MagentoAPI.ProductAPI_AddImage), paramProductSKU)
+        strMagentoUrl = String.Format("{0}{1}", MyAPIUrl(MagentoAPI.ProductAPI_AddImage), Uri.EscapeDataString(paramProductSKU))
+        paramRequestUrl = strMagentoUrl
 
         Try
             Dim client As System.Net.WebClient
@@ -345,12 +344,12 @@ Public Class SmartMagentoManager
 
                 Try
 
-                    data = System.Text.Encoding.Default.GetBytes(strParamJSON.ToString)
+                    data = System.Text.Encoding.UTF8.GetBytes(strParamJSON.ToString)
                     ' The body goes out with PUT to the product-by-SKU address. Success again
                     ' means the response parses to a product with a positive id, and the parsed
                     ' product is not handed back.
                     response = client.UploadData(strMagentoUrl, PUT_METHOD, data)
-                    responsebody = System.Text.Encoding.Default.GetString(response)
+                    responsebody = System.Text.Encoding.UTF8.GetString(response)
                     strJsonResult.AppendLine(responsebody)
                     strJsonResult.AppendLine(String.Empty)
                     responsejson = JsonConvert.DeserializeObject(responsebody).ToString
@@ -405,7 +404,7 @@ Public Class SmartMagentoManager
                 ' only the exception message, so the server's error body does not reach
                 ' paramJsonResult.
                 responsebyte = client.DownloadData(paramRequestUrl)
-                responsebody = System.Text.Encoding.Default.GetString(responsebyte)
+                responsebody = System.Text.Encoding.UTF8.GetString(responsebyte)
                 strJsonResult.AppendLine(responsebody)
                 strJsonResult.AppendLine(String.Empty)
 
@@ -456,6 +455,7 @@ Public Class SmartMagentoManager
         setting.MissingMemberHandling = MissingMemberHandling.Ignore
         Dim strJsonResult As New StringBuilder
         strMagentoUrl = String.Format("{0}", MyAPIUrl(MagentoAPI.ProductAPI_InsertOrUpdateBrand))
+        paramRequestUrl = strMagentoUrl
 
         Try
             Dim client As System.Net.WebClient
@@ -475,9 +475,9 @@ Public Class SmartMagentoManager
 
                 Try
 
-                    data = System.Text.Encoding.Default.GetBytes(strParamJSON.ToString)
+                    data = System.Text.Encoding.UTF8.GetBytes(strParamJSON.ToString)
                     response = client.UploadData(strMagentoUrl, POST_METHOD, data)
-                    responsebody = System.Text.Encoding.Default.GetString(response)
+                    responsebody = System.Text.Encoding.UTF8.GetString(response)
                     strJsonResult.AppendLine(responsebody)
                     strJsonResult.AppendLine(String.Empty)
                     responsejson = JsonConvert.DeserializeObject(responsebody).ToString
@@ -538,7 +538,7 @@ Public Class SmartMagentoManager
                 client.Headers.Set("Content-Type", CONTENT_TYPE)
 
                 responsebyte = client.DownloadData(paramRequestUrl)
-                responsebody = System.Text.Encoding.Default.GetString(responsebyte)
+                responsebody = System.Text.Encoding.UTF8.GetString(responsebyte)
                 strJsonResult.AppendLine(responsebody)
                 strJsonResult.AppendLine(String.Empty)
 
@@ -587,7 +587,7 @@ Public Class SmartMagentoManager
         ' The two filter groups must both hold, so this asks for products whose updated_at lies
         ' between DateFrom and DateTo. With DateFrom fixed far in the past and DateTo set to the
         ' current time, every product is requested in one call.
-        paramRequestUrl = String.Format("{0}?searchCriteria[filter_groups][0][filters][0][field]=updated_at&searchCriteria[filter_groups][0][filters][0][condition_type]=from&searchCriteria[filter_groups][0][filters][0][value]={1}&searchCriteria[filter_groups][1][filters][0][field]=updated_at&searchCriteria[filter_groups][1][filters][0][condition_type]=to&searchCriteria[filter_groups][1][filters][0][value]={2}", MyAPIUrl(MagentoAPI.ProductAPI_GetBulkProductByUpdatedDate), DateFrom.ToString("yyyy-MM-dd HH:mm:s"), DateTo.ToString("yyyy-MM-dd HH:mm:s"))
+        paramRequestUrl = String.Format("{0}?searchCriteria[filter_groups][0][filters][0][field]=updated_at&searchCriteria[filter_groups][0][filters][0][condition_type]=from&searchCriteria[filter_groups][0][filters][0][value]={1}&searchCriteria[filter_groups][1][filters][0][field]=updated_at&searchCriteria[filter_groups][1][filters][0][condition_type]=to&searchCriteria[filter_groups][1][filters][0][value]={2}", MyAPIUrl(MagentoAPI.ProductAPI_GetBulkProductByUpdatedDate), DateFrom.ToString("yyyy-MM-dd HH:mm:ss"), DateTo.ToString("yyyy-MM-dd HH:mm:ss"))
 
         Try
 
@@ -605,7 +605,7 @@ Public Class SmartMagentoManager
                 client.Headers.Set("Content-Type", CONTENT_TYPE)
 
                 responsebyte = client.DownloadData(paramRequestUrl)
-                responsebody = System.Text.Encoding.Default.GetString(responsebyte)
+                responsebody = System.Text.Encoding.UTF8.GetString(responsebyte)
                 strJsonResult.AppendLine(responsebody)
                 strJsonResult.AppendLine(String.Empty)
 
@@ -660,7 +660,7 @@ Public Class SmartMagentoManager
         Dim strJsonResult As New StringBuilder
         ' The created_at lower and upper bounds sit in separate filter groups, so an order must
         ' satisfy both. The values are written from local Date values as formatted here.
-        paramRequestUrl = String.Format("{0}?searchCriteria[filter_groups][0][filters][0][field]=created_at&searchCriteria[filter_groups][0][filters][0][condition_type]=from&searchCriteria[filter_groups][0][filters][0][value]={1}&searchCriteria[filter_groups][1][filters][0][field]=created_at&searchCriteria[filter_groups][1][filters][0][condition_type]=to&searchCriteria[filter_groups][1][filters][0][value]={2}", MyAPIUrl(MagentoAPI.OrderAPI_GetOrders), DateFrom.ToString("yyyy-MM-dd HH:mm:s"), DateTo.ToString("yyyy-MM-dd HH:mm:s"))
+        paramRequestUrl = String.Format("{0}?searchCriteria[filter_groups][0][filters][0][field]=created_at&searchCriteria[filter_groups][0][filters][0][condition_type]=from&searchCriteria[filter_groups][0][filters][0][value]={1}&searchCriteria[filter_groups][1][filters][0][field]=created_at&searchCriteria[filter_groups][1][filters][0][condition_type]=to&searchCriteria[filter_groups][1][filters][0][value]={2}", MyAPIUrl(MagentoAPI.OrderAPI_GetOrders), DateFrom.ToString("yyyy-MM-dd HH:mm:ss"), DateTo.ToString("yyyy-MM-dd HH:mm:ss"))
 
         Try
 
@@ -678,7 +678,7 @@ Public Class SmartMagentoManager
                 client.Headers.Set("Content-Type", CONTENT_TYPE)
 
                 responsebyte = client.DownloadData(paramRequestUrl)
-                responsebody = System.Text.Encoding.Default.GetString(responsebyte)
+                responsebody = System.Text.Encoding.UTF8.GetString(responsebyte)
                 strJsonResult.AppendLine(responsebody)
                 strJsonResult.AppendLine(String.Empty)
 
@@ -744,9 +744,9 @@ Public Class SmartMagentoManager
 
                 Try
 
-                    data = System.Text.Encoding.Default.GetBytes(strParamJSON.ToString)
+                    data = System.Text.Encoding.UTF8.GetBytes(strParamJSON.ToString)
                     response = client.UploadData(strMagentoUrl, POST_METHOD, data)
-                    responsebody = System.Text.Encoding.Default.GetString(response)
+                    responsebody = System.Text.Encoding.UTF8.GetString(response)
                     strJsonResult.AppendLine(responsebody)
                     strJsonResult.AppendLine(String.Empty)
                     ' Any response that arrives without a transport or HTTP error counts as
@@ -802,7 +802,7 @@ Public Class SmartMagentoManager
                 client.Headers.Set("Content-Type", CONTENT_TYPE)
 
                 responsebyte = client.DownloadData(paramRequestUrl)
-                responsebody = System.Text.Encoding.Default.GetString(responsebyte)
+                responsebody = System.Text.Encoding.UTF8.GetString(responsebyte)
                 strJsonResult.AppendLine(responsebody)
                 strJsonResult.AppendLine(String.Empty)
 
@@ -862,7 +862,7 @@ Public Class SmartMagentoManager
                 client.Headers.Set("Content-Type", CONTENT_TYPE)
 
                 responsebyte = client.DownloadData(paramRequestUrl)
-                responsebody = System.Text.Encoding.Default.GetString(responsebyte)
+                responsebody = System.Text.Encoding.UTF8.GetString(responsebyte)
                 strJsonResult.AppendLine(responsebody)
                 strJsonResult.AppendLine(String.Empty)
 
@@ -912,6 +912,7 @@ Public Class SmartMagentoManager
         setting.MissingMemberHandling = MissingMemberHandling.Ignore
         Dim strJsonResult As New StringBuilder
         strMagentoUrl = String.Format("{0}", MyAPIUrl(MagentoAPI.StoreAPI_UploadStore))
+        paramRequestUrl = strMagentoUrl
 
         Try
             Dim client As System.Net.WebClient
@@ -931,9 +932,9 @@ Public Class SmartMagentoManager
 
                 Try
 
-                    data = System.Text.Encoding.Default.GetBytes(strParamJSON.ToString)
+                    data = System.Text.Encoding.UTF8.GetBytes(strParamJSON.ToString)
                     response = client.UploadData(strMagentoUrl, POST_METHOD, data)
-                    responsebody = System.Text.Encoding.Default.GetString(response)
+                    responsebody = System.Text.Encoding.UTF8.GetString(response)
                     strJsonResult.AppendLine(responsebody)
                     strJsonResult.AppendLine(String.Empty)
                     ' Same two-step parse as the other uploads: the untyped pass rejects a
@@ -985,6 +986,7 @@ Public Class SmartMagentoManager
         setting.MissingMemberHandling = MissingMemberHandling.Ignore
         Dim strJsonResult As New StringBuilder
         strMagentoUrl = String.Format("{0}", MyAPIUrl(MagentoAPI.StoreAPI_UpdateStoreProductQuantity))
+        paramRequestUrl = strMagentoUrl
 
         Try
             Dim client As System.Net.WebClient
@@ -1004,9 +1006,9 @@ Public Class SmartMagentoManager
 
                 Try
 
-                    data = System.Text.Encoding.Default.GetBytes(strParamJSON.ToString)
+                    data = System.Text.Encoding.UTF8.GetBytes(strParamJSON.ToString)
                     response = client.UploadData(strMagentoUrl, POST_METHOD, data)
-                    responsebody = System.Text.Encoding.Default.GetString(response)
+                    responsebody = System.Text.Encoding.UTF8.GetString(response)
                     strJsonResult.AppendLine(responsebody)
                     strJsonResult.AppendLine(String.Empty)
                     ' A body that is not JSON throws here, and the catch logs the message next to
