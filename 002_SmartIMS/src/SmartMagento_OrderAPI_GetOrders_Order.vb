@@ -9,21 +9,21 @@ Public Class SmartMagento_OrderAPI_GetOrders_Order
     Public Property base_currency_code As String
     Public Property base_discount_amount As Decimal
     Public Property base_grand_total As Decimal
-    Public Property base_discount_tax_compensation_amount As Int32
-    Public Property base_shipping_amount As Int32
-    Public Property base_shipping_discount_amount As Int32
+    Public Property base_discount_tax_compensation_amount As Decimal
+    Public Property base_shipping_amount As Decimal
+    Public Property base_shipping_discount_amount As Decimal
     ''' <summary>
     ''' This shortened name binds only to a key spelled exactly this way; otherwise it stays 0.
     ''' </summary>
-    Public Property base_shipping_discount_tax_compensation_amnt As Int32
-    Public Property base_shipping_incl_tax As Int32
-    Public Property base_shipping_tax_amount As Int32
+    Public Property base_shipping_discount_tax_compensation_amnt As Decimal
+    Public Property base_shipping_incl_tax As Decimal
+    Public Property base_shipping_tax_amount As Decimal
     Public Property base_subtotal As Decimal
     Public Property base_subtotal_incl_tax As Decimal
-    Public Property base_tax_amount As Int32
+    Public Property base_tax_amount As Decimal
     Public Property base_total_due As Decimal
-    Public Property base_to_global_rate As Int32
-    Public Property base_to_order_rate As Int32
+    Public Property base_to_global_rate As Decimal
+    Public Property base_to_order_rate As Decimal
     Public Property billing_address_id As Int32
     Public Property coupon_code As String
     ''' <summary>
@@ -43,29 +43,29 @@ Public Class SmartMagento_OrderAPI_GetOrders_Order
     Public Property entity_id As Int32
     Public Property global_currency_code As String
     Public Property grand_total As Decimal
-    Public Property discount_tax_compensation_amount As Int32
+    Public Property discount_tax_compensation_amount As Decimal
     Public Property increment_id As String
     Public Property is_virtual As Int32
     Public Property order_currency_code As String
     Public Property protect_code As String
     Public Property quote_id As Int32
     Public Property remote_ip As String
-    Public Property shipping_amount As Int32
+    Public Property shipping_amount As Decimal
     Public Property shipping_description As String
-    Public Property shipping_discount_amount As Int32
-    Public Property shipping_discount_tax_compensation_amount As Int32
-    Public Property shipping_incl_tax As Int32
-    Public Property shipping_tax_amount As Int32
+    Public Property shipping_discount_amount As Decimal
+    Public Property shipping_discount_tax_compensation_amount As Decimal
+    Public Property shipping_incl_tax As Decimal
+    Public Property shipping_tax_amount As Decimal
     Public Property state As String
     Public Property status As String
     Public Property store_currency_code As String
     Public Property store_id As Int32
     Public Property store_name As String
-    Public Property store_to_base_rate As Int32
-    Public Property store_to_order_rate As Int32
+    Public Property store_to_base_rate As Decimal
+    Public Property store_to_order_rate As Decimal
     Public Property subtotal As Decimal
     Public Property subtotal_incl_tax As Decimal
-    Public Property tax_amount As Int32
+    Public Property tax_amount As Decimal
     Public Property total_due As Decimal
     Public Property total_item_count As Int32
     Public Property total_qty_ordered As Int32
@@ -86,16 +86,16 @@ Public Class SmartMagento_OrderAPI_GetOrders_Order
     ''' </summary>
     Public Property status_histories As List(Of SmartMagento_OrderAPI_GetOrders_Order_StatusHistories)
     Public Property extension_attributes As SmartMagento_OrderAPI_GetOrders_Order_ExtensionAttributes
-    Public Property base_total_invoiced_cost As Int32
-    Public Property base_discount_canceled As Int32
-    Public Property base_shipping_canceled As Int32
+    Public Property base_total_invoiced_cost As Decimal
+    Public Property base_discount_canceled As Decimal
+    Public Property base_shipping_canceled As Decimal
     Public Property base_subtotal_canceled As Decimal
-    Public Property base_tax_canceled As Int32
+    Public Property base_tax_canceled As Decimal
     Public Property base_total_canceled As Decimal
-    Public Property discount_canceled As Int32
-    Public Property shipping_canceled As Int32
+    Public Property discount_canceled As Decimal
+    Public Property shipping_canceled As Decimal
     Public Property subtotal_canceled As Decimal
-    Public Property tax_canceled As Int32
+    Public Property tax_canceled As Decimal
     Public Property total_canceled As Decimal
 
     ''' <summary>
