@@ -193,14 +193,14 @@ Public Class SmartROConnectionDialog
     ''' than these four are ignored.
     ''' </summary>
     Private Sub parseConnectionString(ByVal conString As String)
-        Dim oStrings As String() = conString.Split("?"c)
+        Dim oStrings As String() = conString.Split(New Char() {"?"c}, 2)
 
         FConDriverName = oStrings(0)
         ' Throws when there is no "?"; the constructor catches that and leaves the controls empty.
         Dim p As String() = oStrings(1).Split(";"c)
 
         For i As Integer = 0 To p.Length - 1
-            Dim x As String() = p(i).Split("="c)
+            Dim x As String() = p(i).Split(New Char() {"="c}, 2)
             If x(0).Equals("Server") Then
                 FConServerName = x(1)
             ElseIf x(0).Equals("Database") Then

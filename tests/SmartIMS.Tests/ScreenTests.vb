@@ -124,6 +124,7 @@ Public Class ScreenTests
   Public Sub ConnectionStringButtonParsesAndBuildsTheStringAndTestShowsSqlServersError()
     KeepingSettings(Sub()
       Dim said As New List(Of String)
+      Dim strPassword As String = Nothing
       Using d As New Dialogs, screen As New svr20010SetupConnection
         InDialog(screen, Sub(s)
                            d.Answer(Function(f) TypeOf f Is SmartROConnectionDialog AndAlso f.Visible,
@@ -135,7 +136,7 @@ Public Class ScreenTests
                                       c.cboServerName.Text = "127.0.0.1,1"
                                       c.chkNoLoginRequired.Checked = False
                                       c.txtUserName.Text = "sa"
-                                      c.txtPassword.Text = "pw"
+                                      c.txtPassword.Text = "p=w"
                                       Press(d, "Test Connection", "OK", said)
                                       c.btnTestConnection.PerformClick()
                                       c.btnOK.PerformClick()
@@ -143,10 +144,17 @@ Public Class ScreenTests
                            s.gvMaster.FocusedColumn = s.gvMaster.Columns("ConnectionString")
                            Dim cellEditor = CType(s.btnConnString.CreateEditor(), ButtonEdit)
                            cellEditor.PerformButtonClick(cellEditor.Properties.Buttons(0))
-                           Assert.Equal("MSSQL.NET?Server=127.0.0.1,1;Database=DynaMod;UserID=sa;Password=pw;", s.gvMaster.GetFocusedRowCellValue("ConnectionString"))
+                           Assert.Equal("MSSQL.NET?Server=127.0.0.1,1;Database=DynaMod;UserID=sa;Password=p=w;", s.gvMaster.GetFocusedRowCellValue("ConnectionString"))
+                           d.Answer(Function(f) TypeOf f Is SmartROConnectionDialog AndAlso f.Visible,
+                                    Sub(f)
+                                      strPassword = CType(f, SmartROConnectionDialog).txtPassword.Text
+                                      CType(f, SmartROConnectionDialog).btnOK.PerformClick()
+                                    End Sub)
+                           cellEditor.PerformButtonClick(cellEditor.Properties.Buttons(0))
                            Press(d, "Save Change", "No", said)
                          End Sub, d)
       End Using
+      Assert.Equal("p=w", strPassword)
       Assert.Equal(2, said.Count)
       Assert.NotEmpty(said(0))
     End Sub)
