@@ -57,6 +57,7 @@ Public Class SmartReportPrepWorker
 				Try
 					DrainConnection(connName)
 				Catch ex As Exception
+					System.Diagnostics.Trace.WriteLine("SmartReportPrepWorker: drain failed for connection " & connName & ": " & ex.ToString())
 				End Try
 			Next
 		Catch ex As Exception
