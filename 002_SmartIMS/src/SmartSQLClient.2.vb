@@ -56,11 +56,15 @@ Public Class SmartSQLClient
         Return FInstance
     End Function
     Public Shared Sub ReInitInstance(strConnectionString As String)
+        Dim oldInstance As SmartSQLClient = FInstance
         FInstance = New SmartSQLClient(strConnectionString)
+        If oldInstance IsNot Nothing AndAlso oldInstance.FSmartSQLClientConnection IsNot Nothing Then
+            oldInstance.FSmartSQLClientConnection.Dispose()
+        End If
     End Sub
 
     Public Shared Sub ReInitInstance()
-        FInstance = New SmartSQLClient(SmartServerEmbeddedDB.Instance.DatabaseConnectionString)
+        ReInitInstance(SmartServerEmbeddedDB.Instance.DatabaseConnectionString)
     End Sub
     Public Function TestConnection() As Boolean
         Dim IsConnectionSuccess As Boolean = False
