@@ -56,11 +56,15 @@ Public Class SmartSQLClient
     Public Shared Sub ReInitInstance(ByVal strConnectionString As String)
         ' Replaces the shared instance. The new one opens its connection at once, and a failed
         ' open is not reported here.
+        Dim oOldInstance As SmartSQLClient = FInstance
         FInstance = New SmartSQLClient(strConnectionString)
+        If oOldInstance IsNot Nothing AndAlso oOldInstance.FSmartSQLClientConnection IsNot Nothing Then
+            oOldInstance.FSmartSQLClientConnection.Dispose()
+        End If
     End Sub
 
     Public Shared Sub ReInitInstance()
-        FInstance = New SmartSQLClient(SmartServerEmbeddedDB.Instance().DatabaseConnectionString)
+        ReInitInstance(SmartServerEmbeddedDB.Instance().DatabaseConnectionString)
     End Sub
 
     Public Function TestConnection() As Boolean
