@@ -10,6 +10,7 @@ Public Class SmartServerStartupTelemetry
     Private Shared FInstance As SmartServerStartupTelemetry
     Private Shared ReadOnly FInstanceLock As New Object
     Private Shared ReadOnly FWriteLock As New Object
+    Private Shared ReadOnly FMarkLock As New Object
 
     Private FRunID As String
     Private FRunStartedAt As DateTime
@@ -75,11 +76,15 @@ Public Class SmartServerStartupTelemetry
         Try
             ' Time is read before waiting on the write lock, so a row shows when Mark was called,
             ' not when it was written.
-            Dim cumMs As Long = FWatch.ElapsedMilliseconds
-            ' Example: previous mark at 1200 ms and this one at 1500 ms gives DeltaMs 300. The
-            ' first mark's delta equals its total because FLastMs starts at 0.
-            Dim deltaMs As Long = cumMs - FLastMs
-            FLastMs = cumMs
+            Dim cumMs As Long
+            Dim deltaMs As Long
+            SyncLock FMarkLock
+                cumMs = FWatch.ElapsedMilliseconds
+                ' Example: previous mark at 1200 ms and this one at 1500 ms gives DeltaMs 300. The
+                ' first mark's delta equals its total because FLastMs starts at 0.
+                deltaMs = cumMs - FLastMs
+                FLastMs = cumMs
+            End SyncLock
 
             Dim machineName As String = SafeMachineName()
             Dim port As String = SafePort()
