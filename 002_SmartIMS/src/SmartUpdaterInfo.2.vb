@@ -76,7 +76,13 @@ Public Class SmartUpdaterInfo
 
         For Each Temp In Processes
             ' WaitForExit makes sure each old updater has ended before a new one is started.
-            Temp.Kill() : Temp.WaitForExit()
+            Try
+                Temp.Kill() : Temp.WaitForExit()
+            Catch ex As System.ComponentModel.Win32Exception
+                ' The process could not be ended (for example, access denied).
+            Catch ex As InvalidOperationException
+                ' The process has already exited.
+            End Try
         Next
     End Sub
 
@@ -150,7 +156,7 @@ Public Class SmartUpdaterInfo
     End Sub
 
     Public Shared Sub DoSwitch_x86_x64()
-        Dim Processes() As Process = Process.GetProcessesByName("SmartSwitchX")
+        Dim Processes() As Process = Process.GetProcessesByName("SmartSwitcherX")
         Dim Temp As New Process
 
         'Make sure Smart Switcher is not running.
