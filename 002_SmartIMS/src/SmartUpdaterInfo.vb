@@ -103,8 +103,14 @@ Public Class SmartUpdaterInfo
 		For Each AnySmartUpdaterProcess In AProcessList
 			' WaitForExit blocks until each process has ended, so the new start never overlaps a
 			' closing copy.
-			AnySmartUpdaterProcess.Kill()
-			AnySmartUpdaterProcess.WaitForExit()
+			Try
+				AnySmartUpdaterProcess.Kill()
+				AnySmartUpdaterProcess.WaitForExit()
+			Catch ex As System.ComponentModel.Win32Exception
+				' The process could not be ended (for example, access denied).
+			Catch ex As InvalidOperationException
+				' The process has already exited.
+			End Try
 		Next
 	End Sub
 
@@ -163,7 +169,7 @@ Public Class SmartUpdaterInfo
 	End Sub
 
 	Public Shared Sub DoSwitch_x86_x64()
-		Dim AProcessList() As Process = Diagnostics.Process.GetProcessesByName("SmartSwitchX")
+		Dim AProcessList() As Process = Diagnostics.Process.GetProcessesByName("SmartSwitcherX")
 		Dim AnySmartUpdaterProcess As New Process
 		For Each AnySmartUpdaterProcess In AProcessList
 			AnySmartUpdaterProcess.Kill()
