@@ -102,6 +102,10 @@ Namespace Smo
                 Return New Database(FServer, name)
             End Get
         End Property
+
+        ''' <summary>Each lookup asks the server again, so no list is kept that could be out of date.</summary>
+        Public Sub Refresh()
+        End Sub
     End Class
 
     Public Class Database

@@ -64,6 +64,7 @@ Public Class RestoreHelper
         sqlRestore.SqlRestore(server)
 
         ' The database is fetched again after the restore before SetOnline is called on it.
+        server.Databases.Refresh()
         db = server.Databases(databaseName)
         db.SetOnline()
 
@@ -117,6 +118,7 @@ Public Class RestoreHelper
 
         'perform the restore
         sqlRestore.SqlRestore(server)
+        server.Databases.Refresh()
         db = server.Databases(databaseName)
         db.SetOnline()
 
