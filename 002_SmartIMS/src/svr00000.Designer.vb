@@ -5,6 +5,7 @@ Partial Class svr00000
     Protected Overrides Sub Dispose(ByVal isDisposing As Boolean)
         If isDisposing Then
             Me.nfiMain.Dispose()
+            If components IsNot Nothing Then components.Dispose()
         End If
 
         MyBase.Dispose(isDisposing)
