@@ -103,7 +103,7 @@ Public Class svr20010SetupConnection
                                     MessageBoxIcon.Question) = DialogResult.Yes) Then
 
             ' This block repeats btnSaveSetting_Click and must be kept in step with it. If saving
-            ' fails here, the form still closes, because e.Cancel is never set.
+            ' fails on a close the user started, e.Cancel keeps the form open with the edits.
             Try
                 SmartDaConnection.CreateXML(dsMaster)
                 SmartServerEmbeddedDB.Instance.UpdatePort(txtPort.Text)
@@ -115,6 +115,7 @@ Public Class svr20010SetupConnection
                                 "Reminder", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch ex As Exception
                 MessageBox.Show(ex.Message, "Save Connection Settings", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                If e.CloseReason = CloseReason.UserClosing Then e.Cancel = True
             End Try
         End If
     End Sub
