@@ -140,9 +140,15 @@ Public Class svr50050DatabaseNew
         If IsIntegratedSecurity = True Then
             result = String.Format("Data Source={0};Initial Catalog={1};Integrated Security=True", DatabaseInstanceName, DatabaseName)
         Else
-            ' Credentials are inserted unescaped. With user sa and password p, the string ends
+            ' Credentials are quoted by the builder when needed. With user sa and password p, the string ends
             ' "User ID=sa;Password=p".
-            result = String.Format("Data Source={0};Initial Catalog={1};Persist Security Info=True;User ID={2};Password={3}", DatabaseInstanceName, DatabaseName, UserName, Password)
+            Dim builder As New SqlConnectionStringBuilder
+            builder.DataSource = DatabaseInstanceName
+            builder.InitialCatalog = DatabaseName
+            builder.PersistSecurityInfo = True
+            builder.UserID = UserName
+            builder.Password = Password
+            result = builder.ConnectionString
         End If
 
         Return result
