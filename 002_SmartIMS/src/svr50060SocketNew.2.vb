@@ -93,14 +93,19 @@ Public Class svr50060SocketNew
 
         ' These folders are created before the confirmation prompt, so answering No still leaves
         ' them in place.
-        If Not IO.Directory.Exists(DirectoryForNewSocket) Then
-            IO.Directory.CreateDirectory(DirectoryForNewSocket)
-        End If
-        If IsCreateShortcut Then
-            If Not IO.Directory.Exists(DirectoryForShortcut) Then
-                IO.Directory.CreateDirectory(DirectoryForShortcut)
+        Try
+            If Not IO.Directory.Exists(DirectoryForNewSocket) Then
+                IO.Directory.CreateDirectory(DirectoryForNewSocket)
             End If
-        End If
+            If IsCreateShortcut Then
+                If Not IO.Directory.Exists(DirectoryForShortcut) Then
+                    IO.Directory.CreateDirectory(DirectoryForShortcut)
+                End If
+            End If
+        Catch ex As Exception
+            MessageBox.Show(String.Format("Unable to create directory. Error: {0}", ex.Message), "Create DynaMod Server Socket", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End Try
 
         If MessageBox.Show(String.Format("Are you sure you want to create DynaMod server socket for port number from {0} to {1}?", PortNumberFrom, PortNumberTo), "Create DynaMod Server Socket", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             lbLog.Items.Clear()
@@ -148,6 +153,10 @@ Public Class svr50060SocketNew
 
                 Catch ex As Exception
                     lbLog.Items.Add(String.Format("Process failed due to unable copy files to socket directory. Error: {0} [{1} {2}]", ex.Message, SocketFolderName, i))
+                    Try
+                        IO.Directory.Delete(tmpTargetDirectory, True)
+                    Catch
+                    End Try
                     Continue For
                 End Try
 
