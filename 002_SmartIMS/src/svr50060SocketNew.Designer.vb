@@ -249,7 +249,7 @@ Partial Class svr50060SocketNew
         Me.txtPortNumberTo.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
         Me.txtPortNumberTo.Properties.IsFloatValue = False
         Me.txtPortNumberTo.Properties.Mask.EditMask = "N00"
-        Me.txtPortNumberTo.Properties.MaxValue = New Decimal(New Integer() {65536, 0, 0, 0})
+        Me.txtPortNumberTo.Properties.MaxValue = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.txtPortNumberTo.Size = New System.Drawing.Size(117, 30)
         Me.txtPortNumberTo.TabIndex = 2
         '
@@ -275,7 +275,7 @@ Partial Class svr50060SocketNew
         Me.txtPortNumberFrom.Properties.Buttons.AddRange(New DevExpress.XtraEditors.Controls.EditorButton() {New DevExpress.XtraEditors.Controls.EditorButton(DevExpress.XtraEditors.Controls.ButtonPredefines.Combo)})
         Me.txtPortNumberFrom.Properties.IsFloatValue = False
         Me.txtPortNumberFrom.Properties.Mask.EditMask = "N00"
-        Me.txtPortNumberFrom.Properties.MaxValue = New Decimal(New Integer() {65536, 0, 0, 0})
+        Me.txtPortNumberFrom.Properties.MaxValue = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.txtPortNumberFrom.Size = New System.Drawing.Size(117, 30)
         Me.txtPortNumberFrom.TabIndex = 1
         '
