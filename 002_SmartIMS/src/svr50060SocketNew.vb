@@ -376,13 +376,18 @@ Public Class svr50060SocketNew
 
         ' Runs before the confirmation prompt, so this folder, and the shortcut folder below,
         ' exist even if the user answers No.
-        If IO.Directory.Exists(DirectoryForNewSocket) = False Then
-            IO.Directory.CreateDirectory(DirectoryForNewSocket)
-        End If
-        ' The shortcut folder is only created when shortcuts are requested.
-        If IsCreateShortcut AndAlso IO.Directory.Exists(DirectoryForShortcut) = False Then
-            IO.Directory.CreateDirectory(DirectoryForShortcut)
-        End If
+        Try
+            If IO.Directory.Exists(DirectoryForNewSocket) = False Then
+                IO.Directory.CreateDirectory(DirectoryForNewSocket)
+            End If
+            ' The shortcut folder is only created when shortcuts are requested.
+            If IsCreateShortcut AndAlso IO.Directory.Exists(DirectoryForShortcut) = False Then
+                IO.Directory.CreateDirectory(DirectoryForShortcut)
+            End If
+        Catch ex As Exception
+            ServerMessageBox.Show(ex.Message, "Create DynaMod Server Socket", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1)
+            Exit Sub
+        End Try
 
         If ServerPrompts.ConfirmSocketCreation(Me, PortNumberFrom, PortNumberTo) = System.Windows.Forms.DialogResult.Yes Then
             lbLog.Items.Clear()
@@ -391,78 +396,92 @@ Public Class svr50060SocketNew
             pbarRestore.Properties.Maximum = PortNumberTo - PortNumberFrom + 1
             pbarRestore.Position = 0
             Dim sFolder As String
-
-            ' Each port is handled on its own. A failure is logged, and the loop moves on to the
-            ' next port.
-            For iPortNumber As Integer = PortNumberFrom To PortNumberTo
-                pbarRestore.Position += 1
-                RefreshLabelStatus(String.Format("Please wait while creating socket [{0} {1}]...", Me.SocketFolderName, iPortNumber), True)
-                ' e.g. "C:\EldeNix" with "DynaMod Server Socket" and port 8000 gives
-                ' "C:\EldeNix\DynaMod Server Socket 8000".
-                sFolder = String.Concat(DirectoryForNewSocket, "\", SocketFolderName, " ", iPortNumber)
-                ' An existing folder is never overwritten. That port is skipped.
-                If IO.Directory.Exists(sFolder) = True Then
-                    lbLog.Items.Add(String.Format("Process failed. Socket directory already exists. [{0} {1}]", SocketFolderName, iPortNumber))
-                    Continue For
-                End If
-                Try
-                    IO.Directory.CreateDirectory(sFolder)
-                Catch ex As Exception
-                    lbLog.Items.Add(String.Format("Process failed due to unable create socket directory. Error: {0} [{1} {2}]", ex.Message, SocketFolderName, iPortNumber))
-                    Continue For
-                End Try
-                Dim IMSServerData As String
-                Try
-                    ' Copies the whole running application folder, including SmartIMSServer.dat,
-                    ' whose copy is rewritten below.
-                    My.Computer.FileSystem.CopyDirectory(Application.StartupPath, sFolder)
-                    IMSServerData = String.Concat(sFolder, "\", "SmartIMSServer", ".dat")
-                    ' This local DataSet hides the form's designer dsMaster field, so the designer
-                    ' tables are not touched.
-                    Dim dsMaster As New System.Data.DataSet
-                    dsMaster.ReadXml(IMSServerData)
-                    ' Every row gets the same port. If the file has no AcServerApplication table,
-                    ' Tables returns Nothing, and the exception is logged as a copy failure.
-                    For Each dr As System.Data.DataRow In dsMaster.Tables("AcServerApplication").Rows
-                        dr.Item("ServerPort") = iPortNumber.ToString
-                    Next
-                    dsMaster.Tables("AcServerApplication").AcceptChanges()
-                    dsMaster.WriteXml(IMSServerData)
-                    lbLog.Items.Add(String.Format("Socket successfully created for [{0} {1}].", SocketFolderName, iPortNumber))
-                Catch ex As Exception
-                    lbLog.Items.Add(String.Format("Process failed due to unable copy files to socket directory. Error: {0} [{1} {2}]", ex.Message, SocketFolderName, iPortNumber))
-                    Continue For
-                End Try
-                ' Create Shortcut
-                Try
-                    If IsCreateShortcut Then
-                        SmartDesktopShortcut.CreateShortcut(DirectoryForShortcut, String.Format("{0} {1}", SocketFolderName, iPortNumber), sFolder)
-                        lbLog.Items.Add(String.Format("Shortcut successfully added for [{0} {1}].", SocketFolderName, iPortNumber))
+            SetSocketInputsEnabled(False)
+            Try
+                ' Each port is handled on its own. A failure is logged, and the loop moves on to the
+                ' next port.
+                For iPortNumber As Integer = PortNumberFrom To PortNumberTo
+                    pbarRestore.Position += 1
+                    RefreshLabelStatus(String.Format("Please wait while creating socket [{0} {1}]...", Me.SocketFolderName, iPortNumber), True)
+                    ' e.g. "C:\EldeNix" with "DynaMod Server Socket" and port 8000 gives
+                    ' "C:\EldeNix\DynaMod Server Socket 8000".
+                    sFolder = String.Concat(DirectoryForNewSocket, "\", SocketFolderName, " ", iPortNumber)
+                    ' An existing folder is never overwritten. That port is skipped.
+                    If IO.Directory.Exists(sFolder) = True Then
+                        lbLog.Items.Add(String.Format("Process failed. Socket directory already exists. [{0} {1}]", SocketFolderName, iPortNumber))
+                        Continue For
                     End If
-                Catch ex As Exception
-                    ' Continue For here also skips the startup entry for this port.
-                    lbLog.Items.Add(String.Format("Unable to create shortcut.. Error: {0} [{1} {2}]", ex.Message, SocketFolderName, iPortNumber))
-                    Continue For
-                End Try
-                ' Add to Startup
-                Try
-                    If IsAddToStartup Then
-                        ' The startup entry is a shortcut with the same name, placed in the
-                        ' current user's Startup folder.
-                        SmartDesktopShortcut.CreateShortcut(Environment.GetFolderPath(Environment.SpecialFolder.Startup), String.Format("{0} {1}", SocketFolderName, iPortNumber), sFolder)
-                        lbLog.Items.Add(String.Format("Startup successfully added for [{0} {1}].", SocketFolderName, iPortNumber))
-                    End If
-                Catch ex As Exception
-                    lbLog.Items.Add(String.Format("Unable to add to startup.. Error: {0} [{1} {2}]", ex.Message, SocketFolderName, iPortNumber))
-                    Continue For
-                End Try
+                    Try
+                        IO.Directory.CreateDirectory(sFolder)
+                    Catch ex As Exception
+                        lbLog.Items.Add(String.Format("Process failed due to unable create socket directory. Error: {0} [{1} {2}]", ex.Message, SocketFolderName, iPortNumber))
+                        Continue For
+                    End Try
+                    Dim IMSServerData As String
+                    Try
+                        ' Copies the whole running application folder, including SmartIMSServer.dat,
+                        ' whose copy is rewritten below.
+                        My.Computer.FileSystem.CopyDirectory(Application.StartupPath, sFolder)
+                        IMSServerData = String.Concat(sFolder, "\", "SmartIMSServer", ".dat")
+                        ' This local DataSet hides the form's designer dsMaster field, so the designer
+                        ' tables are not touched.
+                        Dim dsMaster As New System.Data.DataSet
+                        dsMaster.ReadXml(IMSServerData)
+                        ' Every row gets the same port. If the file has no AcServerApplication table,
+                        ' Tables returns Nothing, and the exception is logged as a copy failure.
+                        For Each dr As System.Data.DataRow In dsMaster.Tables("AcServerApplication").Rows
+                            dr.Item("ServerPort") = iPortNumber.ToString
+                        Next
+                        dsMaster.Tables("AcServerApplication").AcceptChanges()
+                        dsMaster.WriteXml(IMSServerData)
+                        lbLog.Items.Add(String.Format("Socket successfully created for [{0} {1}].", SocketFolderName, iPortNumber))
+                    Catch ex As Exception
+                        lbLog.Items.Add(String.Format("Process failed due to unable copy files to socket directory. Error: {0} [{1} {2}]", ex.Message, SocketFolderName, iPortNumber))
+                        Try
+                            IO.Directory.Delete(sFolder, True)
+                        Catch
+                        End Try
+                        Continue For
+                    End Try
+                    ' Create Shortcut
+                    Try
+                        If IsCreateShortcut Then
+                            SmartDesktopShortcut.CreateShortcut(DirectoryForShortcut, String.Format("{0} {1}", SocketFolderName, iPortNumber), sFolder)
+                            lbLog.Items.Add(String.Format("Shortcut successfully added for [{0} {1}].", SocketFolderName, iPortNumber))
+                        End If
+                    Catch ex As Exception
+                        ' Continue For here also skips the startup entry for this port.
+                        lbLog.Items.Add(String.Format("Unable to create shortcut.. Error: {0} [{1} {2}]", ex.Message, SocketFolderName, iPortNumber))
+                        Continue For
+                    End Try
+                    ' Add to Startup
+                    Try
+                        If IsAddToStartup Then
+                            ' The startup entry is a shortcut with the same name, placed in the
+                            ' current user's Startup folder.
+                            SmartDesktopShortcut.CreateShortcut(Environment.GetFolderPath(Environment.SpecialFolder.Startup), String.Format("{0} {1}", SocketFolderName, iPortNumber), sFolder)
+                            lbLog.Items.Add(String.Format("Startup successfully added for [{0} {1}].", SocketFolderName, iPortNumber))
+                        End If
+                    Catch ex As Exception
+                        lbLog.Items.Add(String.Format("Unable to add to startup.. Error: {0} [{1} {2}]", ex.Message, SocketFolderName, iPortNumber))
+                        Continue For
+                    End Try
 
-            Next
+                Next
+            Finally
+                SetSocketInputsEnabled(True)
+            End Try
             ' Shown in green even when some ports failed. Per-port results are only in lbLog.
             RefreshLabelStatus("Process completed.", True)
 
 
         End If
+    End Sub
+
+    Private Sub SetSocketInputsEnabled(ByVal bEnabled As Boolean)
+        For Each control As System.Windows.Forms.Control In New System.Windows.Forms.Control() {btnCreateSocket, txtDataFilePath, txtSocketFolderName, txtPortNumberFrom, txtPortNumberTo, chkIsCreateStartup, chkIsCreateShortcut, txtShortcutFilePath}
+            control.Enabled = bEnabled
+        Next
     End Sub
 
     Private Sub RefreshLabelStatus(ByVal strMessage As String, ByVal bIsSuccess As Boolean)

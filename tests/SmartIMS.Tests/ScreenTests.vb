@@ -50,12 +50,18 @@ Public Class ScreenTests
 
   ''' <summary>Opens a screen as a dialog, runs the steps inside it, and closes it when they are done.</summary>
   Private Shared Sub InDialog(Of T As Form)(ByVal screen As T, ByVal steps As Action(Of T), ByVal d As Dialogs)
+    Dim objError As Exception = Nothing
     d.Answer(Function(f) f Is screen AndAlso f.Visible,
              Sub(f)
-               steps(screen)
+               Try
+                 steps(screen)
+               Catch ex As Exception
+                 objError = ex
+               End Try
                screen.BeginInvoke(New MethodInvoker(AddressOf screen.Close))
              End Sub)
     screen.ShowDialog()
+    If objError IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(objError).Throw()
     Assert.Equal(0, d.Pending)
   End Sub
 
@@ -271,14 +277,16 @@ Public Class ScreenTests
   End Sub
 
   ''' <summary>
-  ''' Under the test runner the program folder is the runner's, which holds no SmartIMSServer.dat:
-  ''' each port's copy is made and its port rewrite reports the missing file.
+  ''' Under the test runner the program folder is the runner's. Without a SmartIMSServer.dat there,
+  ''' each port's rewrite fails and its copy is taken away again, so a later run with the file makes
+  ''' those ports.
   ''' </summary>
   <Fact>
   Public Sub NewSocketRefusesAReversedRangeAndCopiesTheProgramFolderPerPort()
     Ui.Run(Sub()
       Dim said As New List(Of String)
       Dim root = Path.Combine(Path.GetTempPath(), "scr8-sockets-" & Guid.NewGuid().ToString("N"))
+      Dim runnerDat = Path.Combine(Application.StartupPath, "SmartIMSServer.dat")
       Try
         Using d As New Dialogs, screen As New svr50060SocketNew
           InDialog(screen, Sub(s)
@@ -291,21 +299,34 @@ Public Class ScreenTests
                              s.txtPortNumberTo.EditValue = 9103D
                              s.chkIsCreateShortcut.Checked = False
                              s.chkIsCreateStartup.Checked = False
+                             s.txtDataFilePath.Text = ""
+                             Press(d, "Create DynaMod Server Socket", "OK", said)
+                             s.btnCreateSocket.PerformClick()
+                             s.txtDataFilePath.Text = root
+                             Press(d, "Create DynaMod Server Socket", "Yes", said)
+                             s.btnCreateSocket.PerformClick()
+                             Assert.All(s.lbLog.Items.Cast(Of Object), Sub(line) Assert.Contains("SmartIMSServer.dat", line.ToString()))
+                             Assert.False(Directory.Exists(Path.Combine(root, "Socket 9102")))
+                             File.Copy(DatFile, runnerDat)
                              Press(d, "Create DynaMod Server Socket", "Yes", said)
                              s.btnCreateSocket.PerformClick()
                              Assert.Equal("Process completed.", s.lblConnectStatus2.Text)
-                             Assert.All(s.lbLog.Items.Cast(Of Object), Sub(line) Assert.Contains("SmartIMSServer.dat", line.ToString()))
+                             Assert.True(s.btnCreateSocket.Enabled)
                              ' The read-only path box's button opens the folder picker.
                              d.Answer(Function(f) f.Text = "Browse For Folder" AndAlso f.Visible, Sub(f) f.Close())
                              s.txtDataFilePath.PerformButtonClick(s.txtDataFilePath.Properties.Buttons(0))
                            End Sub, d)
         End Using
         Assert.Contains("cannot greater", said(0))
-        Assert.Contains("from 9102 to 9103", said(1))
+        Assert.Contains("from 9102 to 9103", said(2))
         For Each port In {9102, 9103}
           Assert.True(File.Exists(Path.Combine(root, "Socket " & port, Path.GetFileName(Application.ExecutablePath))))
+          Dim ds As New DataSet
+          ds.ReadXml(Path.Combine(root, "Socket " & port, "SmartIMSServer.dat"))
+          Assert.Equal(port.ToString(), ds.Tables("AcServerApplication").Rows(0)("ServerPort").ToString())
         Next
       Finally
+        If File.Exists(runnerDat) Then File.Delete(runnerDat)
         If Directory.Exists(root) Then Directory.Delete(root, True)
       End Try
     End Sub)
