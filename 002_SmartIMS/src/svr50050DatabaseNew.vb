@@ -400,7 +400,13 @@ Public Class svr50050DatabaseNew
         If Me.IsIntegratedSecurity Then
             strConnectionString = String.Format("Data Source={0};Initial Catalog={1};Integrated Security=True", Me.DatabaseInstanceName, Me.DatabaseName)
         Else
-            strConnectionString = String.Format("Data Source={0};Initial Catalog={1};Persist Security Info=True;User ID={2};Password={3}", Me.DatabaseInstanceName, Me.DatabaseName, Me.UserName, Me.Password)
+            Dim builder As New System.Data.SqlClient.SqlConnectionStringBuilder
+            builder.DataSource = Me.DatabaseInstanceName
+            builder.InitialCatalog = Me.DatabaseName
+            builder.PersistSecurityInfo = True
+            builder.UserID = Me.UserName
+            builder.Password = Me.Password
+            strConnectionString = builder.ConnectionString
         End If
 
         Return strConnectionString
