@@ -1,26 +1,83 @@
-Imports SmartIMS
-Imports System.ComponentModel
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class svr00000
     Inherits DevExpress.XtraEditors.XtraForm
 
-    'Form overrides dispose to clean up the component list.
-    Protected Overrides Sub Dispose(isDisposing As Boolean)
+    Protected Overrides Sub Dispose(ByVal isDisposing As Boolean)
         If isDisposing Then
-            nfiMain.Dispose()
-            If components IsNot Nothing Then
-                components.Dispose()
-            End If
+            Me.nfiMain.Dispose()
+            If components IsNot Nothing Then components.Dispose()
         End If
+
         MyBase.Dispose(isDisposing)
     End Sub
+
+#Region " Windows Form Designer generated code "
+
+    Private WithEvents sessionManager As RemObjects.SDK.Server.MemorySessionManager
+    Private WithEvents connectionManager As RemObjects.DataAbstract.Server.ConnectionManager
+    Private WithEvents message As RemObjects.SDK.BinMessage
+    Friend WithEvents mdiManager As DevExpress.XtraTabbedMdi.XtraTabbedMdiManager
+    Friend WithEvents dockMgrMain As DevExpress.XtraBars.Docking.DockManager
+    Friend WithEvents RibbonControl1 As DevExpress.XtraBars.Ribbon.RibbonControl
+    Friend WithEvents rpFile As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents rpgrpFile As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents biRestartApplication As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents biClose As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rpgrpConnectionAction As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents biConnectionStart As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents biConnectionStop As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents biTestForm01 As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents biSetupConnection As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonGalleryBarItem1 As DevExpress.XtraBars.RibbonGalleryBarItem
+    Friend WithEvents biLicense As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rpgrpLicense As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents rpgrpLog As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents biApplicationLog As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RepositoryItemButtonEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemButtonEdit
+    Friend WithEvents RibbonStatusBar1 As DevExpress.XtraBars.Ribbon.RibbonStatusBar
+    Friend WithEvents DefaultToolTipController1 As DevExpress.Utils.DefaultToolTipController
+    Friend WithEvents DefaultLookAndFeel1 As DevExpress.LookAndFeel.DefaultLookAndFeel
+    Friend WithEvents StyleController1 As DevExpress.XtraEditors.StyleController
+    Friend WithEvents RepositoryItemTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Public WithEvents serverChannel As RemObjects.SDK.Server.IpHttpServerChannel
+    Friend WithEvents ddlBonusSkin As DevExpress.XtraBars.BarEditItem
+    Friend WithEvents cboSystemSkin As DevExpress.XtraEditors.Repository.RepositoryItemComboBox
+    Friend WithEvents nfiMain As System.Windows.Forms.NotifyIcon
+    Friend WithEvents mnuSystemTray As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MinimizeToTrayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PropertiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CloseApplicationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents biCheckUpdates As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rpgLicenseInformation As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents txtLicense As DevExpress.XtraBars.BarEditItem
+    Friend WithEvents txtLicenseName As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Friend WithEvents txtUserCount As DevExpress.XtraBars.BarEditItem
+    Friend WithEvents txtUserCountNumber As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
+    Friend WithEvents biDeactivateLicense As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents biCheckLicenseInformation As DevExpress.XtraBars.BarButtonItem
+    Private WithEvents memoryMessageQueueManager As RemObjects.SDK.Server.MemoryMessageQueueManager
+    Private WithEvents eventSinkManager As RemObjects.SDK.Server.EventSinkManager
+    Friend WithEvents btnDatabaseBackup As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents rpDatabase As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents rpgDataabaseBackup As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents btnDatabaseRestore As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents btnDatabaseNew As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents btnSocketNew As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents RibbonPage1 As DevExpress.XtraBars.Ribbon.RibbonPage
+    Friend WithEvents RibbonPageGroup1 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
+    Friend WithEvents btnSocketAddDesktopShortcut As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents biSwitch As DevExpress.XtraBars.BarButtonItem
+    Friend WithEvents biDownloadLicense As DevExpress.XtraBars.BarButtonItem
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponent()
-        Me.components = New System.ComponentModel.Container
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(svr00000))
         Me.sessionManager = New RemObjects.SDK.Server.MemorySessionManager(Me.components)
         Me.connectionManager = New RemObjects.DataAbstract.Server.ConnectionManager(Me.components)
@@ -93,20 +150,20 @@ Partial Class svr00000
         '
         'message
         '
-        Me.message.ContentType = "application/octet-stream"
+        CType(Me.message, RemObjects.SDK.Message).ContentType = "application/octet-stream"
         Me.message.MaxDecompressedMessageSize = 924288000
         Me.message.MaxMessageSize = 924288000
-        Me.message.SerializerInstance = Nothing
+        CType(Me.message, RemObjects.SDK.Message).SerializerInstance = Nothing
         '
         'serverChannel
         '
-        Me.serverChannel.Dispatchers.Add(New RemObjects.SDK.Server.MessageDispatcher("bin", Me.message))
-        Me.serverChannel.HttpServer.Port = 8000
+        CType(Me.serverChannel, RemObjects.SDK.Server.ServerChannel).Dispatchers.Add(New RemObjects.SDK.Server.MessageDispatcher("bin", Me.message))
+        CType(Me.serverChannel.HttpServer, RemObjects.SDK.Server.Server).Port = 8000
         Me.serverChannel.HttpServer.ServerName = "RemObjects SDK for .NET HTTP Server/5.0"
         Me.serverChannel.Port = 8000
-        CType(Me.serverChannel, RemObjects.SDK.Server.HttpServerChannel).SecurityOptions.MaxRequestSize = 524288000
-        CType(Me.serverChannel, RemObjects.SDK.Server.HttpServerChannel).SendClientAccessPolicyXml = RemObjects.SDK.Server.ClientAccessPolicyType.None
-        CType(Me.serverChannel, RemObjects.SDK.Server.HttpServerChannel).SendCrossOriginHeader = False
+        Me.serverChannel.SecurityOptions.MaxRequestSize = 524288000
+        Me.serverChannel.SendClientAccessPolicyXml = RemObjects.SDK.Server.ClientAccessPolicyType.None
+        Me.serverChannel.SendCrossOriginHeader = False
         Me.serverChannel.SslOptions.Certificate = Nothing
         '
         'mdiManager
@@ -116,7 +173,7 @@ Partial Class svr00000
         '
         'DefaultToolTipController1
         '
-        Me.DefaultToolTipController1.DefaultController.IconSize = DevExpress.Utils.ToolTipIconSize.Large
+        Me.DefaultToolTipController1.DefaultController.IconSize = DevExpress.Utils.ToolTipIconSize.Small
         Me.DefaultToolTipController1.DefaultController.Rounded = True
         Me.DefaultToolTipController1.SetAllowHtmlText(Me.mnuSystemTray, CType(resources.GetObject("mnuSystemTray.AllowHtmlText"), DevExpress.Utils.DefaultBoolean))
         '
@@ -471,61 +528,6 @@ Partial Class svr00000
 
     End Sub
 
-    Private WithEvents sessionManager As RemObjects.SDK.Server.MemorySessionManager
-    Private WithEvents connectionManager As RemObjects.DataAbstract.Server.ConnectionManager
-    Private WithEvents message As RemObjects.SDK.BinMessage
-    Friend WithEvents mdiManager As DevExpress.XtraTabbedMdi.XtraTabbedMdiManager
-    Friend WithEvents dockMgrMain As DevExpress.XtraBars.Docking.DockManager
-    Friend WithEvents RibbonControl1 As DevExpress.XtraBars.Ribbon.RibbonControl
-    Friend WithEvents rpFile As DevExpress.XtraBars.Ribbon.RibbonPage
-    Friend WithEvents rpgrpFile As DevExpress.XtraBars.Ribbon.RibbonPageGroup
-    Friend WithEvents biRestartApplication As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents biClose As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents rpgrpConnectionAction As DevExpress.XtraBars.Ribbon.RibbonPageGroup
-    Friend WithEvents biConnectionStart As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents biConnectionStop As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents biTestForm01 As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents biSetupConnection As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents RibbonGalleryBarItem1 As DevExpress.XtraBars.RibbonGalleryBarItem
-    Friend WithEvents biLicense As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents rpgrpLicense As DevExpress.XtraBars.Ribbon.RibbonPageGroup
-    Friend WithEvents rpgrpLog As DevExpress.XtraBars.Ribbon.RibbonPageGroup
-    Friend WithEvents biApplicationLog As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents RepositoryItemButtonEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemButtonEdit
-    Friend WithEvents RibbonStatusBar1 As DevExpress.XtraBars.Ribbon.RibbonStatusBar
-    Friend WithEvents DefaultToolTipController1 As DevExpress.Utils.DefaultToolTipController
-    Friend WithEvents DefaultLookAndFeel1 As DevExpress.LookAndFeel.DefaultLookAndFeel
-    Friend WithEvents StyleController1 As DevExpress.XtraEditors.StyleController
-    Friend WithEvents RepositoryItemTextEdit1 As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
-    Public WithEvents serverChannel As RemObjects.SDK.Server.IpHttpServerChannel
-    Friend WithEvents ddlBonusSkin As DevExpress.XtraBars.BarEditItem
-    Friend WithEvents cboSystemSkin As DevExpress.XtraEditors.Repository.RepositoryItemComboBox
-    Friend WithEvents nfiMain As System.Windows.Forms.NotifyIcon
-    Friend WithEvents mnuSystemTray As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents MinimizeToTrayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents PropertiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents CloseApplicationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents biCheckUpdates As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents rpgLicenseInformation As DevExpress.XtraBars.Ribbon.RibbonPageGroup
-    Friend WithEvents txtLicense As DevExpress.XtraBars.BarEditItem
-    Friend WithEvents txtLicenseName As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
-    Friend WithEvents txtUserCount As DevExpress.XtraBars.BarEditItem
-    Friend WithEvents txtUserCountNumber As DevExpress.XtraEditors.Repository.RepositoryItemTextEdit
-    Friend WithEvents biDeactivateLicense As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents biCheckLicenseInformation As DevExpress.XtraBars.BarButtonItem
-    Private WithEvents memoryMessageQueueManager As RemObjects.SDK.Server.MemoryMessageQueueManager
-    Private WithEvents eventSinkManager As RemObjects.SDK.Server.EventSinkManager
-    Friend WithEvents btnDatabaseBackup As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents rpDatabase As DevExpress.XtraBars.Ribbon.RibbonPage
-    Friend WithEvents rpgDataabaseBackup As DevExpress.XtraBars.Ribbon.RibbonPageGroup
-    Friend WithEvents btnDatabaseRestore As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents btnDatabaseNew As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents btnSocketNew As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents RibbonPage1 As DevExpress.XtraBars.Ribbon.RibbonPage
-    Friend WithEvents RibbonPageGroup1 As DevExpress.XtraBars.Ribbon.RibbonPageGroup
-    Friend WithEvents btnSocketAddDesktopShortcut As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents biSwitch As DevExpress.XtraBars.BarButtonItem
-    Friend WithEvents biDownloadLicense As DevExpress.XtraBars.BarButtonItem
+#End Region
 
 End Class
