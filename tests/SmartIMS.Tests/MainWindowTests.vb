@@ -219,7 +219,7 @@ Public Class MainWindowTests
       Try
         Using objDialogs As New Dialogs
           ' Saved while the screen is open, as its Save does; its own validation holds a plain close
-          ' back under Mono (issue 8), so the dialog is cancelled.
+          ' back under Mono, so the dialog is cancelled.
           Shown(Of svr20010SetupConnection)(objDialogs, Sub(f)
                                                           SmartServerEmbeddedDB.Instance.UpdateSessionTimeoutSeconds(1234)
                                                           f.DialogResult = DialogResult.Cancel
