@@ -66,9 +66,9 @@ Public Class GenericXmlSerializer
 
             Dim memoryStream As New MemoryStream
 
-            Dim blahSerializer As XmlSerializer = New XmlSerializer(GetType(T))
+            Dim xmlSerializer As XmlSerializer = New XmlSerializer(GetType(T))
             Dim xmlTextWriter As XmlTextWriter = New XmlTextWriter(memoryStream, New UTF8Encoding(False))
-            blahSerializer.Serialize(xmlTextWriter, obj)
+            xmlSerializer.Serialize(xmlTextWriter, obj)
 
             ' BaseStream is the same MemoryStream the writer was created on.
             memoryStream = CType(xmlTextWriter.BaseStream, MemoryStream)
@@ -96,10 +96,9 @@ Public Class GenericXmlSerializer
     Public Shared Function DeserializeObject(Of T)(ByVal xml As String) As T
         Dim ser As New XmlSerializer(GetType(T))
         Dim ms As New MemoryStream(GenericXmlSerializer.StringToUTF8ByteArray(xml))
-        Dim xmlTextWriter As New XmlTextWriter(ms, System.Text.Encoding.UTF8)
-        Dim blah As T = CType(ser.Deserialize(ms), T)
+        Dim result As T = CType(ser.Deserialize(ms), T)
         ms.Dispose()
-        Return blah
+        Return result
     End Function
 
 End Class
