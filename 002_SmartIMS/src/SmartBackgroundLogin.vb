@@ -47,9 +47,6 @@ Public Class SmartBackgroundLogin
     End Sub
 
     Private Sub WorkerDoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
-        ' Already cleared by DoTryLogin before the run starts. WorkerCompleted sets it back even when this method
-        ' throws.
-        Me.FIsMyWorkerWorkDone = False
         Try
             ' Telemetry: start warmup.
             Global.SmartIMS.SmartServerStartupTelemetry.Instance.Mark("Warmup.Start")
