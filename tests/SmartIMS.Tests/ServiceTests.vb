@@ -209,7 +209,7 @@ Public Class ServiceTests
     Dim objClient As New Client(FServer.Url)
     Assert.Equal({"PG"}, objClient.Login.GetConnectionNames())
     Assert.Equal("PG", objClient.Login.GetDefaultConnectionName())
-    Assert.Equal(ServiceServer.ConnectionString, objClient.Login.GetConnectionString("PG"))
+    Assert.Equal("", objClient.Login.GetConnectionString("PG"))
     Assert.Contains("could not be found", Assert.Throws(Of ServerException)(Function() objClient.Service.GetSystemVersion()).Message)
 
     Dim objInfo As UserInfo = Nothing
@@ -224,6 +224,7 @@ Public Class ServiceTests
 
     Assert.True(objClient.Login.Login("ANN", "pw", "PG", objInfo))
     Assert.Equal("ANN", objInfo.UserID)
+    Assert.Equal(ServiceServer.ConnectionString, objClient.Login.GetConnectionString("PG"))
     Assert.Equal("2026.2 Build 0007", objClient.Service.GetSystemVersion())
     Assert.Contains("ANN|||", objClient.Service.GetSessionUserStringList())
     Assert.Contains(objClient.Service.GetSessionUserList(), Function(u) u.UserID = "ANN" AndAlso u.SessionID = objInfo.SessionID)

@@ -48,7 +48,8 @@ Namespace SmartIMSLibrary
 		Public Overridable Function GetConnectionString(aConnectionName As String) As String Implements ISmartMultiDBLoginService.GetConnectionString
 			Dim result As String = String.Empty
 			Dim def As ConnectionDefinition = Engine.ConnectionManager.ConnectionDefinitions.FindItem(aConnectionName)
-			If def IsNot Nothing Then
+			Dim userSession As ISession = SessionManager.GetExistingSession(SessionID, False)
+			If def IsNot Nothing AndAlso userSession IsNot Nothing AndAlso userSession.Item("UserID") IsNot Nothing Then
 				result = def.ConnectionString
 			End If
 			Return result

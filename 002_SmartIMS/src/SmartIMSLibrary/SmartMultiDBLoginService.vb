@@ -58,7 +58,8 @@ Public Class SmartMultiDBLoginService
     Public Overridable Function GetConnectionString(ByVal aConnectionName As String) As String Implements ISmartMultiDBLoginService.GetConnectionString
         Dim lResult As String = String.Empty
         Dim lConnection As ConnectionDefinition = Engine.ConnectionManager.ConnectionDefinitions.FindItem(aConnectionName)
-        If lConnection IsNot Nothing Then
+        Dim lSession As RemObjects.SDK.Server.ISession = SessionManager.GetExistingSession(SessionID, False)
+        If lConnection IsNot Nothing AndAlso lSession IsNot Nothing AndAlso lSession.Item("UserID") IsNot Nothing Then
             lResult = lConnection.ConnectionString
         End If
 
