@@ -286,6 +286,8 @@ Public Class ServiceTests
   Public Sub ApprovalEventsReachTheSessionsOfTheUsersTheyName()
     Dim objAnn = LoggedIn("ANN")
     Dim objBob = LoggedIn("BOB")
+    Dim objCat As New Client(FServer.Url)
+    objCat.Chat.Login("cat")
     objBob.Service.SendRequestForApproval("C1")
     objBob.Service.SendRespondForApproval("C1")
     objAnn.Service.SendRequestForApprovalForSupplierCreditLimit("S1")
@@ -294,6 +296,7 @@ Public Class ServiceTests
     Assert.Equal("Respond C1 BOB;Request S1 BOB", objBob.Received())
     objAnn.Login.Logout()
     objBob.Login.Logout()
+    objCat.Chat.Logout()
   End Sub
 
   <Fact>

@@ -842,7 +842,7 @@ Namespace SmartIMSLibrary
 
                         For i As Integer = 0 To allSessions.Count - 1
 
-                            If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
+                            If String.Equals(CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")), uid, StringComparison.OrdinalIgnoreCase) Then
 
                                 Dim SmartApprovalEventsImpl As ISmartIMSApprovalEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalEvents), allSessions(i)), ISmartIMSApprovalEvents)
 
@@ -867,7 +867,7 @@ Namespace SmartIMSLibrary
                         allSessions = SessionManager.GetAllSessions
                         For i As Integer = 0 To allSessions.Count - 1
 
-                            If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
+                            If String.Equals(CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")), uid, StringComparison.OrdinalIgnoreCase) Then
 
                                 Dim SmartApprovalEventsImpl As ISmartIMSApprovalEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalEvents), allSessions(i)), ISmartIMSApprovalEvents)
 
@@ -894,7 +894,7 @@ Namespace SmartIMSLibrary
 
                         For i As Integer = 0 To allSessions.Count - 1
 
-                            If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
+                            If String.Equals(CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")), uid, StringComparison.OrdinalIgnoreCase) Then
 
                                 Dim SmartApprovalRespondEventsImpl As ISmartIMSApprovalRespondEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalRespondEvents), allSessions(i)), ISmartIMSApprovalRespondEvents)
 
@@ -920,7 +920,7 @@ Namespace SmartIMSLibrary
                         allSessions = SessionManager.GetAllSessions
                         For i As Integer = 0 To allSessions.Count - 1
 
-                            If CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")).Equals(uid, StringComparison.OrdinalIgnoreCase) Then
+                            If String.Equals(CStr(SessionManager.GetExistingSession(allSessions(i), False).Item("UserID")), uid, StringComparison.OrdinalIgnoreCase) Then
 
                                 Dim SmartApprovalRespondEventsImpl As ISmartIMSApprovalRespondEvents = CType(Me.GetEventSink(GetType(ISmartIMSApprovalRespondEvents), allSessions(i)), ISmartIMSApprovalRespondEvents)
 

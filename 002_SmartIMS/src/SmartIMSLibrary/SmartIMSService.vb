@@ -1014,7 +1014,7 @@ Handles MyBase.AfterUpdateData
                     ' get current sessions
                     sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
                     For i As Integer = 0 To sessions.Count - 1
-                        If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
+                        If String.Equals(CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String), strUserID, StringComparison.OrdinalIgnoreCase) Then
                             ' invoke
                             CType(GetEventSink(GetType(ISmartIMSApprovalEvents), sessions.Item(i)), ISmartIMSApprovalEvents).OnRequestApproval(strTransactionID, strUserID)
                         End If
@@ -1039,7 +1039,7 @@ Handles MyBase.AfterUpdateData
                     ' get current sessions
                     sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
                     For i As Integer = 0 To sessions.Count - 1
-                        If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
+                        If String.Equals(CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String), strUserID, StringComparison.OrdinalIgnoreCase) Then
                             ' invoke
                             CType(GetEventSink(GetType(ISmartIMSApprovalEvents), sessions.Item(i)), ISmartIMSApprovalEvents).OnRequestApproval(strTransactionID, strUserID)
                         End If
@@ -1064,7 +1064,7 @@ Handles MyBase.AfterUpdateData
                     ' get current sessions
                     sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
                     For i As Integer = 0 To sessions.Count - 1
-                        If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
+                        If String.Equals(CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String), strUserID, StringComparison.OrdinalIgnoreCase) Then
                             ' invoke
                             CType(GetEventSink(GetType(ISmartIMSApprovalRespondEvents), sessions.Item(i)), ISmartIMSApprovalRespondEvents).OnRespondApproval(strTransactionID, strUserID)
                         End If
@@ -1089,7 +1089,7 @@ Handles MyBase.AfterUpdateData
                     ' get current sessions
                     sessions = CType(SessionManager.GetAllSessions(), List(Of Guid))
                     For i As Integer = 0 To sessions.Count - 1
-                        If CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String).Equals(strUserID, StringComparison.OrdinalIgnoreCase) Then
+                        If String.Equals(CType(SessionManager.GetExistingSession(sessions.Item(i), False).Item("UserID"), String), strUserID, StringComparison.OrdinalIgnoreCase) Then
                             ' invoke
                             CType(GetEventSink(GetType(ISmartIMSApprovalRespondEvents), sessions.Item(i)), ISmartIMSApprovalRespondEvents).OnRespondApproval(strTransactionID, strUserID)
                         End If
