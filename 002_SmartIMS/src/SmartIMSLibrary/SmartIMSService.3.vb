@@ -732,6 +732,10 @@ Namespace SmartIMSLibrary
 #Region " Custom Update Function "
 
         Function CompressDataToFile(ByVal SQL As String, ByVal FileName As String, ByVal ConnectionString As String) As Boolean Implements ISmartIMSService.CompressDataToFile
+            If Not AllowExecuteSQL Then
+                Throw New DAException("Execution of SQL has been disabled (CompressDataToFile)")
+            End If
+
             CompressDataToFile = False
 
             Using SQLConn As New SqlConnection
@@ -771,6 +775,10 @@ Namespace SmartIMSLibrary
         End Function
 
         Function CompressDataToRecord(ByVal SQL As String, ByVal FileName As String, ByVal FileSource As String, ByVal ConnectionString As String) As Boolean Implements ISmartIMSService.CompressDataToRecord
+            If Not AllowExecuteSQL Then
+                Throw New DAException("Execution of SQL has been disabled (CompressDataToRecord)")
+            End If
+
             CompressDataToRecord = False
 
             Using SQLConn As New SqlConnection
@@ -1047,6 +1055,10 @@ Namespace SmartIMSLibrary
 
 #Region " Custom Functions "
         Public Function CustomSQLGetXML(ByVal SQL As String, ByVal connString As String) As XmlNode Implements ISmartIMSService.CustomSQLGetXML
+            If Not AllowExecuteSQL Then
+                Throw New DAException("Execution of SQL has been disabled (CustomSQLGetXML)")
+            End If
+
             Try
                 Using SQLConn As New SqlConnection
                     SQLConn.ConnectionString = connString
@@ -1073,6 +1085,10 @@ Namespace SmartIMSLibrary
         End Function
 
         Public Function CustomSQLClientCommand(ByVal SQL As String, ByVal connString As String) As String Implements ISmartIMSService.CustomSQLClientCommand
+            If Not AllowExecuteSQL Then
+                Throw New DAException("Execution of SQL has been disabled (CustomSQLClientCommand)")
+            End If
+
             Dim errMessage As String = String.Empty
 
             Using sqlCon As New SqlConnection With {
@@ -1096,6 +1112,10 @@ Namespace SmartIMSLibrary
         End Function
 
         Public Function CustomSQLGetXMLString(ByVal SQL As String, ByVal connString As String) As String Implements ISmartIMSService.CustomSQLGetXMLString
+            If Not AllowExecuteSQL Then
+                Throw New DAException("Execution of SQL has been disabled (CustomSQLGetXMLString)")
+            End If
+
             Dim XMLString As String = String.Empty
 
             Try

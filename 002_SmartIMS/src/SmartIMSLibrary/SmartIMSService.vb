@@ -921,6 +921,7 @@ Handles MyBase.AfterUpdateData
         End Function
 
         Function CompressDataToFile(ByVal SQL As String, ByVal FileName As String, ByVal ConnectionString As String) As Boolean Implements ISmartIMSService.CompressDataToFile
+            If Not AllowExecuteSQL Then Throw New RemObjects.DataAbstract.DAException("Execution of SQL has been disabled (CompressDataToFile)")
             Dim result As Boolean = False
 
             Using vSqlClientConnection As New System.Data.SqlClient.SqlConnection()
@@ -962,6 +963,7 @@ Handles MyBase.AfterUpdateData
         End Function
 
         Function CompressDataToRecord(ByVal SQL As String, ByVal FileName As String, ByVal FileSource As String, ByVal ConnectionString As String) As Boolean Implements ISmartIMSService.CompressDataToRecord
+            If Not AllowExecuteSQL Then Throw New RemObjects.DataAbstract.DAException("Execution of SQL has been disabled (CompressDataToRecord)")
             Dim result As Boolean = False
 
             Using vSqlClientConnection As New System.Data.SqlClient.SqlConnection()
@@ -1217,6 +1219,7 @@ Handles MyBase.AfterUpdateData
         ''' <returns></returns>
         ''' <remarks></remarks>
         Public Function CustomSQLGetXML(ByVal SQL As String, ByVal connString As String) As System.Xml.XmlNode Implements ISmartIMSService.CustomSQLGetXML
+            If Not AllowExecuteSQL Then Throw New RemObjects.DataAbstract.DAException("Execution of SQL has been disabled (CustomSQLGetXML)")
             Dim vRtn As System.Xml.XmlNode = Nothing
 
             Try
@@ -1249,6 +1252,7 @@ Handles MyBase.AfterUpdateData
         End Function
 
         Function CustomSQLClientCommand(ByVal SQL As String, ByVal connString As String) As String Implements ISmartIMSService.CustomSQLClientCommand
+            If Not AllowExecuteSQL Then Throw New RemObjects.DataAbstract.DAException("Execution of SQL has been disabled (CustomSQLClientCommand)")
             Dim errMsg As String = String.Empty
 
             Dim cn As System.Data.SqlClient.SqlConnection = New System.Data.SqlClient.SqlConnection()
@@ -1277,6 +1281,7 @@ Handles MyBase.AfterUpdateData
         ''' <returns></returns>
         ''' <remarks></remarks>
         Public Function CustomSQLGetXMLString(ByVal SQL As String, ByVal connString As String) As String Implements ISmartIMSService.CustomSQLGetXMLString
+            If Not AllowExecuteSQL Then Throw New RemObjects.DataAbstract.DAException("Execution of SQL has been disabled (CustomSQLGetXMLString)")
             Dim vRtn As String = String.Empty
 
             Try
